@@ -1,0 +1,50 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuVBZBigger As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVBZAsBig As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFBackup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MasterPreferencesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEProjectPreferences As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHTutorial As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHUserGuide As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHCheckForUpdates As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHDeactivate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHRensaVanWebsite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEMPColorCoding As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEPPColorCoding As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEPBoardSize As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEPPSFitToScreen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuEPPSIncreaseWidth As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEPPSDecreaseWidth As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuEPPSIncreaseHeight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEPPSDecreaseHeight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuEPPSRestoreDefaults As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MainFontSizeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEPPFNormal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEPPFLarger As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEPPFBigger As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEPPFAsBig As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbFileBackup As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbFileOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbMainDivider As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbLogline As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents mnuLBlankLogline As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLShortForm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLLongForm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbCharacterAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbCharacterDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbLocationAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbLocationDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbSceneCardAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbScreenplayDivider As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbToggleLogline As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbToggleBeats As System.Windows.Forms.ToolStripButton
+End Class

@@ -1,0 +1,76 @@
+Imports DataDynamics.ActiveReports
+
+Public Class rptPayoffList
+    Inherits DataDynamics.ActiveReports.ActiveReport
+
+    Public Screenplay As ScreenplayClasses.Screenplay
+    Private _RowCounter As Integer = 0
+
+    Public HidePageNumbers As Boolean = False
+
+    Private Sub PageHeader1_Format(sender As Object, e As EventArgs) Handles PageHeader1.Format
+        Me.lblTitle.Text = Screenplay.ScreenplayTitle
+
+        ' The test string parses only when the current culture reads month first, because its
+        ' middle part is too large to be a month.
+        If IsDate("6/18/2010") = False Then
+            Me.txtReportDate.Text = Format(Today, "dd/MM/yyyy")
+        Else
+            Me.txtReportDate.Text = Format(Today, "MM/dd/yyyy")
+        End If
+
+    End Sub
+
+    Private Sub rptSetupList_FetchData(ByVal sender As Object, ByVal eArgs As ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+
+        ' Setting EOF ends the detail rows. The counter is never reset, so one instance lists its
+        ' payoffs a single time.
+        If Screenplay.ScenePayoffs.Count = 0 Or _RowCounter >= Screenplay.ScenePayoffs.Count Then
+            eArgs.EOF = True
+        Else
+
+            Dim _Text As String = String.Empty
+            Dim Payoff As ScreenplayClasses.ScenePayoff = Screenplay.ScenePayoffs(_RowCounter)
+            ' An ID of zero or less means no linked scene, so only the payoff text is printed.
+            If Payoff.SceneCardID > 0 Then
+                _Text = Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).PageNumber & ")" & vbCrLf & Payoff.bc
+            Else
+                _Text = Payoff.bc
+            End If
+
+            Me.txtPayoff.Text = _Text
+
+            Dim _Setup As ScreenplayClasses.SceneSetup = Screenplay.GetSetupForPayoff(Payoff.ScenePayoffID)
+            If _Setup Is Nothing Then
+                Me.txtSetup.Text = "NO SET-UP"
+            Else
+
+                Dim _Text2 As String = String.Empty
+                If _Setup.SceneCardID > 0 Then
+                    _Text2 = Screenplay.GetSceneForSceneCardID(_Setup.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(_Setup.SceneCardID).PageNumber & ")" & vbCrLf & _Setup.bb
+                Else
+                    _Text2 = _Setup.bb
+                End If
+
+                Me.txtSetup.Text = _Text2
+
+            End If
+
+            _RowCounter += 1
+
+            eArgs.EOF = False
+
+        End If
+
+    End Sub
+
+    Private Sub PageFooter1_Format(sender As Object, e As EventArgs) Handles PageFooter1.Format
+
+        ' This only hides the numbering and never sets it visible again.
+        If HidePageNumbers Then
+            Me.txtPageNumbering.Visible = False
+        End If
+
+    End Sub
+
+End Class
