@@ -17,7 +17,7 @@ Namespace My
         
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>  _
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.SaveTheCat.frmStartup
+            Me.MainForm = Global.RensaVan.frmStartup
         End Sub
     End Class
 End Namespace
