@@ -161,7 +161,7 @@ Partial Public Class BigSceneCard
                 ' Save reports failure by returning False with the reason in Failure, not by
                 ' throwing.
                 If _Screenplay.Save(Failure) = False Then
-                    RensaVanMain.ShowMessage("Unable to save the screenplay due to: " & Failure, 1)
+                    SaveTheCatMain.ShowMessage("Unable to save the screenplay due to: " & Failure, 1)
                 End If
             Catch ex As Exception
                 ' This inner catch keeps a save exception from skipping the small card update and
@@ -279,7 +279,7 @@ Partial Public Class BigSceneCard
                         ' A database failure leaves before either list is touched, so memory and
                         ' the file stay in step. For a read-only file only the lists change.
                         If SC.InsertNewRecord(_SceneCard.Database, Failure) = False Then
-                            RensaVanMain.ShowMessage("Unable to add character due to: " & Failure, 1)
+                            SaveTheCatMain.ShowMessage("Unable to add character due to: " & Failure, 1)
                             Exit Sub
                         End If
                     End If
@@ -306,7 +306,7 @@ Partial Public Class BigSceneCard
                     Dim SC As SceneCardCharacter = _Characters(e.RowIndex)
                     If Screenplay.FileIsReadOnly = False Then
                         If SC.Delete(Failure) = False Then
-                            RensaVanMain.ShowMessage("Unable to remove the character from the scene due to: " & Failure, 1)
+                            SaveTheCatMain.ShowMessage("Unable to remove the character from the scene due to: " & Failure, 1)
                             Exit Sub
                         End If
                     End If

@@ -580,6 +580,46 @@ End Select
 
 End Function
 
+' The message kinds the callers name. Each value is the ButtonType ShowMessage acts on (or the
+' frmMessage.MessageType): 1 shows OK, 2 asks Yes or No.
+Public Enum MessageType As Short
+   [Error] = 1
+   Confirm = 2
+End Enum
+
+Public Enum MessageTypes As Short
+   Info = 1
+   Ask = 2
+End Enum
+
+Public Enum MsgTypes As Short
+   Caution = 1
+End Enum
+
+Public Enum Images As Short
+   Exclamation = 1
+End Enum
+
+Public Class SaveTheCatConstants
+   Public Enum MessageBoxButtons As Short
+      OK = 1
+   End Enum
+End Class
+
+' The ten card and note colours, numbered as StickyNote.SetCardColor numbers them.
+Public Enum CardColors
+   Khaki = 1
+   PaleGreen
+   LightBlue
+   Pink
+   Orange
+   BrightYellow
+   BrightChartreuse
+   BrightCyan
+   BrightMagenta
+   BrightDarkOrange
+End Enum
+
 Public Sub ShowErrorMessage(ByVal FileName As String, ByVal Message As String, ByVal TheError As System.exception)
    Dim frm As New frmError
 

@@ -777,7 +777,7 @@ Public Class SceneCard
 
                         If objNewSceneCardObject.InsertNewRecord(_Screenplay.Database, strError) = False Then
 
-                            RensaVanMain.ShowMessage("Unable to add the attachment due to: " & strError, 1)
+                            SaveTheCatMain.ShowMessage("Unable to add the attachment due to: " & strError, 1)
                             Exit Sub
 
                         End If
@@ -869,7 +869,7 @@ Public Class SceneCard
 
                         If objNewSceneCardChar.InsertNewRecord(_Screenplay.Database, strError) = False Then
 
-                            RensaVanMain.ShowMessage("Unable to add the character due to: " & strError, 1)
+                            SaveTheCatMain.ShowMessage("Unable to add the character due to: " & strError, 1)
                             ' Exit Try skips the in-memory add when the insert fails, but
                             ' ConfigureIndicators below still runs.
                             Exit Try
@@ -1024,7 +1024,7 @@ Public Class SceneCard
 
                         If Not objSceneSetup.Save(strError) Then
 
-                            RensaVanMain.ShowMessage("Unable to add the set-up due to: " & strError, 1)
+                            SaveTheCatMain.ShowMessage("Unable to add the set-up due to: " & strError, 1)
 
                         Else
 
@@ -1095,7 +1095,7 @@ Public Class SceneCard
 
                         If Not objScenePayoff.Save(strError) Then
 
-                            RensaVanMain.ShowMessage("Unable to add the pay-off due to: " & strError, 1)
+                            SaveTheCatMain.ShowMessage("Unable to add the pay-off due to: " & strError, 1)
 
                         Else
 
@@ -1176,7 +1176,7 @@ Public Class SceneCard
 
                                     If _SceneCard.Save(strError) = False Then
 
-                                        RensaVanMain.ShowMessage("Unable to add the location due to: " & strError, 1)
+                                        SaveTheCatMain.ShowMessage("Unable to add the location due to: " & strError, 1)
 
                                     End If
 
@@ -1215,7 +1215,7 @@ Public Class SceneCard
 
                             If _SceneCard.Save(strError) = False Then
 
-                                RensaVanMain.ShowMessage("Unable to change the location due to: " & strError, 1)
+                                SaveTheCatMain.ShowMessage("Unable to change the location due to: " & strError, 1)
 
                             End If
 
@@ -1635,7 +1635,7 @@ Public Class SceneCard
 
                                 Catch
 
-                                    RensaVanMain.ShowMessage("No application associated for the file type with this name: " & vbCrLf & strTempFile, 1)
+                                    SaveTheCatMain.ShowMessage("No application associated for the file type with this name: " & vbCrLf & strTempFile, 1)
 
                                     Exit For
 
@@ -1838,7 +1838,7 @@ Public Class SceneCard
 
             If _Screenplay.Save(strError) = False Then
 
-                RensaVanMain.ShowMessage("Unable to save the screenplay due to: " & strError, 1)
+                SaveTheCatMain.ShowMessage("Unable to save the screenplay due to: " & strError, 1)
 
             End If
 
@@ -2009,7 +2009,7 @@ Public Class SceneCard
 
                 If _Screenplay.Save(strError) = False Then
 
-                    RensaVanMain.ShowMessage("Unable to save the screenplay due to: " & strError, 1)
+                    SaveTheCatMain.ShowMessage("Unable to save the screenplay due to: " & strError, 1)
 
                 End If
 
@@ -2633,7 +2633,7 @@ Public Class SceneCard
 
                         If _SceneCard.Save(strError) = False Then
 
-                            RensaVanMain.ShowMessage("Unable to save the scene card due to: " & strError, 1)
+                            SaveTheCatMain.ShowMessage("Unable to save the scene card due to: " & strError, 1)
 
                         End If
 
@@ -2721,7 +2721,7 @@ Public Class SceneCard
 
                             If _Screenplay.Save(strError) = False Then
 
-                                RensaVanMain.ShowMessage("Unable to save the screenplay due to: " & strError, 1)
+                                SaveTheCatMain.ShowMessage("Unable to save the screenplay due to: " & strError, 1)
 
                             End If
 
@@ -2811,7 +2811,7 @@ Public Class SceneCard
 
                 If _Screenplay.Save(strError) = False Then
 
-                    RensaVanMain.ShowMessage("Unable to save the screenplay due to: " & strError, 1)
+                    SaveTheCatMain.ShowMessage("Unable to save the screenplay due to: " & strError, 1)
 
                 End If
 
@@ -3003,7 +3003,7 @@ Public Class SceneCard
 
         If _SceneCard.BeatCardNumber > 0 Then
 
-            If RensaVanMain.ShowMessage("This scene card is linked to a beat. If you delete this card, you will no longer have a card linked to the beat. Are you sure you want to delete it?", 2) = Windows.Forms.DialogResult.No Then
+            If SaveTheCatMain.ShowMessage("This scene card is linked to a beat. If you delete this card, you will no longer have a card linked to the beat. Are you sure you want to delete it?", 2) = Windows.Forms.DialogResult.No Then
 
                 Exit Sub
 
@@ -3015,7 +3015,7 @@ Public Class SceneCard
 
         End If
 
-        If blnIndependent = True OrElse RensaVanMain.ShowMessage("Are you sure you want to delete this scene card? If you might need it again, you can drag it to the Litter Box instead.", 2) <> Windows.Forms.DialogResult.No Then
+        If blnIndependent = True OrElse SaveTheCatMain.ShowMessage("Are you sure you want to delete this scene card? If you might need it again, you can drag it to the Litter Box instead.", 2) <> Windows.Forms.DialogResult.No Then
 
             CType(Me.FindForm(), frmMain).DeleteSceneCard(_SceneCard)
 

@@ -87,7 +87,7 @@ Public Class frmColorCoding
         ' Row 0 is the Major Turn code; its description is fixed, though its color can still be
         ' changed through CellClick.
         If e.RowIndex = 0 And e.ColumnIndex = 1 Then                        ' Major Turn color
-            RensaVanMain.ShowMessage("The Major Turns description cannot be changed.", 1)
+            SaveTheCatMain.ShowMessage("The Major Turns description cannot be changed.", 1)
             e.Cancel = True
             Exit Sub
         End If
@@ -125,7 +125,7 @@ Public Class frmColorCoding
             If oColorDialog.ShowDialog = DialogResult.OK Then
                 ' Picks equal to White or AntiqueWhite are refused and the code keeps its color.
                 If (oColorDialog.Color = System.Drawing.Color.White Or oColorDialog.Color = System.Drawing.Color.AntiqueWhite) Then
-                    RensaVanMain.ShowMessage("Please select something other than white.", 1)
+                    SaveTheCatMain.ShowMessage("Please select something other than white.", 1)
                     Exit Sub
                 End If
 
@@ -340,7 +340,7 @@ Public Class frmColorCoding
                     ' unchanged text is not reported as a duplicate.
                     If Not _Screenplay.ColorCodes.IndexOf(oColorCode) = e.RowIndex Then
                         If oColorCode.Description = TryCast(e.Value, String) Then
-                            RensaVanMain.ShowMessage("You already have a color code called " & oColorCode.Description & ".", 1)
+                            SaveTheCatMain.ShowMessage("You already have a color code called " & oColorCode.Description & ".", 1)
                             ' On a duplicate the pushed value is swapped for the buffer's
                             ' description and the method exits before assigning, so the buffer
                             ' keeps its earlier text. For example, renaming row 3 to a description
@@ -402,7 +402,7 @@ Public Class frmColorCoding
                     ' When the file is read-only Save is skipped, yet the buffer still replaces
                     ' the collection item, so the change lives only in memory.
                     If Not Screenplay.FileIsReadOnly AndAlso Not _ScreenplayColorInEdit.Save(sMessage) Then
-                        RensaVanMain.ShowMessage(sMessage, 1)
+                        SaveTheCatMain.ShowMessage(sMessage, 1)
                         ' On a failed save the buffer and _RowInEdit stay set, so the edit remains
                         ' pending and is tried again on the next validation.
                         Exit Sub
@@ -434,7 +434,7 @@ Public Class frmColorCoding
             If Not _UserColorInEdit Is Nothing AndAlso e.RowIndex <= _UserInformation.ColorCodes.Count Then   'the record is an existing record
                 Try
                     If Not _UserColorInEdit.Save(sMessage) Then
-                        RensaVanMain.ShowMessage(sMessage, 1)
+                        SaveTheCatMain.ShowMessage(sMessage, 1)
                         Exit Sub
                     End If
                     _UserInformation.ColorCodes(e.RowIndex) = _UserColorInEdit
@@ -476,7 +476,7 @@ Public Class frmColorCoding
                 ' For a read-only file no insert is attempted and the code is added to memory
                 ' only.
                 If Not Screenplay.FileIsReadOnly AndAlso Not CType(oColorCode, ScreenplayClasses.ColorCode).InsertNewRecord(_Screenplay.Database, sMessage) Then
-                    RensaVanMain.ShowMessage("Unable to add the new color code due to: " & sMessage, 1)
+                    SaveTheCatMain.ShowMessage("Unable to add the new color code due to: " & sMessage, 1)
                 Else
                     _Screenplay.ColorCodes.Add(CType(oColorCode, ScreenplayClasses.ColorCode))
                 End If
@@ -500,7 +500,7 @@ Public Class frmColorCoding
             oColorCode = New UserClasses.ColorCode
             Try
                 If Not CType(oColorCode, UserClasses.ColorCode).InsertNewRecord(_UserInformation.Database, sMessage) Then
-                    RensaVanMain.ShowMessage("Unable to add the new color code due to: " & sMessage, 1)
+                    SaveTheCatMain.ShowMessage("Unable to add the new color code due to: " & sMessage, 1)
                 Else
                     _UserInformation.ColorCodes.Add(CType(oColorCode, UserClasses.ColorCode))
                 End If
@@ -536,10 +536,10 @@ Public Class frmColorCoding
         If Not grdColors.SelectedCells.Count > 0 Then Exit Sub
 
         If Not _Screenplay Is Nothing Then
-            If RensaVanMain.ShowMessage("Are you sure you want to delete " & _Screenplay.ColorCodes(grdColors.SelectedCells(0).RowIndex).Description & "?", 2) = DialogResult.Yes Then
+            If SaveTheCatMain.ShowMessage("Are you sure you want to delete " & _Screenplay.ColorCodes(grdColors.SelectedCells(0).RowIndex).Description & "?", 2) = DialogResult.Yes Then
                 Try
                     If Not Screenplay.FileIsReadOnly AndAlso Not _Screenplay.ColorCodes(grdColors.SelectedCells(0).RowIndex).Delete(sMessage) Then
-                        RensaVanMain.ShowMessage("Unable to delete the color code due to: " & sMessage, 1)
+                        SaveTheCatMain.ShowMessage("Unable to delete the color code due to: " & sMessage, 1)
                     Else
                         Dim intColorCodeID As Integer
                         ' The ID is read before RemoveAt below, which uses the same selected row
@@ -635,10 +635,10 @@ Public Class frmColorCoding
                 _ScreenplayColorInEdit = Nothing
             End If
         Else
-            If RensaVanMain.ShowMessage("Are you sure you want to delete " & _UserInformation.ColorCodes(grdColors.SelectedCells(0).RowIndex).Description & "?", 2) = DialogResult.Yes Then
+            If SaveTheCatMain.ShowMessage("Are you sure you want to delete " & _UserInformation.ColorCodes(grdColors.SelectedCells(0).RowIndex).Description & "?", 2) = DialogResult.Yes Then
                 Try
                     If Not Screenplay.FileIsReadOnly AndAlso Not _UserInformation.ColorCodes(grdColors.SelectedCells(0).RowIndex).Delete(sMessage) Then
-                        RensaVanMain.ShowMessage("Unable to delete the color code due to: " & sMessage, 1)
+                        SaveTheCatMain.ShowMessage("Unable to delete the color code due to: " & sMessage, 1)
                     Else
                         _UserInformation.ColorCodes.RemoveAt(grdColors.SelectedCells(0).RowIndex)
                         grdColors.RowCount = _UserInformation.ColorCodes.Count
@@ -684,7 +684,7 @@ Public Class frmColorCoding
         End If
 
         If Not _Screenplay Is Nothing Then
-            If RensaVanMain.ShowMessage("This will remove all color coding from scene cards except Major Turn color coding. Are you sure you want to proceed?", 2) = DialogResult.Yes Then
+            If SaveTheCatMain.ShowMessage("This will remove all color coding from scene cards except Major Turn color coding. Are you sure you want to proceed?", 2) = DialogResult.Yes Then
                 ' remove everything except Major Turns from scene cards
                 For Each oCard In _Screenplay.SceneCards
                     ' Legend ID 1 is the Major Turn code and is kept on every card; all other
@@ -745,7 +745,7 @@ Public Class frmColorCoding
                     ' in-memory collection is left uncleared.
                     For Each oColorCode In _Screenplay.ColorCodes
                         If Not Screenplay.FileIsReadOnly AndAlso Not oColorCode.Delete(sMessage) Then
-                            RensaVanMain.ShowMessage("Unable to delete current color code due to: " & sMessage, 1)
+                            SaveTheCatMain.ShowMessage("Unable to delete current color code due to: " & sMessage, 1)
                             Exit Sub
                         End If
                     Next
@@ -765,7 +765,7 @@ Public Class frmColorCoding
                         ' With a read-only file no insert is tried and the default is added to
                         ' memory only; a failed insert leaves that default out.
                         If Not Screenplay.FileIsReadOnly AndAlso Not oColorCode.InsertNewRecord(_Screenplay.Database, sMessage) Then
-                            RensaVanMain.ShowMessage("Unable to restore the default color due to: " & sMessage, 1)
+                            SaveTheCatMain.ShowMessage("Unable to restore the default color due to: " & sMessage, 1)
                         Else
                             _Screenplay.ColorCodes.Add(oColorCode)
                         End If
@@ -787,7 +787,7 @@ Public Class frmColorCoding
                 ' recreates the defaults.
                 For Each oColorCode In _UserInformation.ColorCodes ' remove userinstallation, then recreate default values
                     If Not oColorCode.Delete(sMessage) Then
-                        RensaVanMain.ShowMessage("Unable to delete current color code due to: " & sMessage, 1)
+                        SaveTheCatMain.ShowMessage("Unable to delete current color code due to: " & sMessage, 1)
                         Exit Sub
                     End If
                 Next

@@ -1,17 +1,6 @@
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "Properties"
-    Public Overloads Property FileName As String
-        Get
-            Return _FileName
-        End Get
-        Set(value As String)
-            _FileName = value
-        End Set
-    End Property
-
-#End Region
 
 #Region "EPP"
     Private Sub mnuVFNormal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEPPFNormal.Click, mnuEPPFLarger.Click, mnuEPPFBigger.Click, mnuEPPFAsBig.Click

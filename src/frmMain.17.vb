@@ -7,9 +7,6 @@ Imports RensaVan.UserClasses
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Public Property FileName As String
-    Public Property UserInformation As UserInformation
-    Public ReadOnly Property Screenplay As Screenplay
 
 #Region "SET-UPS & PAY-OFFS GRIDS"
     ' Drag tracking

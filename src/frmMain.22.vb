@@ -632,9 +632,9 @@ Partial Public Class frmMain
 #End Region
 #Region " Menu Events "
     '---------------------------------------------------------------------------
-    Private Sub mnuHSaveTheCatWebsite_Click _
+    Private Sub mnuHRensaVanWebsite_Click _
         (ByVal sender As System.Object, ByVal e As System.EventArgs) _
-            Handles mnuHSaveTheCatWebsite.Click
+            Handles mnuHRensaVanWebsite.Click
         '---------------------------------------------------------------------------
         Try
             ' Open the website in the user's default web browser

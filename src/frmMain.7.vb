@@ -2,20 +2,6 @@ Imports RensaVan.ScreenplayClasses
 Partial Public Class frmMain
     Inherits Form
 
-    Public Property FileName As String
-        Get
-            Return _FileName
-        End Get
-        Set(value As String)
-            _FileName = value
-        End Set
-    End Property
-
-    Public ReadOnly Property Screenplay As Screenplay
-        Get
-            Return _Screenplay
-        End Get
-    End Property
 
     Private Sub grdCharacters_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles grdCharacters.CellFormatting
         Try
@@ -359,7 +345,7 @@ Partial Public Class frmMain
         Try
             If Not _Screenplay.FileIsReadOnly Then
                 If Not _Screenplay.Save(Msg) Then
-                    RensaVanMain.ShowMessage("Unable to save screenplay due to: " & Msg, MsgBoxStyle.OkCancel)
+                    SaveTheCatMain.ShowMessage("Unable to save screenplay due to: " & Msg, MsgBoxStyle.OkCancel)
                 End If
             End If
         Catch ex As Exception
@@ -598,7 +584,7 @@ Partial Public Class frmMain
                 Try
                     If Not _Screenplay.FileIsReadOnly Then
                         If Not _Screenplay.Save(msg) Then
-                            RensaVanMain.ShowMessage("Unable to save screenplay due to: " & msg, MsgBoxStyle.OkCancel)
+                            SaveTheCatMain.ShowMessage("Unable to save screenplay due to: " & msg, MsgBoxStyle.OkCancel)
                         End If
                     End If
                 Catch ex As Exception
@@ -668,16 +654,16 @@ Partial Public Class frmMain
                     ' Every field change is saved straight away unless the file is read-only. A
                     ' failed save is reported, but the edit stays on the character in memory.
                     If Not _Screenplay.Save(msg) Then
-                        RensaVanMain.ShowMessage("Unable to save screenplay due to: " & msg, MsgBoxStyle.OkCancel)
+                        SaveTheCatMain.ShowMessage("Unable to save screenplay due to: " & msg, MsgBoxStyle.OkCancel)
                     End If
                 End If
             Catch ex As Exception
-                RensaVanMain.ShowErrorMessage(_FileName, "Error saving screenplay.", ex)
+                SaveTheCatMain.ShowErrorMessage(_FileName, "Error saving screenplay.", ex)
             End Try
 
             Me.grdCharacters.Refresh()
         Catch ex As Exception
-            RensaVanMain.ShowErrorMessage(_FileName, "Error after validating a character field.", ex)
+            SaveTheCatMain.ShowErrorMessage(_FileName, "Error after validating a character field.", ex)
         End Try
     End Sub
 

@@ -84,7 +84,7 @@ Public Class frmRetrieveFromCloud
         Next
 
         If fileToDownload = False Then
-            RensaVanMain.ShowMessage("Please select one or more files to download.", 1)
+            SaveTheCatMain.ShowMessage("Please select one or more files to download.", 1)
             Exit Sub
         End If
 
@@ -102,7 +102,7 @@ Public Class frmRetrieveFromCloud
         Next
 
         If fileToDownload = False Then
-            RensaVanMain.ShowMessage("Please select one or more files to download and remove from your cloud.", 1)
+            SaveTheCatMain.ShowMessage("Please select one or more files to download and remove from your cloud.", 1)
             Exit Sub
         End If
 
@@ -111,7 +111,7 @@ Public Class frmRetrieveFromCloud
 
     Private Sub cmdClearTheCloud_Click(sender As Object, e As EventArgs) Handles cmdClearTheCloud.Click
         ' Only a No answer keeps the dialog open.
-        If RensaVanMain.ShowMessage("Are you sure you want to remove all of your files from the STC Cloud?", 2) = DialogResult.No Then
+        If SaveTheCatMain.ShowMessage("Are you sure you want to remove all of your files from the STC Cloud?", 2) = DialogResult.No Then
             Exit Sub
         End If
         ' Clearing needs no ticked files.
