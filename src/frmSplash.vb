@@ -1,0 +1,2 @@
+Public Class frmSplash
+End Class
