@@ -262,6 +262,15 @@ Namespace My
                 Return CType(Me("SaveTheCat_net_azurewebsites_beltaro_BeltaRo"),String)
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8731/CurrentWindowsVersion.htm")>  _
+        Public ReadOnly Property CurrentWindowsVersionUrl() As String
+            Get
+                Return CType(Me("CurrentWindowsVersionUrl"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
