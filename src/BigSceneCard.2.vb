@@ -53,6 +53,102 @@ Partial Public Class BigSceneCard
 
     End Sub
 
+    Private Sub txtEmotionalChange_Enter(sender As Object, e As EventArgs) Handles txtEmotionalChange.Enter
+        If txtEmotionalChange.Text = "Emotional Change" Then
+            _Skipit = True
+            txtEmotionalChange.Text = String.Empty
+            _Skipit = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Entering a box clears its placeholder, and leaving it empty puts the placeholder back, as on
+    ''' the board's cards.
+    ''' </summary>
+    Private Sub txtSceneHeading_Enter(sender As Object, e As EventArgs) Handles txtSceneHeading.Click, txtSceneHeading.Enter
+        If UCase(txtSceneHeading.Text) = "SCENE HEADING" Then
+            _Skipit = True
+            txtSceneHeading.Text = String.Empty
+            _Skipit = False
+        End If
+    End Sub
+
+    Private Sub txtSceneDescription_Enter(sender As Object, e As EventArgs) Handles txtSceneDescription.Click, txtSceneDescription.Enter
+        If UCase(txtSceneDescription.Text) = "SCENE DESCRIPTION" Then
+            _Skipit = True
+            txtSceneDescription.Text = String.Empty
+            _Skipit = False
+        End If
+    End Sub
+
+    Private Sub txtNotes_Enter(sender As Object, e As EventArgs) Handles txtNotes.Click, txtNotes.Enter
+        If txtNotes.Text = "Notes" Then
+            _Skipit = True
+            txtNotes.Text = String.Empty
+            _Skipit = False
+        End If
+    End Sub
+
+    Private Sub txtSceneHeading_Leave(sender As Object, e As EventArgs) Handles txtSceneHeading.Leave, txtSceneDescription.Leave, txtNotes.Leave, txtPageNumber.Leave
+        Dim Box As TextBox = CType(sender, TextBox)
+        If Box.Text = String.Empty Then
+            _Skipit = True
+            If Box Is txtSceneHeading Then Box.Text = "SCENE HEADING"
+            If Box Is txtSceneDescription Then Box.Text = "Scene Description"
+            If Box Is txtNotes Then Box.Text = "Notes"
+            If Box Is txtPageNumber Then Box.Text = _SceneCard.PageNumber
+            _Skipit = False
+        End If
+        Box.SelectionStart = 0
+        Box.ScrollToCaret()
+    End Sub
+
+    ''' <summary>
+    ''' The heading is kept upper case; the text of each box goes to the scene before the save in
+    ''' txtSceneHeading_Validated.
+    ''' </summary>
+    Private Sub txtSceneHeading_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtSceneHeading.Validating, txtSceneDescription.Validating, txtNotes.Validating
+        If sender Is txtSceneHeading Then
+            txtSceneHeading.Text = txtSceneHeading.Text.ToUpper
+            _SceneCard.Heading = txtSceneHeading.Text
+        End If
+        If sender Is txtSceneDescription Then _SceneCard.Description = txtSceneDescription.Text
+        If sender Is txtNotes Then _SceneCard.Notes = txtNotes.Text
+    End Sub
+
+    ''' <summary>
+    ''' A new page number must be a number; it is stored and flagged, so the save that follows
+    ''' moves the card to the beat section of that page.
+    ''' </summary>
+    Private Sub txtPageNumber_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtPageNumber.Validating
+        If txtPageNumber.Text = _SceneCard.PageNumber Then Exit Sub
+        If IsNumeric(txtPageNumber.Text) Then
+            _SceneCard.PageNumber = CInt(txtPageNumber.Text).ToString
+            _PageNumberChanged = True
+        Else
+            SaveTheCatMain.ShowMessage("The page number must be a number.", 1)
+            e.Cancel = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Start and end take any date and time the system reads; an empty box clears the value.
+    ''' </summary>
+    Private Sub txtSceneStart_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtSceneStart.Validating, txtSceneEnd.Validating
+        Dim Box As TextBox = CType(sender, TextBox)
+        Dim Value As DateTime = CDate("12:00:00 am")
+        If Box.Text <> String.Empty Then
+            If Not IsDate(Box.Text) Then
+                SaveTheCatMain.ShowMessage("Please enter a date and time, for example " & Format(Now, "g") & ".", 1)
+                e.Cancel = True
+                Exit Sub
+            End If
+            Value = CDate(Box.Text)
+            Box.Text = Format(Value, "g")
+        End If
+        If Box Is txtSceneStart Then _SceneCard.StartDateTime = Value Else _SceneCard.EndDateTime = Value
+    End Sub
+
     ''' <summary>
     ''' This one handler serves eight boxes. The sender decides which field is copied, and every
     ''' call ends with a save, even when the value did not change.
@@ -151,8 +247,8 @@ Partial Public Class BigSceneCard
             ' These fields are copied after the page-move block. They do not depend on it, so
             ' their order does not matter.
             If sender Is txtNotes Then _SceneCard.Notes = txtNotes.Text
-            If sender Is txtEmotionalChange Then _SceneCard.EmotionalChange = txtEmotionalChange.Text
-            If sender Is txtConflict Then _SceneCard.Conflict = txtConflict.Text
+            If sender Is txtEmotionalChange Then _SceneCard.EmotionalChange = If(txtEmotionalChange.Text = "Emotional Change", String.Empty, txtEmotionalChange.Text)
+            If sender Is txtConflict Then _SceneCard.Conflict = If(txtConflict.Text = "Conflict", String.Empty, txtConflict.Text)
 
             Try
                 ' For a read-only file, Exit Try skips only the save. The in-memory edits, the
@@ -392,11 +488,11 @@ Partial Public Class BigSceneCard
                                         ' Any other object type still counts as found, but sets no
                                         ' value, so the generic image is not used for it.
                                         Select Case Obj.ObjectType
-                                            Case AttachedObject.AttachmentType.Image
+                                            Case 1 ' Image
                                                 Dim wrkImage As Image =
                                                     Image.FromStream(Obj.GetThumbnail(Failure))
                                                 e.Value = wrkImage
-                                            Case AttachedObject.AttachmentType.Other
+                                            Case 2 ' Other file
                                                 ' An empty temp file with the attachment's extension
                                                 ' is written just so Windows can return the icon
                                                 ' associated with that extension. It is deleted

@@ -35,6 +35,140 @@ Partial Public Class BigSceneCard
     End Sub
 #End Region
 
+    Private Sub BigSceneCard_Load(sender As Object, e As EventArgs) Handles Me.Load
+        If _Screenplay IsNot Nothing Then ResetFonts()
+    End Sub
+
+    ''' <summary>
+    ''' The line down the right side follows the card's edge as the card is sized.
+    ''' </summary>
+    Private Sub BigSceneCard_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+        ShapeContainer1.Size = pnlBackground.ClientSize
+        LineShape1.X1 = pnlBackground.Width - 14
+        LineShape1.X2 = LineShape1.X1
+        LineShape1.Y2 = lblBeat.Top
+        ShapeContainer1.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' Page Down and Page Up go to the next and previous card, as in the board's cards; Escape
+    ''' closes the card.
+    ''' </summary>
+    Private Sub BigSceneCard_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode = Keys.PageDown AndAlso lblCardNext.Visible Then lblCardNext_Click(lblCardNext, e)
+        If e.KeyCode = Keys.PageUp AndAlso lblCardPrevious.Visible Then lblCardPrevious_Click(lblCardPrevious, e)
+    End Sub
+
+    Private Sub BigSceneCard_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
+        If e.KeyChar = ChrW(Keys.Escape) Then lblCloseBigSceneCard_Click(lblCloseBigSceneCard, e)
+    End Sub
+
+    Private Sub lblCharacters_Click(sender As Object, e As EventArgs) Handles lblCharacters.Click, lblSetups.Click, lblPayoffs.Click
+        If sender Is lblCharacters Then optCharacters.Checked = True
+        If sender Is lblSetups Then optSetups.Checked = True
+        If sender Is lblPayoffs Then optPayoffs.Checked = True
+    End Sub
+
+    ''' <summary>
+    ''' Attachments, characters, set-ups, pay-offs and locations dragged from the main window join
+    ''' this scene, as they do on the board's cards.
+    ''' </summary>
+    Private Sub BigSceneCard_DragDrop(sender As Object, e As DragEventArgs) Handles Me.DragDrop
+        Dim Failure As String = String.Empty
+        Try
+            If e.Data.GetDataPresent("RensaVan.ScreenplayClasses.AttachedObject") Then
+                Dim Attached As ScreenplayClasses.AttachedObject = e.Data.GetData("RensaVan.ScreenplayClasses.AttachedObject")
+                If _SceneCard.SceneCardObjects.Exists(Function(o) o.AttachedObjectID = Attached.AttachedObjectID) Then
+                    SaveTheCatMain.ShowMessage(Attached.Title & " is already attached to this scene card.", 1)
+                    Exit Sub
+                End If
+                Dim NewObject As New SceneCardObject With {.AttachedObjectID = Attached.AttachedObjectID, .SceneCardID = _SceneCard.SceneCardID, .Description = String.Empty}
+                If _SceneCard.SceneCardObjects.Count = 0 Then NewObject.PrimaryDisplayFlag = 1
+                If Not Screenplay.FileIsReadOnly AndAlso Not NewObject.InsertNewRecord(_Screenplay.Database, Failure) Then
+                    SaveTheCatMain.ShowMessage("Unable to add the attachment due to: " & Failure, 1)
+                    Exit Sub
+                End If
+                _Screenplay.SceneCardObjects.Add(NewObject)
+                _SceneCard.SceneCardObjects.Add(NewObject)
+            ElseIf e.Data.GetDataPresent("RensaVan.ScreenplayClasses.Character") Then
+                Dim Character As ScreenplayClasses.Character = e.Data.GetData("RensaVan.ScreenplayClasses.Character")
+                If _SceneCard.SceneCardCharacters.Exists(Function(c) c.CharacterID = Character.CharacterID) Then Exit Sub
+                Dim NewCharacter As New SceneCardCharacter With {.CharacterID = Character.CharacterID, .SceneCardID = _SceneCard.SceneCardID, .Description = Character.Description}
+                If Not Screenplay.FileIsReadOnly AndAlso Not NewCharacter.InsertNewRecord(_Screenplay.Database, Failure) Then
+                    SaveTheCatMain.ShowMessage("Unable to add the character due to: " & Failure, 1)
+                    Exit Sub
+                End If
+                _Screenplay.SceneCardCharacters.Add(NewCharacter)
+                _SceneCard.SceneCardCharacters.Add(NewCharacter)
+            ElseIf e.Data.GetDataPresent("RensaVan.ScreenplayClasses.SceneSetup") Then
+                Dim Setup As SceneSetup = e.Data.GetData("RensaVan.ScreenplayClasses.SceneSetup")
+                If Setup.SceneCardID > 0 Then
+                    SaveTheCatMain.ShowMessage("This set-up is already linked to a scene.", 1)
+                    Exit Sub
+                End If
+                Setup.SceneCardID = _SceneCard.SceneCardID
+                _SceneCard.Setups.Add(Setup)
+            ElseIf e.Data.GetDataPresent("RensaVan.ScreenplayClasses.ScenePayoff") Then
+                Dim Payoff As ScenePayoff = e.Data.GetData("RensaVan.ScreenplayClasses.ScenePayoff")
+                If Payoff.SceneCardID > 0 Then
+                    SaveTheCatMain.ShowMessage("This pay-off is already linked to a scene.", 1)
+                    Exit Sub
+                End If
+                Payoff.SceneCardID = _SceneCard.SceneCardID
+                _SceneCard.Payoffs.Add(Payoff)
+            ElseIf e.Data.GetDataPresent("RensaVan.ScreenplayClasses.SceneLocation") Then
+                Dim Location As SceneLocation = e.Data.GetData("RensaVan.ScreenplayClasses.SceneLocation")
+                If _SceneCard.SceneLocationID > 0 AndAlso _SceneCard.SceneLocationID <> Location.SceneLocationID Then
+                    If SaveTheCatMain.ShowMessage(_Screenplay.GetLocationForLocationID(_SceneCard.SceneLocationID).Location & " is already assigned to this scene. Did you want to change it?", 2) <> DialogResult.Yes Then Exit Sub
+                End If
+                _SceneCard.SceneLocationID = Location.SceneLocationID
+            Else
+                Exit Sub
+            End If
+
+            If Not Screenplay.FileIsReadOnly AndAlso Not _Screenplay.Save(Failure) Then
+                SaveTheCatMain.ShowMessage("Unable to save the screenplay due to: " & Failure, 1)
+            End If
+            ' Showing the card again refills its lists and indicators; the main window's grids
+            ' show which scene each set-up and pay-off is on.
+            Me.SceneCard = _SceneCard
+            UpdateSmallSceneCard(False)
+            With CType(Me.FindForm(), frmMain)
+                .grdSetups.RowCount = 0
+                .grdSetups.RowCount = Math.Max(_Screenplay.SceneSetups.Count * 3, 1)
+                .grdPayoffs.RowCount = 0
+                .grdPayoffs.RowCount = Math.Max(_Screenplay.ScenePayoffs.Count * 3, 1)
+            End With
+        Catch ex As Exception
+            With frmError
+                .SerialNumber = My.Settings.SerialNumber
+                .FileName = _Screenplay.Database.ConnectionString
+                .ErrorMessage = "Error dropping object onto big scene card."
+                .ex = ex
+                .ShowDialog()
+            End With
+        End Try
+    End Sub
+
+    Private Sub BigSceneCard_DragOver(sender As Object, e As DragEventArgs) Handles Me.DragOver
+        Dim Main As frmMain = CType(Me.FindForm(), frmMain)
+        Dim Formats() As String = {"AttachedObject", "Character", "SceneSetup", "ScenePayoff", "SceneLocation"}
+        Dim Cursors() As Cursor = {Main.AttachedObjectCursor, Main.CharacterCursor, Main.SetupCursor, Main.PayoffCursor, Main.LocationCursor}
+        For i As Integer = 0 To 4
+            If e.Data.GetDataPresent("RensaVan.ScreenplayClasses." & Formats(i)) Then
+                e.Effect = DragDropEffects.Link
+                System.Windows.Forms.Cursor.Current = Cursors(i)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' While this card is dragged to the litter box, the cursor set by the drop target stays.
+    ''' </summary>
+    Private Sub BigSceneCard_GiveFeedback(sender As Object, e As GiveFeedbackEventArgs) Handles Me.GiveFeedback
+        e.UseDefaultCursors = e.Effect <> DragDropEffects.Link And e.Effect <> DragDropEffects.Move
+    End Sub
+
 #Region "Characters Grid Handling"
     Private Sub chkShowAllCharacters_Click(sender As Object, e As EventArgs) Handles chkShowAllCharacters.Click
         Call FillCharactersList()
@@ -308,7 +442,7 @@ Partial Public Class BigSceneCard
         If e.ColumnIndex = 1 Then
             Dim msg As String = String.Empty
             Dim oSceneCardObj As SceneCardObject = _Attachments(e.RowIndex)
-            Dim oAttachedObj As AttachedObject = _Screenplay.GetAttachedObjectForAttachedObjectID(oSceneCardObj.AttachedObjectID)
+            Dim oAttachedObj As ScreenplayClasses.AttachedObject = _Screenplay.GetAttachedObjectForAttachedObjectID(oSceneCardObj.AttachedObjectID)
             ' The part after the last backslash becomes the temp file name, e.g. a stored name of
             ' a\b\notes.pdf opens as notes.pdf in the temp folder. A name with no backslash is
             ' used whole, since LastIndexOf returns -1 and the substring starts at 0.
@@ -359,7 +493,7 @@ Partial Public Class BigSceneCard
                     End If
 
                 Case "AttachmentImage"
-                    Dim oAttachedObj As AttachedObject = _Screenplay.GetAttachedObjectForAttachedObjectID(currentCardObject.AttachedObjectID)
+                    Dim oAttachedObj As ScreenplayClasses.AttachedObject = _Screenplay.GetAttachedObjectForAttachedObjectID(currentCardObject.AttachedObjectID)
                     Try
                         ' Object types other than 1 and 2 leave the cell without a value.
                         Select Case oAttachedObj.ObjectType
@@ -402,7 +536,7 @@ Partial Public Class BigSceneCard
                     End If
 
                 Case "AttachmentTitle"
-                    Dim oAttachedObj As AttachedObject = _Screenplay.GetAttachedObjectForAttachedObjectID(currentCardObject.AttachedObjectID)
+                    Dim oAttachedObj As ScreenplayClasses.AttachedObject = _Screenplay.GetAttachedObjectForAttachedObjectID(currentCardObject.AttachedObjectID)
                     e.Value = oAttachedObj.Title
 
                 Case "AttachmentDescription"

@@ -58,7 +58,7 @@ Partial Public Class BigSceneCard
     Private Sub grdSetups_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdSetups.CellClick
         Dim ThisSetup As SceneSetup
         Dim ThisPayoff As ScenePayoff
-        Dim ThisCard As SceneCard
+        Dim ThisCard As ScreenplayClasses.SceneCard
         Dim TheMessage As String = String.Empty
         Dim MyMessage As frmMessage
 
@@ -295,7 +295,7 @@ Partial Public Class BigSceneCard
         If e.ColumnIndex = 1 Then
             ' When a set-up already has text, entering its text cell sends a Right-arrow
             ' keystroke. An empty set-up leaves the cell as it is.
-            If _Setups(e.RowIndex).Setup.Length > 0 Then SendKeys.Send("{RIGHT}")
+            If _Setups(e.RowIndex).SceneSetup.Length > 0 Then SendKeys.Send("{RIGHT}")
         End If
     End Sub
 
@@ -308,7 +308,7 @@ Partial Public Class BigSceneCard
         Dim TheMessage As String = String.Empty
         Dim ThisSetup As SceneSetup
         Dim ThisPayoff As ScenePayoff
-        Dim ThisCard As SceneCard
+        Dim ThisCard As ScreenplayClasses.SceneCard
         Dim RM As ResourceManager
 
         Try
@@ -336,7 +336,7 @@ Partial Public Class BigSceneCard
                         e.Value = False
                     End If
                 Case "SetupSetup"
-                    e.Value = ThisSetup.Setup
+                    e.Value = ThisSetup.SceneSetup
                 Case "SetupPayoff"
                     If ThisSetup.ScenePayoffID > 0 Then
                         ThisPayoff = _Screenplay.GetPayoffForPayoffID(ThisSetup.ScenePayoffID)
@@ -344,9 +344,9 @@ Partial Public Class BigSceneCard
                         ' text on a new line. An unplaced one shows only the text.
                         If ThisPayoff.SceneCardID > 0 Then
                             ThisCard = _Screenplay.GetSceneForSceneCardID(ThisPayoff.SceneCardID)
-                            e.Value = ThisCard.Heading & vbCrLf & ThisPayoff.PayoffPayoff
+                            e.Value = ThisCard.Heading & vbCrLf & ThisPayoff.ScenePayoff
                         Else
-                            e.Value = ThisPayoff.PayoffPayoff
+                            e.Value = ThisPayoff.ScenePayoff
                         End If
                     Else
                         e.Value = String.Empty
@@ -436,7 +436,7 @@ Partial Public Class BigSceneCard
                     _SetupInEdit.Database = TempSetup.Database
                     _SetupInEdit.SceneCardID = TempSetup.SceneCardID
                     _SetupInEdit.ScenePayoffID = TempSetup.ScenePayoffID
-                    _SetupInEdit.Setup = TempSetup.Setup
+                    _SetupInEdit.SceneSetup = TempSetup.SceneSetup
                     _SetupInEdit.SceneSetupID = TempSetup.SceneSetupID
                 End If
 
@@ -452,9 +452,9 @@ Partial Public Class BigSceneCard
                     ' A value that is not a string, such as a cleared cell, is stored as an empty
                     ' set-up text.
                     If TypeOf e.Value Is String Then
-                        ThisSetup.Setup = TryCast(e.Value, String)
+                        ThisSetup.SceneSetup = TryCast(e.Value, String)
                     Else
-                        ThisSetup.Setup = String.Empty
+                        ThisSetup.SceneSetup = String.Empty
                     End If
 
                     'now commit the change
@@ -595,7 +595,7 @@ Partial Public Class BigSceneCard
     Private Sub grdPayoffs_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdPayoffs.CellClick
         Dim ThisPayoff As ScenePayoff
         Dim ThisSetup As SceneSetup
-        Dim ThisCard As SceneCard
+        Dim ThisCard As ScreenplayClasses.SceneCard
         Dim TheMessage As String = String.Empty
         Dim MyMessage As frmMessage
 
@@ -742,5 +742,85 @@ Partial Public Class BigSceneCard
         End Try
     End Sub
 
+    Private Sub chkSetupsShowAll_Click(sender As Object, e As EventArgs) Handles chkSetupsShowAll.Click
+        FillSetupsList()
+    End Sub
+
+    ''' <summary>
+    ''' A new, empty set-up on this scene; its text cell opens for typing.
+    ''' </summary>
+    Private Sub cmdSetupAdd_Click(sender As Object, e As EventArgs) Handles cmdSetupAdd.Click
+        Dim TheMessage As String = String.Empty
+        Dim NewSetup As New SceneSetup With {.SceneCardID = _SceneCard.SceneCardID}
+        Try
+            Me.Validate()
+            If Not Screenplay.FileIsReadOnly AndAlso Not NewSetup.InsertNewRecord(_Screenplay.Database, TheMessage) Then
+                ShowMessage("Unable to add the set-up due to: " & TheMessage, 1)
+                Exit Sub
+            End If
+            _Screenplay.SceneSetups.Add(NewSetup)
+            _SceneCard.Setups.Add(NewSetup)
+            FillSetupsList()
+            SetupsChanged()
+            grdSetups.CurrentCell = grdSetups.Rows(_Setups.IndexOf(NewSetup)).Cells("SetupSetup")
+            grdSetups.BeginEdit(True)
+        Catch ex As Exception
+            With frmError
+                .SerialNumber = My.Settings.SerialNumber
+                .FileName = _Screenplay.Database.ConnectionString
+                .ErrorMessage = "Error adding set-up in big scene card with id = " & _SceneCard.SceneCardID & "."
+                .ex = ex
+                .ShowDialog()
+            End With
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the set-up in the current row after a Yes; a pay-off it was linked to stays.
+    ''' </summary>
+    Private Sub cmdSetupDelete_Click(sender As Object, e As EventArgs) Handles cmdSetupDelete.Click
+        Dim TheMessage As String = String.Empty
+        If grdSetups.CurrentRow Is Nothing Then Exit Sub
+        Dim ThisSetup As SceneSetup = _Setups(grdSetups.CurrentRow.Index)
+        If ShowMessage("Are you sure you want to delete the set-up: " & ThisSetup.SceneSetup & "?", 2) <> DialogResult.Yes Then Exit Sub
+        Try
+            If Not Screenplay.FileIsReadOnly AndAlso Not ThisSetup.Delete(TheMessage) Then
+                ShowMessage("Unable to delete the set-up due to: " & TheMessage, 1)
+                Exit Sub
+            End If
+            _Screenplay.SceneSetups.Remove(ThisSetup)
+            _SceneCard.Setups.Remove(ThisSetup)
+            _SetupInEdit = Nothing
+            _SetupRowInEdit = -1
+            FillSetupsList()
+            SetupsChanged()
+            If ThisSetup.ScenePayoffID > 0 Then
+                CType(Me.FindForm(), frmMain).RefreshSceneCardIndicators(_Screenplay.GetSceneForSceneCardID(_Screenplay.GetPayoffForPayoffID(ThisSetup.ScenePayoffID).SceneCardID))
+            End If
+        Catch ex As Exception
+            With frmError
+                .SerialNumber = My.Settings.SerialNumber
+                .FileName = _Screenplay.Database.ConnectionString
+                .ErrorMessage = "Error deleting set-up " & ThisSetup.SceneSetupID & " in big scene card."
+                .ex = ex
+                .ShowDialog()
+            End With
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' After a set-up or pay-off comes or goes: this card's indicators, its small card and the
+    ''' main window's set-up and pay-off grids (three rows each, one placeholder row when empty).
+    ''' </summary>
+    Private Sub SetupsChanged()
+        ConfigureIndicators()
+        UpdateSmallSceneCard(False)
+        With CType(Me.FindForm(), frmMain)
+            .grdSetups.RowCount = 0
+            .grdSetups.RowCount = Math.Max(_Screenplay.SceneSetups.Count * 3, 1)
+            .grdPayoffs.RowCount = 0
+            .grdPayoffs.RowCount = Math.Max(_Screenplay.ScenePayoffs.Count * 3, 1)
+        End With
+    End Sub
 
 End Class

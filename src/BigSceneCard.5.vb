@@ -73,7 +73,7 @@ Partial Public Class BigSceneCard
         If e.ColumnIndex = 1 Then
             ' Entering a pay-off text cell that already has text sends a Right arrow, which moves
             ' the selection on to the next column.
-            If Me._Payoffs.Item(e.RowIndex).Payoff.Length > 0 Then
+            If Me._Payoffs.Item(e.RowIndex).ScenePayoff.Length > 0 Then
                 SendKeys.Send("{RIGHT}")
             End If
         End If
@@ -101,15 +101,15 @@ Partial Public Class BigSceneCard
                         e.Value = False
                     End If
                 Case "PayoffPayoff"
-                    e.Value = scp.Payoff
+                    e.Value = scp.ScenePayoff
                 Case "PayoffSetup"
                     Dim sp As ScreenplayClasses.SceneSetup = Me._Screenplay.GetSetupForPayoff(scp.ScenePayoffID)
                     If sp Is Nothing Then
                         e.Value = String.Empty
                     ElseIf sp.SceneCardID = 0 Then
-                        e.Value = sp.Setup
+                        e.Value = sp.SceneSetup
                     Else
-                        e.Value = Me._Screenplay.GetSceneForSceneCardID(sp.SceneCardID).Heading & vbCrLf & sp.Setup
+                        e.Value = Me._Screenplay.GetSceneForSceneCardID(sp.SceneCardID).Heading & vbCrLf & sp.SceneSetup
                     End If
                 Case "PayoffUnlink"
                     Dim R As New Resources.ResourceManager("RensaVan.Images", GetType(My.Resources.Images).Assembly)
@@ -174,7 +174,7 @@ Partial Public Class BigSceneCard
                     Dim scpC As ScreenplayClasses.ScenePayoff = Me._Payoffs.Item(e.RowIndex)
                     Me._PayoffInEdit.Database = scpC.Database
                     Me._PayoffInEdit.SceneCardID = scpC.SceneCardID
-                    Me._PayoffInEdit.Payoff = scpC.Payoff
+                    Me._PayoffInEdit.ScenePayoff = scpC.ScenePayoff
                     Me._PayoffInEdit.ScenePayoffID = scpC.ScenePayoffID
                 End If
                 scp = Me._PayoffInEdit
@@ -188,9 +188,9 @@ Partial Public Class BigSceneCard
             Select Case Me.grdPayoffs.Columns.Item(e.ColumnIndex).Name
                 Case "PayoffPayoff"
                     If TypeOf e.Value Is String Then
-                        scp.Payoff = CType(e.Value, String)
+                        scp.ScenePayoff = CType(e.Value, String)
                     Else
-                        scp.Payoff = String.Empty
+                        scp.ScenePayoff = String.Empty
                     End If
                     Me.Validate()
             End Select
@@ -585,6 +585,75 @@ Partial Public Class BigSceneCard
                 .SerialNumber = My.Settings.SerialNumber
                 .FileName = CType(Me.FindForm(), frmMain).Screenplay.Database.ConnectionString
                 .ErrorMessage = "Error setting pay-offs grid font in big scene card."
+                .ex = ex
+                .ShowDialog()
+            End With
+        End Try
+    End Sub
+
+    Private Sub chkPayoffsShowAll_Click(sender As Object, e As EventArgs) Handles chkPayoffsShowAll.Click
+        Me.FillPayoffsList()
+    End Sub
+
+    ''' <summary>
+    ''' A new, empty pay-off on this scene; its text cell opens for typing.
+    ''' </summary>
+    Private Sub cmdPayoffAdd_Click(sender As Object, e As EventArgs) Handles cmdPayoffAdd.Click
+        Dim FileName As String = String.Empty
+        Dim NewPayoff As New ScreenplayClasses.ScenePayoff With {.SceneCardID = Me._SceneCard.SceneCardID}
+        Try
+            Me.Validate()
+            If Not Screenplay.FileIsReadOnly AndAlso Not NewPayoff.InsertNewRecord(Me._Screenplay.Database, FileName) Then
+                ShowMessage("Unable to add the pay-off due to: " & FileName, 1)
+                Exit Sub
+            End If
+            Me._Screenplay.ScenePayoffs.Add(NewPayoff)
+            Me._SceneCard.Payoffs.Add(NewPayoff)
+            Me.FillPayoffsList()
+            Me.SetupsChanged()
+            Me.grdPayoffs.CurrentCell = Me.grdPayoffs.Rows(Me._Payoffs.IndexOf(NewPayoff)).Cells("PayoffPayoff")
+            Me.grdPayoffs.BeginEdit(True)
+        Catch ex As Exception
+            With frmError
+                .SerialNumber = My.Settings.SerialNumber
+                .FileName = Me._Screenplay.Database.ConnectionString
+                .ErrorMessage = "Error adding pay-off in big scene card " & Me._SceneCard.SceneCardID & "."
+                .ex = ex
+                .ShowDialog()
+            End With
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the pay-off in the current row after a Yes; the set-up linked to it loses the link.
+    ''' </summary>
+    Private Sub cmdPayoffDelete_Click(sender As Object, e As EventArgs) Handles cmdPayoffDelete.Click
+        Dim FileName As String = String.Empty
+        If Me.grdPayoffs.CurrentRow Is Nothing Then Exit Sub
+        Dim scp As ScreenplayClasses.ScenePayoff = Me._Payoffs(Me.grdPayoffs.CurrentRow.Index)
+        If ShowMessage("Are you sure you want to delete the pay-off: " & scp.ScenePayoff & "?", 2) <> DialogResult.Yes Then Exit Sub
+        Try
+            If Not Screenplay.FileIsReadOnly AndAlso Not scp.Delete(FileName) Then
+                ShowMessage("Unable to delete the pay-off due to: " & FileName, 1)
+                Exit Sub
+            End If
+            Me._Screenplay.ScenePayoffs.Remove(scp)
+            Me._SceneCard.Payoffs.Remove(scp)
+            Dim sp As ScreenplayClasses.SceneSetup = Me._Screenplay.GetSetupForPayoff(scp.ScenePayoffID)
+            If sp IsNot Nothing Then
+                sp.ScenePayoffID = 0
+                If Not Screenplay.FileIsReadOnly AndAlso Not sp.Save(FileName) Then ShowMessage("Unable to save the set-up due to: " & FileName, 1)
+                CType(Me.FindForm, RensaVan.frmMain).RefreshSceneCardIndicators(Me._Screenplay.GetSceneForSceneCardID(sp.SceneCardID))
+            End If
+            Me._PayoffInEdit = Nothing
+            Me._PayoffRowInEdit = -1
+            Me.FillPayoffsList()
+            Me.SetupsChanged()
+        Catch ex As Exception
+            With frmError
+                .SerialNumber = My.Settings.SerialNumber
+                .FileName = Me._Screenplay.Database.ConnectionString
+                .ErrorMessage = "Error deleting pay-off " & scp.ScenePayoffID & " in big scene card."
                 .ex = ex
                 .ShowDialog()
             End With

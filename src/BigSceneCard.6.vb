@@ -546,7 +546,7 @@ Partial Public Class BigSceneCard
                 ' The hint text is only put in the first box of an empty scene. Both Text
                 ' assignments happen after the TextChanged handler is attached, so each one raises
                 ' it.
-                If FirstRow And NewTextBox.Text.Length = 0 Then NewTextBox.Text = "Start typing the script for this scene here. Click the Advice Cat for more information on how to properly format your script."
+                If FirstRow And NewTextBox.Text.Length = 0 Then NewTextBox.Text = ScriptHint
 
                 '*************************************************************
                 ' Compute height of text box
@@ -644,6 +644,270 @@ Partial Public Class BigSceneCard
                 .ShowDialog()
             End With
         End Try
+    End Sub
+
+    Private Const ScriptHint As String = "Start typing the script for this scene here. Click the Advice Cat for more information on how to properly format your script."
+
+    ''' <summary>
+    ''' A box grows or shrinks with its lines (22 pixels for the first, 18 for each more), and the
+    ''' boxes below it move by the same amount.
+    ''' </summary>
+    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs)
+        If _Skipit Then Exit Sub
+        Dim Box As TextBox = CType(sender, TextBox)
+        Dim Shift As Integer = 22 + (Box.GetLineFromCharIndex(Box.TextLength) * 18) - Box.Height
+        If Shift = 0 Then Exit Sub
+        Box.Height += Shift
+        For i As Integer = _TextBoxes.IndexOf(Box) + 1 To _TextBoxes.Count - 1
+            _TextBoxes(i).Top += Shift
+        Next
+        If pnlScriptPage.Height < _TextBoxes.Last.Bottom + 92 Then
+            pnlScriptPage.Height = _TextBoxes.Last.Bottom + 92
+            sbrScriptPageV_Resize(sbrScriptPageV, EventArgs.Empty)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Entering a box clears the hint, puts the dual-dialogue button beside a character and
+    ''' scrolls the page so the box is in view.
+    ''' </summary>
+    Private Sub TextBox1_GotFocus(sender As Object, e As EventArgs)
+        Dim Box As TextBox = CType(sender, TextBox)
+        If Box.Text = ScriptHint Then
+            _Skipit = True
+            Box.Text = String.Empty
+            _Skipit = False
+        End If
+        cmdDualDialog.Visible = (Box.Tag = "Character" OrElse Box.Tag = "DDL-Character")
+        cmdDualDialog.Text = If(Box.Tag = "DDL-Character", "SD", "DD")
+        cmdDualDialog.Top = Box.Top
+        If Box.Top + pnlScriptPage.Top < 0 OrElse Box.Bottom + pnlScriptPage.Top > sbrScriptPageH.Top Then
+            sbrScriptPageV.Value = Math.Min(Box.Top, Math.Max(sbrScriptPageV.Maximum - sbrScriptPageV.LargeChange + 1, 0))
+            pnlScriptPage.Top = sbrScriptPageV.Value * -1
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Leaving a box stores its text in its script part. A box of an earlier layout has no part.
+    ''' </summary>
+    Private Sub TextBox1_Validated(sender As Object, e As EventArgs)
+        Dim ErrorString As String = String.Empty
+        Dim Index As Integer = _TextBoxes.IndexOf(CType(sender, TextBox))
+        If Index < 0 Then Exit Sub
+        Try
+            _SceneCard.ScriptParts(Index).ScriptText = _TextBoxes(Index).Text
+            If Not Screenplay.FileIsReadOnly AndAlso Not _SceneCard.ScriptParts(Index).Save(ErrorString) Then
+                SaveTheCatMain.ShowMessage("Unable to save the script due to: " & ErrorString, 1)
+            End If
+        Catch ex As Exception
+            With frmError
+                .SerialNumber = My.Settings.SerialNumber
+                .FileName = _Screenplay.Database.ConnectionString
+                .ErrorMessage = "Error saving script part in big scene card " & _SceneCard.SceneCardID & "."
+                .ex = ex
+                .ShowDialog()
+            End With
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Enter starts the element that usually follows (dialogue after a character or parenthetical,
+    ''' a character after dialogue, action otherwise); Tab steps the element through the types;
+    ''' Backspace in an empty element removes it; Up and Down at the first or last line move to the
+    ''' element before or after.
+    ''' </summary>
+    Private Sub TextBox1_KeyDown(sender As Object, e As KeyEventArgs)
+        Dim Box As TextBox = CType(sender, TextBox)
+        Dim Index As Integer = _TextBoxes.IndexOf(Box)
+        Dim Types() As String = {"Action", "Character", "Parenthetical", "Dialogue", "Transition"}
+        If Index < 0 Then Exit Sub
+        Try
+            Dim Part As ScreenplayClasses.ScriptPart = _SceneCard.ScriptParts(Index)
+            Select Case e.KeyCode
+                Case Keys.Enter
+                    e.SuppressKeyPress = True
+                    Part.ScriptText = Box.Text
+                    Dim NextType As String = "Action"
+                    If Box.Tag = "Character" OrElse Box.Tag = "Parenthetical" Then NextType = "Dialogue"
+                    If Box.Tag = "Dialogue" Then NextType = "Character"
+                    InsertScriptParts(Index + 1, {New ScreenplayClasses.ScriptPart With {.ElementTypeID = _Screenplay.ElementForType(NextType).ScriptElementID}})
+                    _TextBoxes(Index + 1).Focus()
+                Case Keys.Tab
+                    e.SuppressKeyPress = True
+                    Part.ScriptText = Box.Text
+                    Part.ElementTypeID = _Screenplay.ElementForType(Types((Array.IndexOf(Types, CStr(Box.Tag)) + 1) Mod Types.Length)).ScriptElementID
+                    SaveScript()
+                    _TextBoxes(Index).Focus()
+                    _TextBoxes(Index).SelectionStart = _TextBoxes(Index).TextLength
+                Case Keys.Back
+                    If Box.TextLength = 0 AndAlso Index > 0 Then
+                        e.SuppressKeyPress = True
+                        DeleteScriptParts(New List(Of ScreenplayClasses.ScriptPart) From {Part})
+                        _TextBoxes(Index - 1).Focus()
+                        _TextBoxes(Index - 1).SelectionStart = _TextBoxes(Index - 1).TextLength
+                    End If
+                Case Keys.Up
+                    If Index > 0 AndAlso Box.GetLineFromCharIndex(Box.SelectionStart) = 0 Then _TextBoxes(Index - 1).Focus()
+                Case Keys.Down
+                    If Index < _TextBoxes.Count - 1 AndAlso Box.GetLineFromCharIndex(Box.SelectionStart) = Box.GetLineFromCharIndex(Box.TextLength) Then _TextBoxes(Index + 1).Focus()
+            End Select
+        Catch ex As Exception
+            With frmError
+                .SerialNumber = My.Settings.SerialNumber
+                .FileName = _Screenplay.Database.ConnectionString
+                .ErrorMessage = "Error typing the script in big scene card " & _SceneCard.SceneCardID & "."
+                .ex = ex
+                .ShowDialog()
+            End With
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Puts new parts into the scene's script at Index, then numbers, saves and redraws it.
+    ''' </summary>
+    Private Sub InsertScriptParts(ByVal Index As Integer, ByVal Parts As IEnumerable(Of ScreenplayClasses.ScriptPart))
+        Dim ErrorString As String = String.Empty
+        For Each Part As ScreenplayClasses.ScriptPart In Parts
+            Part.SceneCardID = _SceneCard.SceneCardID
+            If Not Screenplay.FileIsReadOnly AndAlso Not Part.InsertNewRecord(_Screenplay.Database, ErrorString) Then
+                SaveTheCatMain.ShowMessage("Unable to add to the script due to: " & ErrorString, 1)
+                Exit For
+            End If
+            _SceneCard.ScriptParts.Insert(Index, Part)
+            _Screenplay.ScriptParts.Add(Part)
+            Index += 1
+        Next
+        SaveScript()
+    End Sub
+
+    Private Sub DeleteScriptParts(ByVal Parts As List(Of ScreenplayClasses.ScriptPart))
+        Dim ErrorString As String = String.Empty
+        For Each Part As ScreenplayClasses.ScriptPart In Parts
+            If Not Screenplay.FileIsReadOnly AndAlso Not Part.Delete(ErrorString) Then
+                SaveTheCatMain.ShowMessage("Unable to remove from the script due to: " & ErrorString, 1)
+                Exit For
+            End If
+            _SceneCard.ScriptParts.Remove(Part)
+            _Screenplay.ScriptParts.Remove(Part)
+        Next
+        SaveScript()
+    End Sub
+
+    ''' <summary>
+    ''' Numbers the scene's parts 1, 2, ... in their order, saves the story and redraws the page.
+    ''' </summary>
+    Private Sub SaveScript()
+        Dim ErrorString As String = String.Empty
+        For i As Integer = 0 To _SceneCard.ScriptParts.Count - 1
+            _SceneCard.ScriptParts(i).SortOrder = i + 1
+        Next
+        If Not Screenplay.FileIsReadOnly AndAlso Not _Screenplay.Save(ErrorString) Then
+            SaveTheCatMain.ShowMessage("Unable to save the screenplay due to: " & ErrorString, 1)
+        End If
+        SetupScript()
+    End Sub
+
+    ''' <summary>
+    ''' Dragging over the empty page selects the elements the rectangle touches.
+    ''' </summary>
+    Private Sub pnlScriptPage_MouseDown(sender As Object, e As MouseEventArgs) Handles pnlScriptPage.MouseDown
+        lastMouseLocation = e.Location
+        SelectScriptParts(Rectangle.Empty)
+    End Sub
+
+    Private Sub pnlScriptPage_MouseMove(sender As Object, e As MouseEventArgs) Handles pnlScriptPage.MouseMove
+        If e.Button <> MouseButtons.Left Then Exit Sub
+        SelectScriptParts(Rectangle.FromLTRB(Math.Min(lastMouseLocation.X, e.X), Math.Min(lastMouseLocation.Y, e.Y), Math.Max(lastMouseLocation.X, e.X), Math.Max(lastMouseLocation.Y, e.Y)))
+    End Sub
+
+    Private Sub SelectScriptParts(ByVal Area As Rectangle)
+        _SelectedTextBoxes = _TextBoxes.FindAll(Function(b) b.Bounds.IntersectsWith(Area))
+        For Each Box As TextBox In _TextBoxes
+            Box.BackColor = If(_SelectedTextBoxes.Contains(Box), Color.LightSteelBlue, Color.White)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' With elements selected, the pop-up offers Copy and Cut; what is copied or cut is held. A
+    ''' later click on the page beside an element offers to insert what is held before or after it,
+    ''' or to clear it.
+    ''' </summary>
+    Private Sub pnlScriptPage_MouseUp(sender As Object, e As MouseEventArgs) Handles pnlScriptPage.MouseUp
+        Try
+            If _SelectedTextBoxes.Count > 0 Then
+                Dim PopUp As New frmScriptPopUpMenu With {.StartPosition = FormStartPosition.Manual, .Location = System.Windows.Forms.Cursor.Position}
+                Dim Answer As DialogResult = PopUp.ShowDialog()
+                PopUp.Dispose()
+                If Answer = DialogResult.Yes OrElse Answer = DialogResult.No Then
+                    _SelectedScriptParts = _SelectedTextBoxes.ConvertAll(Function(b) _SceneCard.ScriptParts(_TextBoxes.IndexOf(b)))
+                    For Each Box As TextBox In _SelectedTextBoxes
+                        _SceneCard.ScriptParts(_TextBoxes.IndexOf(Box)).ScriptText = Box.Text
+                    Next
+                    insertingScriptParts = True
+                    If Answer = DialogResult.No Then DeleteScriptParts(_SelectedScriptParts)
+                End If
+                SelectScriptParts(Rectangle.Empty)
+            ElseIf insertingScriptParts Then
+                Dim Target As TextBox = _TextBoxes.FindLast(Function(b) b.Top <= e.Y)
+                If Target Is Nothing Then Target = _TextBoxes(0)
+                Dim PopUp As New frmScriptPopUpInsertMenu With {.StartPosition = FormStartPosition.Manual, .Location = System.Windows.Forms.Cursor.Position}
+                Dim Answer As DialogResult = PopUp.ShowDialog()
+                PopUp.Dispose()
+                If Answer = DialogResult.Yes OrElse Answer = DialogResult.No Then
+                    InsertScriptParts(_TextBoxes.IndexOf(Target) + If(Answer = DialogResult.No, 1, 0),
+                                      _SelectedScriptParts.ConvertAll(Function(p) New ScreenplayClasses.ScriptPart With {.ElementTypeID = p.ElementTypeID, .ScriptText = p.ScriptText}))
+                ElseIf Answer = DialogResult.Abort Then
+                    _SelectedScriptParts.Clear()
+                    insertingScriptParts = False
+                End If
+            End If
+        Catch ex As Exception
+            With frmError
+                .SerialNumber = My.Settings.SerialNumber
+                .FileName = _Screenplay.Database.ConnectionString
+                .ErrorMessage = "Error copying or inserting script in big scene card " & _SceneCard.SceneCardID & "."
+                .ex = ex
+                .ShowDialog()
+            End With
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The page scrolls by moving it against the container by the bar's value.
+    ''' </summary>
+    Private Sub sbrScriptPageV_Scroll(sender As Object, e As ScrollEventArgs) Handles sbrScriptPageV.Scroll
+        pnlScriptPage.Top = sbrScriptPageV.Value * -1
+    End Sub
+
+    Private Sub sbrScriptPageH_Scroll(sender As Object, e As ScrollEventArgs) Handles sbrScriptPageH.Scroll
+        pnlScriptPage.Left = sbrScriptPageH.Value * -1
+    End Sub
+
+    ''' <summary>
+    ''' The ranges follow the sizes as in SetupScript, which sets them itself while it draws.
+    ''' </summary>
+    Private Sub sbrScriptPageV_Resize(sender As Object, e As EventArgs) Handles sbrScriptPageV.Resize
+        If _Skipit Then Exit Sub
+        sbrScriptPageV.SmallChange = pnlScriptPageContainer.Height / 20
+        sbrScriptPageV.LargeChange = pnlScriptPageContainer.Height / 10
+        If pnlScriptPage.Height - sbrScriptPageV.Height < 0 Then
+            sbrScriptPageV.Maximum = 0
+        Else
+            sbrScriptPageV.Maximum = pnlScriptPage.Height - sbrScriptPageV.Height + sbrScriptPageV.LargeChange + sbrScriptPageH.Height - 1
+        End If
+        pnlScriptPage.Top = sbrScriptPageV.Value * -1
+    End Sub
+
+    Private Sub sbrScriptPageH_Resize(sender As Object, e As EventArgs) Handles sbrScriptPageH.Resize
+        If _Skipit Then Exit Sub
+        sbrScriptPageH.SmallChange = pnlScriptPageContainer.Width / 20
+        sbrScriptPageH.LargeChange = pnlScriptPageContainer.Width / 10
+        If pnlScriptPage.Width - sbrScriptPageH.Width < 0 Then
+            sbrScriptPageH.Maximum = 0
+        Else
+            sbrScriptPageH.Maximum = pnlScriptPage.Width - sbrScriptPageH.Width + sbrScriptPageH.LargeChange
+        End If
+        pnlScriptPage.Left = sbrScriptPageH.Value * -1
     End Sub
 
 End Class

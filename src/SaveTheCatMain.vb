@@ -606,6 +606,12 @@ Public Class SaveTheCatConstants
    End Enum
 End Class
 
+'' The kinds of attachment, as AttachedObject.ObjectType stores them.
+Public Enum AttachedObjectTypes As Short
+   Image = 1
+   File = 2
+End Enum
+
 ' The ten card and note colours, numbered as StickyNote.SetCardColor numbers them.
 Public Enum CardColors
    Khaki = 1

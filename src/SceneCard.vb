@@ -3084,7 +3084,7 @@ Public Class SceneCard
 
         For Each objSetup As ScreenplayClasses.SceneSetup In _SceneCard.Setups
 
-            strToolTipText += "SET-UP: " & objSetup.SetupScene & vbCrLf
+            strToolTipText += "SET-UP: " & objSetup.SceneSetup & vbCrLf
 
             If objSetup.ScenePayoffID > 0 Then
 
@@ -3096,11 +3096,11 @@ Public Class SceneCard
 
                         If objCard Is Nothing Then
 
-                            strToolTipText += "PAY-OFF: " & objPayoff.PayOffScene
+                            strToolTipText += "PAY-OFF: " & objPayoff.ScenePayoff
 
                         Else
 
-                            strToolTipText += "PAY-OFF: " & objPayoff.PayOffScene & " IN: " & objCard.Heading & " (p. " & objCard.PageNumber & ")"
+                            strToolTipText += "PAY-OFF: " & objPayoff.ScenePayoff & " IN: " & objCard.Heading & " (p. " & objCard.PageNumber & ")"
 
                         End If
 
@@ -3136,7 +3136,7 @@ Public Class SceneCard
 
         For Each objPayoff As ScreenplayClasses.ScenePayoff In _SceneCard.Payoffs
 
-            strToolTipText += "PAY-OFF: " & objPayoff.PayOffScene & vbCrLf
+            strToolTipText += "PAY-OFF: " & objPayoff.ScenePayoff & vbCrLf
 
             For Each objSetup As ScreenplayClasses.SceneSetup In _Screenplay.SceneSetups
 
@@ -3146,12 +3146,12 @@ Public Class SceneCard
 
                     If objCard Is Nothing Then
 
-                        strToolTipText += "SET-UP: " & objSetup.SetupScene
+                        strToolTipText += "SET-UP: " & objSetup.SceneSetup
 
 
                     Else
 
-                        strToolTipText += "SET-UP: " & objSetup.SetupScene & " IN: " & objCard.Heading & " (p. " & objCard.PageNumber & ")" & vbCrLf
+                        strToolTipText += "SET-UP: " & objSetup.SceneSetup & " IN: " & objCard.Heading & " (p. " & objCard.PageNumber & ")" & vbCrLf
 
                     End If
 

@@ -198,6 +198,9 @@ Public Class frmColorCoding
                     _UserInformation.ColorCodes(e.RowIndex).GreenValue = oColorDialog.Color.G
                     _UserInformation.ColorCodes(e.RowIndex).BlueValue = oColorDialog.Color.B
                     _UserInformation.ColorCodes(e.RowIndex).AlphaValue = oColorDialog.Color.A
+                    ' The user's codes are saved by nothing else, so the new colour is saved here.
+                    Dim sMessage As String = String.Empty
+                    If Not _UserInformation.ColorCodes(e.RowIndex).Save(sMessage) Then SaveTheCatMain.ShowMessage(sMessage, 1)
                 End If
 
                 grdColors.Refresh()
@@ -637,7 +640,7 @@ Public Class frmColorCoding
         Else
             If SaveTheCatMain.ShowMessage("Are you sure you want to delete " & _UserInformation.ColorCodes(grdColors.SelectedCells(0).RowIndex).Description & "?", 2) = DialogResult.Yes Then
                 Try
-                    If Not Screenplay.FileIsReadOnly AndAlso Not _UserInformation.ColorCodes(grdColors.SelectedCells(0).RowIndex).Delete(sMessage) Then
+                    If Not _UserInformation.ColorCodes(grdColors.SelectedCells(0).RowIndex).Delete(sMessage) Then
                         SaveTheCatMain.ShowMessage("Unable to delete the color code due to: " & sMessage, 1)
                     Else
                         _UserInformation.ColorCodes.RemoveAt(grdColors.SelectedCells(0).RowIndex)

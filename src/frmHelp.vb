@@ -5,6 +5,13 @@ Public Class frmHelp
     Public HelpType As Short = 1
     Dim _Topic As String
 
+    ''' <summary>
+    ''' Callers name the kind of help they open; each kind is a topic of the Tips resource.
+    ''' </summary>
+    Public Enum HelpTypeEnum As Short
+        PDF = 1
+    End Enum
+
     Property Topic() As String
         Get
             Return _Topic
@@ -55,3 +62,10 @@ Public Class frmHelp
         Me.Close()
     End Sub
 End Class
+
+''' <summary>
+''' The kinds of help the grids open; frmHelp shows each as a topic of the Tips resource.
+''' </summary>
+Public Enum HelpTypes As Short
+    Cards = 1
+End Enum

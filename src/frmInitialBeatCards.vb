@@ -11,7 +11,7 @@ Public Class frmInitialBeatCards
         Dim myTag As String = sender.tag
         Dim myHelp As New frmHelp
 
-        myHelp.HelpType = HelpTypeConstants.HELP_BEATSHEET
+        myHelp.HelpType = 1 ' Topic
         myHelp.Topic = myTag
 
         myHelp.Show()

@@ -25,7 +25,7 @@ Public Class frmLoglines
                     ' current. Refresh re-reads the flag through CellValueNeeded, so the box is
                     ' redrawn as checked.
                     If _Screenplay.Loglines(e.RowIndex).CurrentLoglineFlag = 1 Then
-                        ShowMessage("Please make a different logline current to remove this one as the current logline.", MessageBoxIcon.Warning)
+                        ShowMessage("Please make a different logline current to remove this one as the current logline.", 1)
                         Me.grdLoglines.Refresh()
                         Me.grdLoglines.Rows(e.RowIndex).Cells(1).Selected = True
                         Exit Sub
@@ -123,7 +123,7 @@ Public Class frmLoglines
     End Sub
 
     Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles cmdDelete.Click
-        If ShowMessage("Are you sure you want to delete the selected logline?", MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+        If ShowMessage("Are you sure you want to delete the selected logline?", 2) = Windows.Forms.DialogResult.Yes Then
             Dim Msg As String = String.Empty
             Dim L As ScreenplayClasses.Logline = _Screenplay.Loglines(Me.grdLoglines.SelectedCells(0).RowIndex)
             Try
@@ -131,7 +131,7 @@ Public Class frmLoglines
                 ' Nothing is deleted or saved.
                 If Not Screenplay.FileIsReadOnly Then
                     If Not L.Delete(Msg) Then
-                        ShowMessage("Unable to delete the logline due to: " & Msg, MessageBoxIcon.Warning)
+                        ShowMessage("Unable to delete the logline due to: " & Msg, 1)
                         ' If the delete fails, the logline stays in the list and the row count is
                         ' left unchanged.
                         Exit Sub

@@ -37,7 +37,7 @@ Partial Public Class frmMain
                       ' report the icon registered for that file type. A name without a dot makes
                       ' LastIndexOf return -1, so Substring throws and the error dialog below is
                       ' shown.
-                      Dim TestFileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & OneObject.FileName.Substring(OneObject.FileName.LastIndexOf("."))
+                      Dim TestFileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar & "Test" & OneObject.FileName.Substring(OneObject.FileName.LastIndexOf("."))
                       'See if there is a file for this extension
                       System.IO.File.WriteAllText(TestFileName, "Something")
                       Dim ic As Icon = Icon.ExtractAssociatedIcon(TestFileName)
@@ -139,7 +139,7 @@ Partial Public Class frmMain
 
     Try
       'Are we dragging an attachment object?
-      Dim AttachedObject As ScreenplayClasses.AttachedObject = CType(e.Data.GetData("SaveTheCat.ScreenplayClasses.AttachedObject"), ScreenplayClasses.AttachedObject)
+      Dim AttachedObject As ScreenplayClasses.AttachedObject = CType(e.Data.GetData("RensaVan.ScreenplayClasses.AttachedObject"), ScreenplayClasses.AttachedObject)
       Dim Errmsg As String = String.Empty
 
       'Get the link in the current location object?
@@ -199,7 +199,7 @@ Partial Public Class frmMain
     'This is called repeatedly as we drag over the grid
 
     'Is this possibly an attached object?
-    If e.Data.GetDataPresent("SaveTheCat.ScreenplayClasses.AttachedObject") Then
+    If e.Data.GetDataPresent("RensaVan.ScreenplayClasses.AttachedObject") Then
       ' Without the Link effect the drop is refused and DragDrop is never raised.
       e.Effect = DragDropEffects.Link
       Cursor.Current = AttachedObjectCursor

@@ -67,7 +67,7 @@ Partial Public Class frmMain
             For Each Setup As SceneSetup In SceneCard.Setups
                 ' Set-ups and pay-offs are detached from the card rather than deleted, so they
                 ' stay in the screenplay's lists. The card's own Setups and Payoffs collections
-                ' are left filled so undo can copy from them.
+                ' are left filled so undo can link them again.
                 Setup.SceneCardID = Nothing
                 If Not _Screenplay.FileIsReadOnly Then
                     Setup.Save(Msg)
@@ -179,7 +179,7 @@ Partial Public Class frmMain
                             End If
                         End If
 
-                        _Screenplay.SceneCards.Add(SceneCardSave)
+                        If SceneCardSave.OnBoard = 2 Then _Screenplay.LitterBoxCards.Add(SceneCardSave) Else _Screenplay.SceneCards.Add(SceneCardSave)
                     Catch ex As Exception
                         Cursor.Current = Cursors.Default
                         With frmError
@@ -229,6 +229,7 @@ Partial Public Class frmMain
                     For Each SCC In SceneCard.SceneCardCharacters
                         Dim SCCSave = New SceneCardCharacter()
                         SCC.Copy(SCCSave)
+                        SCCSave.SceneCardID = SceneCardSave.SceneCardID
 
                         Try
                             ' update the screenplay
@@ -254,23 +255,23 @@ Partial Public Class frmMain
                         End Try
                     Next
 
-                    ' re-add the set-ups to the scene card
+                    ' The delete left the card's set-ups in the screenplay, unlinked; they are
+                    ' linked to the restored card again.
                     Dim SSave As SceneSetup = Nothing
                     For Each S In SceneCard.Setups
-                        SSave = New SceneSetup()
-                        S.Copy(SSave)
+                        SSave = S
+                        SSave.SceneCardID = SceneCardSave.SceneCardID
 
                         Try
                             ' update the screenplay
                             If Not _Screenplay.FileIsReadOnly Then
-                                If Not SSave.InsertNewRecord(_Screenplay.Database, Msg) Then
+                                If Not SSave.Save(Msg) Then
                                     Cursor.Current = Cursors.Default
                                     ShowMessage("Unable to restore the scene set-up due to: " & Msg, 1)
                                     Exit Try
                                 End If
                             End If
 
-                            _Screenplay.SceneSetups.Add(SSave)
                             SceneCardSave.Setups.Add(SSave)
                         Catch ex As Exception
                             Cursor.Current = Cursors.Default
@@ -284,23 +285,22 @@ Partial Public Class frmMain
                         End Try
                     Next
 
-                    ' re-add the pay-offs to the scene card
+                    ' The pay-offs are linked to the restored card again the same way.
                     Dim SPSave As ScenePayoff = Nothing
                     For Each SP In SceneCard.Payoffs
-                        SPSave = New ScenePayoff()
-                        SP.copy(SPSave)
+                        SPSave = SP
+                        SPSave.SceneCardID = SceneCardSave.SceneCardID
 
                         Try
                             ' update the screenplay
                             If Not _Screenplay.FileIsReadOnly Then
-                                If Not SPSave.InsertNewRecord(_Screenplay.Database, Msg) Then
+                                If Not SPSave.Save(Msg) Then
                                     Cursor.Current = Cursors.Default
                                     ShowMessage("Unable to restore the scene pay-off due to: " & Msg, 1)
                                     Exit Try
                                 End If
                             End If
 
-                            _Screenplay.ScenePayoffs.Add(SPSave)
                             SceneCardSave.Payoffs.Add(SPSave)
                         Catch ex As Exception
                             Cursor.Current = Cursors.Default
@@ -336,12 +336,19 @@ Partial Public Class frmMain
                         .Top = pnlBoard.Height * SceneCardSave.PercentageVertical
                         .Screenplay = _Screenplay
                         .SceneCard = SceneCardSave
+                        .Tag = "SceneCard"
                     End With
                     ' Dictionary.Add throws if this SceneCardID is already a key.
                     _SceneCardControls.Add(SceneCardSave.SceneCardID, SceneCardControl)
                     pnlBoard.Controls.Add(SceneCardControl)
                     SceneCardControl.BringToFront()
                     SceneCardControl = Nothing
+                    ' A litter box card goes back to the litter box; the list view is rebuilt.
+                    If SceneCardSave.OnBoard = 2 Then
+                        LayoutLitterBox()
+                    ElseIf _Screenplay.BoardView = 2 Then
+                        RefreshBoardListView()
+                    End If
 
                     ' add to the redo stack
                     Dim UndoRedoRedo As New UndoRedo()
@@ -351,7 +358,7 @@ Partial Public Class frmMain
                     mnuSRedoSceneCardDelete.Visible = True
                     UndoRedoRedo = Nothing
 
-                    If _BigSceneMode = True Then
+                    If _BigSceneMode = True AndAlso SceneCardSave.OnBoard = 1 Then
                         OpenBigSceneCard(SceneCardSave, True, 1)
                     End If
 
@@ -437,7 +444,7 @@ Partial Public Class frmMain
         SCSort.Heading = "SCENE HEADING"
         SCSort.Description = "Scene Description"
 
-        SCSort.OnBoard = SceneLocation.OnBoard
+        SCSort.OnBoard = 1
 
         ' With no active card, the new card is placed relative to the first card.
         If ActiveSceneCardScreenplay Is Nothing AndAlso _Screenplay.SceneCards.Count > 0 Then ActiveSceneCardScreenplay = _Screenplay.SceneCards(0)
@@ -562,10 +569,10 @@ Partial Public Class frmMain
 
         ' Each help topic appears only when the count is exactly 32 or 36.
         If _Screenplay.SceneCards.Count = 32 Then
-            Dim frm = New frmHelp With {.HelpType = frmHelp.HelpFormTypes.Topic, .Topic = "ATTABOY80"}
+            Dim frm = New frmHelp With {.HelpType = 1, .Topic = "ATTABOY80"}
             frm.ShowDialog()
         ElseIf _Screenplay.SceneCards.Count = 36 Then
-            Dim frm = New frmHelp With {.HelpType = frmHelp.HelpFormTypes.Topic, .Topic = "ATTABOY90"}
+            Dim frm = New frmHelp With {.HelpType = 1, .Topic = "ATTABOY90"}
             frm.ShowDialog()
         End If
     End Sub
@@ -599,7 +606,7 @@ Partial Public Class frmMain
                     ' Exit For leaves only the inner loop. With several flagged objects, the last
                     ' match sets the cursor.
                     If CharacterObject.PrimaryDisplayFlag = 1 Then
-                        For Each AttachedObject As AttachedObject In _Screenplay.AttachedObjects
+                        For Each AttachedObject As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
                             If AttachedObject.AttachedObjectID = CharacterObject.AttachedObjectID Then
                                 thumbNail = GetThumbnailForAttachedObject(AttachedObject.AttachedObjectID)
                                 Dim bitmap = New Bitmap(thumbNail)

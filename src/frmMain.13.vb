@@ -289,8 +289,8 @@ Partial Public Class frmMain
             Case 1
                 For Each l_Control In pnlBoard.Controls
                     If TypeOf l_Control Is SceneCard Then
-                        If DirectCast(l_Control, SceneCard).ScreenplaySceneCard Is SceneCard Then
-                            DirectCast(l_Control, SceneCard).ScreenplaySceneCard = SceneCard
+                        If DirectCast(l_Control, SceneCard).SceneCard Is SceneCard Then
+                            DirectCast(l_Control, SceneCard).SceneCard = SceneCard
                             Exit For
                         End If
                     End If
@@ -298,8 +298,8 @@ Partial Public Class frmMain
             Case 2
                 For Each l_Control In pnlBoardListView.Controls
                     If TypeOf l_Control Is SceneCard Then
-                        If DirectCast(l_Control, SceneCard).ScreenplaySceneCard Is SceneCard Then
-                            DirectCast(l_Control, SceneCard).ScreenplaySceneCard = SceneCard
+                        If DirectCast(l_Control, SceneCard).SceneCard Is SceneCard Then
+                            DirectCast(l_Control, SceneCard).SceneCard = SceneCard
                             Exit For
                         End If
                     End If
@@ -325,13 +325,13 @@ Partial Public Class frmMain
             Case 1
                 For Each SceneCardControl In pnlBoard.Controls
                     If TypeOf SceneCardControl Is SceneCard Then
-                        If DirectCast(SceneCardControl, SceneCard).ScreenplaySceneCard Is SceneCard Then DirectCast(SceneCardControl, SceneCard).ConfigureIndicators()
+                        If DirectCast(SceneCardControl, SceneCard).SceneCard Is SceneCard Then DirectCast(SceneCardControl, SceneCard).ConfigureIndicators()
                     End If
                 Next
             Case 2
                 For Each SceneCardControl In pnlBoardListView.Controls
                     If TypeOf SceneCardControl Is SceneCard Then
-                        If DirectCast(SceneCardControl, SceneCard).ScreenplaySceneCard Is SceneCard Then DirectCast(SceneCardControl, SceneCard).ConfigureIndicators()
+                        If DirectCast(SceneCardControl, SceneCard).SceneCard Is SceneCard Then DirectCast(SceneCardControl, SceneCard).ConfigureIndicators()
                     End If
                 Next
         End Select
@@ -490,6 +490,169 @@ Partial Public Class frmMain
         tbToggleLogline.Visible = Show
         tbToggleNotes.Visible = Show
         tbToggleDivider.Visible = Show
+    End Sub
+
+    ''' <summary>
+    ''' Lays the window out for the open screenplay from what it stores. WindowState holds one
+    ''' decimal digit per setting: maximized (2) or not (1), the full view (0 none, 1 title, 2
+    ''' beats, 3 board, 4 notes), then title/logline, beats, litter box and general notes (1 shown,
+    ''' 0 hidden). A new story stores the first digit alone, so the missing ones are filled in as
+    ''' no full view with every section shown. A full view shows its own section alone; the board
+    ''' keeps its litter box. Splitter distances are percentages of the splitter's length.
+    ''' </summary>
+    Private Sub LayoutWindowForScreenplay()
+        Try
+            Dim ws As String = _Screenplay.WindowState.ToString
+            If ws.Length < 6 Then
+                ' CLng drops a leading 0, so an unset state is stored as not maximized.
+                ws = If(ws.StartsWith("2"), "2", "1") & ws.Substring(1) & "01111".Substring(ws.Length - 1)
+                _Screenplay.WindowState = CLng(ws)
+            End If
+            _WhichSpecialView = CShort(ws.Substring(1, 1))
+            _SpecialViewConfigured = (_WhichSpecialView <> 0)
+            _titleIsVisible = (ws.Substring(2, 1) = "1")
+            _beatsIsVisible = (ws.Substring(3, 1) = "1")
+            _litterBoxIsVisible = (ws.Substring(4, 1) = "1")
+            _notesIsVisible = (ws.Substring(5, 1) = "1")
+            _boardIsVisible = True
+            If _SpecialViewConfigured Then
+                _titleIsVisible = (_WhichSpecialView = 1)
+                _beatsIsVisible = (_WhichSpecialView = 2)
+                _boardIsVisible = (_WhichSpecialView = 3)
+                _litterBoxIsVisible = _litterBoxIsVisible And _boardIsVisible
+                _notesIsVisible = (_WhichSpecialView = 4)
+            End If
+
+            ' Splitters moved here are not the user's, so their handlers leave them alone.
+            _skipit = True
+            splLogline.Visible = True
+            splLogline.Panel2Collapsed = False
+            splLogline.Panel1Collapsed = Not _titleIsVisible
+            splLogline.Panel2Collapsed = Not (_beatsIsVisible Or _boardIsVisible Or _notesIsVisible)
+            splGeneralNotes.Panel1Collapsed = False
+            splGeneralNotes.Panel2Collapsed = Not _notesIsVisible
+            splGeneralNotes.Panel1Collapsed = Not (_beatsIsVisible Or _boardIsVisible)
+            splBeats.Panel1Collapsed = False
+            splBeats.Panel2Collapsed = Not _boardIsVisible
+            splBeats.Panel1Collapsed = Not _beatsIsVisible
+            splBoard.Panel2Collapsed = Not _litterBoxIsVisible
+            splLogline.SplitterDistance = CInt(splLogline.Height * _Screenplay.LogLineSplitterDistance / 100)
+            splGeneralNotes.SplitterDistance = CInt(splGeneralNotes.Height * _Screenplay.GeneralNotesSplitterDistance / 100)
+            splBeats.SplitterDistance = CInt(splBeats.Width * _Screenplay.BeatsSplitterDistance / 100)
+            splBoard.SplitterDistance = CInt(splBoard.Width * _Screenplay.BoardSplitterDistance / 100)
+
+            ' What SetupWindowForEmpty hid comes back with a story.
+            lblCloseScreenplay.Visible = True
+            menuView.Visible = True
+            menuScreenplay.Visible = True
+            mnuEProjectPreferences.Visible = True
+            mnuFBackup.Visible = True
+            mnuFNewVersion.Visible = True
+            mnuFExport.Visible = True
+            mnuFTransfer.Visible = True
+            mnuFSendToiPhone.Visible = True
+            tbFileBackup.Visible = True
+            menuReports.Visible = True
+            tbMainDivider.Visible = True
+            mnuFClose.Visible = True
+            tbFullViewLogline.Visible = True
+            tbFullViewBeats.Visible = True
+            tbFullViewBoard.Visible = True
+            tbFullViewNotes.Visible = True
+            tbFullViewRestore.Visible = _SpecialViewConfigured
+            TitleLoglineIsVisible(_titleIsVisible)
+            BeatSectionIsVisible(_beatsIsVisible)
+            GeneralNotesIsVisible(_notesIsVisible)
+            If _litterBoxIsVisible Then mnuVHideLitterBox.Text = "Hide Litter Box" Else mnuVHideLitterBox.Text = "Show Litter Box"
+            SetViewMenus(Not _SpecialViewConfigured)
+
+            ' Title, logline, page count and genre.
+            txtTitle.Text = _Screenplay.ScreenplayTitle
+            txtLogline.Text = String.Empty
+            FillInCurrentLogline()
+            txtPageCount.Text = _Screenplay.PageCount.ToString
+            cmbGenre.Text = _Screenplay.Genre
+            grdBeats.ReadOnly = (txtTitle.Text.Length = 0 Or txtLogline.Text.Length = 0)
+
+            ' The stored font size and zoom.
+            SetBeatOptionsFont()
+            SetLabelFont()
+            SetTextFont()
+            SetBeatsGridFont()
+            SetCharactersGridFont()
+            SetCharacterNeedsFixingGridFont()
+            SetCharacterAttachmentsFont()
+            SetLocationsGridFont()
+            SetLocationAttachmentsFont()
+            SetSetupsGridFont()
+            SetPayoffsGridFont()
+            For Each mi As ToolStripMenuItem In New ToolStripMenuItem() {mnuEPPFNormal, mnuEPPFLarger, mnuEPPFBigger, mnuEPPFAsBig}
+                mi.Checked = (Val(mi.Tag) = _Screenplay.StandardFontSetting)
+            Next
+            For Each mi As ToolStripMenuItem In New ToolStripMenuItem() {mnuVBZNormal, mnuVBZLarger, mnuVBZBigger, mnuVBZAsBig}
+                mi.Checked = (Val(mi.Tag) = _Screenplay.BoardZoomFactor)
+            Next
+            _BoardSections.PageCount = _Screenplay.PageCount
+            _BoardSections.BoardPanelWidth = _Screenplay.BoardWidth
+            _BoardSections.BoardPanelHeight = _Screenplay.BoardHeight
+            _BoardSections.BoardZoomFactor = _Screenplay.BoardZoomFactor
+
+            ' The grids: one placeholder row for an empty list, three rows an item otherwise.
+            FillInBeats()
+            grdBeats.RowCount = _BeatList.Count
+            grdCharacters.RowCount = Math.Max(1, _Screenplay.Characters.Count * 3)
+            grdLocations.RowCount = Math.Max(1, _Screenplay.SceneLocations.Count * 3)
+            grdSetups.RowCount = Math.Max(1, _Screenplay.SceneSetups.Count * 3)
+            grdPayoffs.RowCount = Math.Max(1, _Screenplay.ScenePayoffs.Count * 3)
+            Select Case _Screenplay.BeatSectionShowing
+                Case 1 : optCharacters.Checked = True
+                Case 2 : optLocations.Checked = True
+                Case 3 : optSetups.Checked = True
+                Case 4 : optPayoffs.Checked = True
+                Case Else : optBeats.Checked = True
+            End Select
+
+            ' One control for every card of the board and the litter box, kept until the story closes.
+            For Each card As ScreenplayClasses.SceneCard In _Screenplay.SceneCards.Concat(_Screenplay.LitterBoxCards)
+                If Not _SceneCardControls.ContainsKey(card.SceneCardID) Then
+                    Dim sc As New SceneCard
+                    sc.BoardSections = _BoardSections
+                    sc.Screenplay = _Screenplay
+                    sc.SceneCard = card
+                    sc.Tag = "SceneCard"
+                    _SceneCardControls.Add(card.SceneCardID, sc)
+                End If
+            Next
+
+            ' The board as it was left: a big scene card, the cork board or the list.
+            BoardIsVisible(_boardIsVisible)
+            If _boardIsVisible Then
+                Dim BigCard As ScreenplayClasses.SceneCard = Nothing
+                If _Screenplay.BigSceneView = SceneViewType.Big Then BigCard = _Screenplay.SceneCards.Find(Function(c) c.SceneCardID = _Screenplay.BigSceneSceneCardID)
+                If BigCard IsNot Nothing Then
+                    OpenBigSceneCard(BigCard, True)
+                ElseIf _Screenplay.BoardView = BoardViewType.SceneList Then
+                    _Screenplay.BigSceneView = SceneViewType.Normal
+                    ShutDownTheBoardListView()
+                    ShowBoardListView()
+                Else
+                    _Screenplay.BigSceneView = SceneViewType.Normal
+                    ShutDownTheBoard()
+                    ShowTheBoard()
+                End If
+            End If
+            If _litterBoxIsVisible Then LayoutLitterBox()
+            If _notesIsVisible Then LayoutGeneralNotes()
+        Catch ex As Exception
+            With frmError
+                .SerialNumber = My.Settings.SerialNumber
+                .FileName = _FileName
+                .ErrorMessage = "Error laying out the window for the screenplay."
+                .ex = ex
+                .ShowDialog()
+            End With
+        End Try
+        _skipit = False
     End Sub
 
     ''' <summary>

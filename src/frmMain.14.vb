@@ -19,7 +19,6 @@ Partial Public Class frmMain
 
             Dim SceneCardControl As SceneCard = Nothing
             For Each mSceneCard In _Screenplay.SceneCards
-                If mSceneCard.Description = "Bob 1" Then Stop
                 Dim PageNumber As Double = mSceneCard.PageNumber
                 Dim ScreenplayPageCount As Double = _Screenplay.PageCount
 

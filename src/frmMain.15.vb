@@ -162,7 +162,7 @@ Partial Public Class frmMain
         ' a simulated Right-arrow key moves on to the next cell.
         If e.RowIndex Mod 3 = 0 AndAlso e.ColumnIndex = 1 Then
             ' Scene heading--see if there is already text there
-            If _Screenplay.SceneSetups(e.RowIndex \ 3).bb.Length > 0 Then SendKeys.Send("{RIGHT}")    ' Doesnt work to beep, so move to next cell
+            If _Screenplay.SceneSetups(e.RowIndex \ 3).SceneSetup.Length > 0 Then SendKeys.Send("{RIGHT}")    ' Doesnt work to beep, so move to next cell
         End If
     End Sub
 
@@ -276,9 +276,9 @@ Partial Public Class frmMain
                             ' When no scene card is found, only the set-up's text is shown.
                             ' Otherwise the heading and page form the first line and the text the
                             ' second, e.g. "INT. HOUSE - DAY (p. 12)" followed by the text.
-                            e.Value = Setup.bb
+                            e.Value = Setup.SceneSetup
                         Else
-                            e.Value = _Screenplay.GetSceneForSceneCardID(Setup.SceneCardID).Heading & " (p. " & _Screenplay.GetSceneForSceneCardID(Setup.SceneCardID).PageNumber & ")" & vbCrLf & Setup.bb
+                            e.Value = _Screenplay.GetSceneForSceneCardID(Setup.SceneCardID).Heading & " (p. " & _Screenplay.GetSceneForSceneCardID(Setup.SceneCardID).PageNumber & ")" & vbCrLf & Setup.SceneSetup
                         End If
                     ElseIf e.RowIndex Mod 3 = 1 Then
                         ' pay-off
@@ -286,11 +286,11 @@ Partial Public Class frmMain
                             e.Value = "NO PAY-OFF"
                         Else
                             Dim PayOff As ScenePayoff = _Screenplay.GetPayoffForPayoffID(Setup.ScenePayoffID)
-                            Dim Scene As SceneCard = _Screenplay.GetSceneForSceneCardID(PayOff.SceneCardID)
+                            Dim Scene As ScreenplayClasses.SceneCard = _Screenplay.GetSceneForSceneCardID(PayOff.SceneCardID)
                             If Scene Is Nothing Then
-                                e.Value = PayOff.bc
+                                e.Value = PayOff.ScenePayoff
                             Else
-                                e.Value = Scene.Heading & " (p. " & Scene.PageNumber & ")" & vbCrLf & PayOff.bc
+                                e.Value = Scene.Heading & " (p. " & Scene.PageNumber & ")" & vbCrLf & PayOff.ScenePayoff
                             End If
                         End If
                     Else
@@ -401,7 +401,7 @@ Partial Public Class frmMain
                 Dim Setup As SceneSetup = _Screenplay.GetSetupForPayoff(PayOff.ScenePayoffID)
                 ' A pay-off that no set-up points to has nothing to jump to.
                 If Setup Is Nothing Then Exit Sub
-                Dim Scene As SceneCard = _Screenplay.GetSceneForSceneCardID(Setup.SceneCardID)
+                Dim Scene As ScreenplayClasses.SceneCard = _Screenplay.GetSceneForSceneCardID(Setup.SceneCardID)
                 OpenBigSceneCard(Scene, False, ScreenplayComponents.Setup)
             ElseIf e.RowIndex Mod 3 = 1 And e.ColumnIndex = 0 Then
                 ' Maybe Set-up/Pay-off link
@@ -499,7 +499,7 @@ Partial Public Class frmMain
         ' the next cell.
         If e.RowIndex Mod 3 = 0 AndAlso e.ColumnIndex = 1 Then
             ' Scene heading--see if there is already text there
-            If _Screenplay.ScenePayoffs(e.RowIndex \ 3).bc.Length > 0 Then SendKeys.Send("{RIGHT}")
+            If _Screenplay.ScenePayoffs(e.RowIndex \ 3).ScenePayoff.Length > 0 Then SendKeys.Send("{RIGHT}")
         End If
 
     End Sub
@@ -599,12 +599,12 @@ Partial Public Class frmMain
                     If e.RowIndex Mod 3 = 0 Then
                         ' scene heading and BC
                         If _Screenplay.GetSceneForSceneCardID(PayOff.SceneCardID) Is Nothing Then
-                            e.Value = PayOff.bc
+                            e.Value = PayOff.ScenePayoff
                         Else
                             ' Same layout as the set-up grid: heading and page on the first line,
                             ' the pay-off text on the second. Without a scene only the text is
                             ' shown.
-                            e.Value = _Screenplay.GetSceneForSceneCardID(PayOff.SceneCardID).Heading & " (p. " & _Screenplay.GetSceneForSceneCardID(PayOff.SceneCardID).PageNumber & ")" & vbCrLf & PayOff.bc
+                            e.Value = _Screenplay.GetSceneForSceneCardID(PayOff.SceneCardID).Heading & " (p. " & _Screenplay.GetSceneForSceneCardID(PayOff.SceneCardID).PageNumber & ")" & vbCrLf & PayOff.ScenePayoff
                         End If
                     ElseIf e.RowIndex Mod 3 = 1 Then
                         ' setup
@@ -612,11 +612,11 @@ Partial Public Class frmMain
                         If Setup Is Nothing Then
                             e.Value = "NO SET-UP"
                         Else
-                            Dim Scene As SceneCard = _Screenplay.GetSceneForSceneCardID(Setup.SceneCardID)
+                            Dim Scene As ScreenplayClasses.SceneCard = _Screenplay.GetSceneForSceneCardID(Setup.SceneCardID)
                             If Scene Is Nothing Then
-                                e.Value = Setup.bb
+                                e.Value = Setup.SceneSetup
                             Else
-                                e.Value = Scene.Heading & " (p. " & Scene.PageNumber & ")" & vbCrLf & Setup.bb
+                                e.Value = Scene.Heading & " (p. " & Scene.PageNumber & ")" & vbCrLf & Setup.SceneSetup
                             End If
                         End If
                     Else
@@ -660,4 +660,19 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Orders set-ups or pay-offs by the scene card they sit on; those on no card (ID 0) come first.
+    ''' </summary>
+    Public Function SortRowsForGrid(ByVal x As Object, ByVal y As Object) As Integer
+        Return CInt(x.SceneCardID).CompareTo(CInt(y.SceneCardID))
+    End Function
+
 End Class
+
+''' <summary>
+''' What a link or a jump is about; as a tab of the big scene card, 2 is Set-ups and 3 Pay-offs.
+''' </summary>
+Public Enum ScreenplayComponents As Short
+    Setup = 2
+    PayOff = 3
+End Enum

@@ -156,7 +156,7 @@ Partial Public Class frmMain
 
         Dim errMsg As String
         Dim formColorCoding As New frmColorCoding()
-        Dim colorCodesCopy As New List(Of ColorCode)
+        Dim colorCodesCopy As New List(Of UserClasses.ColorCode)
 
         errMsg = String.Empty
 
@@ -165,11 +165,11 @@ Partial Public Class frmMain
         If _UserInformation.ColorCodes.Count = 0 Then _UserInformation.LoadColorCodes(errMsg)
 
         ' Make a copy of the global color code list
-        For Each existColorCodeComp As ColorCode In _UserInformation.ColorCodes
+        For Each existColorCodeComp As UserClasses.ColorCode In _UserInformation.ColorCodes
             colorCodesCopy.Add(existColorCodeComp)
         Next
 
-        formColorCoding.UseMode = ColorCodingUse.EditMovementProperty
+        formColorCoding.UseMode = 1
         formColorCoding.UserInformation = _UserInformation
         formColorCoding.Show()
     End Sub
@@ -185,7 +185,7 @@ Partial Public Class frmMain
 
         ' This form is given the screenplay rather than the user information.
         formColorCoding.Screenplay = _Screenplay
-        formColorCoding.UseMode = ColorCodingUse.EditMovementProperty
+        formColorCoding.UseMode = 1
         formColorCoding.Show()
     End Sub
 
@@ -209,7 +209,7 @@ Partial Public Class frmMain
                         _SetupInEdit.Database = .Database
                         _SetupInEdit.SceneCardID = .SceneCardID
                         _SetupInEdit.ScenePayoffID = .ScenePayoffID
-                        _SetupInEdit.Description = .Description
+                        _SetupInEdit.SceneSetup = .SceneSetup
                         _SetupInEdit.SceneSetupID = .SceneSetupID
                     End With
                 End If
@@ -226,9 +226,9 @@ Partial Public Class frmMain
             ' A cleared cell pushes Nothing, which is stored as an empty description rather than
             ' Nothing.
             If newValue Is Nothing Then
-                formerSetup.Description = String.Empty
+                formerSetup.SceneSetup = String.Empty
             Else
-                formerSetup.Description = newValue
+                formerSetup.SceneSetup = newValue
             End If
         Catch ex As Exception
             With frmError
@@ -406,7 +406,7 @@ Partial Public Class frmMain
                     With _Screenplay.ScenePayoffs(e.RowIndex \ 3)
                         _PayoffInEdit.Database = .Database
                         _PayoffInEdit.SceneCardID = .SceneCardID
-                        _PayoffInEdit.Description = .Description
+                        _PayoffInEdit.ScenePayoff = .ScenePayoff
                         _PayoffInEdit.ScenePayoffID = .ScenePayoffID
                     End With
                 End If
@@ -419,9 +419,9 @@ Partial Public Class frmMain
             newValue = TryCast(e.Value, String)
 
             If newValue Is Nothing Then
-                payoffInEdit.Description = String.Empty
+                payoffInEdit.ScenePayoff = String.Empty
             Else
-                payoffInEdit.Description = newValue
+                payoffInEdit.ScenePayoff = newValue
             End If
         Catch ex As Exception
             With frmError
@@ -708,7 +708,7 @@ Partial Public Class frmMain
         currentSetup = Screenplay.SceneSetups(grdSetups.SelectedCells(0).RowIndex \ 3)
 
         frmMessage = New frmMessage()
-        frmMessage.lblMessage.Text = "Are you sure you want to delete the set-up: " & currentSetup.Description & "?"
+        frmMessage.lblMessage.Text = "Are you sure you want to delete the set-up: " & currentSetup.SceneSetup & "?"
         frmMessage.cmdYes.Visible = True
         frmMessage.cmdNo.Visible = True
         ' Only a No answer cancels; any other dialog result goes on to delete.

@@ -35,7 +35,7 @@ Partial Public Class frmMain
 
             With frm
 
-                .lblMessage.Text = "Are you sure you want to delete the pay-off: " & PayoffToDelete.bc & "?"
+                .lblMessage.Text = "Are you sure you want to delete the pay-off: " & PayoffToDelete.ScenePayoff & "?"
                 .cmdYes.Visible = True
                 .cmdNo.Visible = True
 
@@ -184,7 +184,7 @@ Partial Public Class frmMain
 
             If e.Data.GetDataPresent("RensaVan.ScreenplayClasses.AttachedObject") Then
 
-                Dim AttachedObject As AttachedObject = CType(e.Data.GetData("RensaVan.ScreenplayClasses.AttachedObject"), AttachedObject)
+                Dim AttachedObject As ScreenplayClasses.AttachedObject = CType(e.Data.GetData("RensaVan.ScreenplayClasses.AttachedObject"), ScreenplayClasses.AttachedObject)
                 Dim pt As Point = grdLocations.PointToClient(New Point(e.X, e.Y))
                 Dim h As DataGridView.HitTestInfo = grdLocations.HitTest(pt.X, pt.Y)
                 Dim Location As SceneLocation = _Screenplay.SceneLocations(h.RowIndex \ 3)
@@ -317,7 +317,7 @@ Partial Public Class frmMain
 
                     If LocationObject.PrimaryDisplayFlag = 1 Then
 
-                        For Each AttachedObject As AttachedObject In _Screenplay.AttachedObjects
+                        For Each AttachedObject As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
 
                             If AttachedObject.AttachedObjectID = LocationObject.AttachedObjectID Then
 
@@ -371,6 +371,88 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub grdLocations_VisibleChanged(sender As Object, e As EventArgs) Handles grdLocations.VisibleChanged
+    End Sub
+
+    ''' <summary>
+    ''' An attachment dropped on a character's rows is linked to that character, as
+    ''' grdLocations_DragDrop does for locations.
+    ''' </summary>
+    Private Sub grdCharacters_DragDrop(sender As Object, e As DragEventArgs) Handles grdCharacters.DragDrop
+
+        Dim strValue As String = String.Empty
+
+        Try
+
+            If e.Data.GetDataPresent("RensaVan.ScreenplayClasses.AttachedObject") Then
+
+                Dim AttachedObject As ScreenplayClasses.AttachedObject = CType(e.Data.GetData("RensaVan.ScreenplayClasses.AttachedObject"), ScreenplayClasses.AttachedObject)
+                Dim pt As Point = grdCharacters.PointToClient(New Point(e.X, e.Y))
+                Dim h As DataGridView.HitTestInfo = grdCharacters.HitTest(pt.X, pt.Y)
+                Dim Character As Character = _Screenplay.Characters(h.RowIndex \ 3)
+                Dim CharacterObject As New CharacterObject
+
+                CharacterObject.AttachedObjectID = AttachedObject.AttachedObjectID
+                CharacterObject.CharacterID = Character.CharacterID
+
+                ' The first object attached to a character becomes its primary display object.
+                If Character.CharacterObjects.Count = 0 Then CharacterObject.PrimaryDisplayFlag = 1
+
+                Try
+
+                    If Not _Screenplay.FileIsReadOnly Then
+
+                        If Not CharacterObject.InsertNewRecord(_Screenplay.Database, strValue) Then
+
+                            ShowMessage("Unable to add the attachment to the character due to: " & strValue, 1)
+
+                            Exit Sub
+
+                        End If
+
+                    End If
+
+                    _Screenplay.CharacterObjects.Add(CharacterObject)
+                    Character.CharacterObjects.Add(CharacterObject)
+
+                Catch ex As Exception
+
+                    ShowErrorMessage(_Screenplay.Database.ConnectionString, "Error adding object " & AttachedObject.AttachedObjectID & " to character " & Character.CharacterID & ".", ex)
+
+                End Try
+
+                ' The rows are rebuilt so the new picture shows; the selected cell is kept.
+                Dim intX As Integer = grdCharacters.SelectedCells(0).RowIndex
+                Dim intY As Integer = grdCharacters.SelectedCells(0).ColumnIndex
+                grdCharacters.RowCount = 0
+                grdCharacters.RowCount = _Screenplay.Characters.Count * 3
+                grdCharacters.Refresh()
+                grdCharacters.Rows(intX).Cells(intY).Selected = True
+
+            End If
+
+        Catch ex As Exception
+
+            ShowErrorMessage(_FileName, "Error dropping onto characters grid.", ex)
+
+        End Try
+
+    End Sub
+
+    Private Sub grdCharacters_DragOver(sender As Object, e As DragEventArgs) Handles grdCharacters.DragOver
+
+        If e.Data.GetDataPresent("RensaVan.ScreenplayClasses.AttachedObject") Then
+
+            e.Effect = DragDropEffects.Link
+            Cursor.Current = Me.AttachedObjectCursor
+
+        End If
+
+    End Sub
+
+    Private Sub grdCharacters_GiveFeedback(sender As Object, e As GiveFeedbackEventArgs) Handles grdCharacters.GiveFeedback
+
+        e.UseDefaultCursors = Not (e.Effect = DragDropEffects.Link)
+
     End Sub
 
     Private Sub mnuFBackup_Click(sender As Object, e As EventArgs) Handles mnuFBackup.Click, tbFileBackup.Click
@@ -889,13 +971,13 @@ Partial Public Class frmMain
         ' sorted together by color.
         Dim attachments As New List(Of Object)
 
-        For Each AttachedObject As AttachedObject In _Screenplay.AttachedObjects
+        For Each AttachedObject As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
 
             attachments.Add(AttachedObject)
 
         Next
 
-        For Each StickyNote As StickyNote In _Screenplay.StickyNotes
+        For Each StickyNote As ScreenplayClasses.StickyNote In _Screenplay.StickyNotes
 
             attachments.Add(StickyNote)
 
@@ -969,7 +1051,7 @@ Partial Public Class frmMain
 
                     If CharacterObject.PrimaryDisplayFlag = 1 Then
 
-                        For Each AttachedObject As AttachedObject In _Screenplay.AttachedObjects
+                        For Each AttachedObject As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
 
                             If AttachedObject.AttachedObjectID = CharacterObject.AttachedObjectID Then
 
@@ -1020,6 +1102,54 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub pnlCharacter_VisibleChanged(sender As Object, e As EventArgs) Handles pnlCharacter.VisibleChanged
+
+    End Sub
+
+    ''' <summary>
+    ''' Drags the location in edit (onto a scene card), as pnlCharacter_MouseMove drags the character.
+    ''' </summary>
+    Private Sub pnlLocation_MouseMove(sender As Object, e As MouseEventArgs) Handles pnlLocation.MouseMove
+
+        Try
+
+            If e.Button = 0 Then Return
+            If grdLocations.RowCount = 1 Then Return
+
+            If e.Button = MouseButtons.Left And ((e.X - locationLocation.X > 10) Or (e.X - locationLocation.X < -10) Or
+                (e.Y - locationLocation.Y > 10) Or (e.Y - locationLocation.Y < -10)) Then
+
+                Dim img As System.Drawing.Image = Nothing
+
+                ' The cursor is the thumbnail of the location's primary attachment, or else the
+                ' generic location image.
+                For Each LocationObject As SceneLocationObject In _LocationInEdit.LocationObjects
+                    If LocationObject.PrimaryDisplayFlag = 1 AndAlso _Screenplay.GetAttachedObjectForAttachedObjectID(LocationObject.AttachedObjectID) IsNot Nothing Then
+                        img = GetThumbnailForAttachedObject(LocationObject.AttachedObjectID)
+                    End If
+                Next
+
+                If img Is Nothing Then
+                    Dim resMgr As New System.Resources.ResourceManager("RensaVan.Images", GetType(My.Resources.Images).Assembly)
+                    img = CType(resMgr.GetObject("GenericLocation"), System.Drawing.Image)
+                End If
+
+                Dim bm As New Bitmap(img)
+                LocationCursor = New Cursor(bm.GetHicon())
+                bm.Dispose()
+
+                grdLocations.DoDragDrop(_LocationInEdit, DragDropEffects.Link)
+
+            End If
+
+        Catch ex As Exception
+
+            ShowErrorMessage(_FileName, "Error dragging in locations grid.", ex)
+
+        End Try
+
+    End Sub
+
+    Private Sub pnlLocation_VisibleChanged(sender As Object, e As EventArgs) Handles pnlLocation.VisibleChanged
 
     End Sub
 

@@ -15,7 +15,7 @@ Partial Public Class frmMain
     'Create and save the new logline
     Dim NewLogline As New ScreenplayClasses.Logline
     NewLogline.ScreenplayID = _Screenplay.ScreenplayID
-    NewLogline.Text = String.Empty
+    NewLogline.Logline = String.Empty
     NewLogline.CurrentLoglineFlag = 1
     Try
       ' For a read-only file the logline lives in memory only.
@@ -74,7 +74,7 @@ Partial Public Class frmMain
     For Each OneLogline As ScreenplayClasses.Logline In _Screenplay.Loglines
       If OneLogline.CurrentLoglineFlag = 1 Then
         _Screenplay.CurrentLogline = OneLogline
-        txtLogline.Text = OneLogline.Text
+        txtLogline.Text = OneLogline.Logline
       End If
     Next
 
@@ -89,11 +89,11 @@ Partial Public Class frmMain
     'Create and save the new logline
     Dim NewLogline As New ScreenplayClasses.Logline
     NewLogline.ScreenplayID = _Screenplay.ScreenplayID
-    NewLogline.Text = String.Empty
+    NewLogline.Logline = String.Empty
     NewLogline.CurrentLoglineFlag = 1
     ' Bracketed parts are placeholders for the writer to replace.
     Dim LoglineText As String = "On the verge of a [Stasis = Death moment], [a flawed protagonist] [Breaks Into Two]; but when the [Midpoint] happens, he/she must learn the [Theme Stated], before [All Is Lost]."
-    NewLogline.Text = LoglineText
+    NewLogline.Logline = LoglineText
     Try
       If Not _Screenplay.FileIsReadOnly Then
         If Not NewLogline.InsertNewRecord(_Screenplay.Database, Errmsg) Then
@@ -152,10 +152,10 @@ Partial Public Class frmMain
     'Create and save the new logline
     Dim NewLogline As New ScreenplayClasses.Logline
     NewLogline.ScreenplayID = _Screenplay.ScreenplayID
-    NewLogline.Text = String.Empty
+    NewLogline.Logline = String.Empty
     NewLogline.CurrentLoglineFlag = 1
     Dim LoglineText As String = "On the verge of a [Stasis = Death moment], [a flawed protagonist] has a [Catalyst] and [Breaks Into Two] with the [B Story]; but when the [Midpoint] happens, he/she must learn the [Theme Stated], before [All Is Lost], to defeat (or stop) the [flawed antagonist] (from getting away with his/her plan)."
-    NewLogline.Text = LoglineText
+    NewLogline.Logline = LoglineText
     Try
       If Not _Screenplay.FileIsReadOnly Then
         If Not NewLogline.InsertNewRecord(_Screenplay.Database, Errmsg) Then
@@ -222,7 +222,7 @@ Partial Public Class frmMain
     If _Screenplay.SceneCards.Count = 0 Then
       If _Screenplay.CurrentLogline Is Nothing Then
         Return False
-      ElseIf _Screenplay.ScreenplayTitle = String.Empty Or _Screenplay.CurrentLogline.Text = String.Empty Then
+      ElseIf _Screenplay.ScreenplayTitle = String.Empty Or _Screenplay.CurrentLogline.Logline = String.Empty Then
         Return False
       ElseIf _Screenplay.Genre = String.Empty Then
         'We don't have a genre

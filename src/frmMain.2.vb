@@ -132,7 +132,7 @@ Partial Public Class frmMain
                         _Screenplay.Save(ErrMessage)
                     Catch ex As Exception
                         If ex.Message.IndexOf("read only") <> 0 Then
-                            ShowMessage("This file is read-only so changes will not be saved.", MsgBoxStyle.Exclamation)
+                            ShowMessage("This file is read-only so changes will not be saved.", 1)
                             _Screenplay.FileIsReadOnly = True
                         End If
                     End Try
@@ -481,12 +481,12 @@ Partial Public Class frmMain
         Catch ex As Exception
             ' After this message, End stops the whole application, closing every open screenplay
             ' window.
-            ShowMessage("Unable to create the file due to: " & ex.Message, MsgBoxStyle.Exclamation)
+            ShowMessage("Unable to create the file due to: " & ex.Message, 1)
             End
         End Try
 
         ' The folder part of the chosen path becomes the next starting folder.
-        My.Settings.LastSavePath = dest.Substring(0, dest.LastIndexOf("\"))
+        My.Settings.LastSavePath = System.IO.Path.GetDirectoryName(dest)
         My.Settings.Save()
 
         ' Defaults are written into the file before it is opened, so the load sees them.
@@ -523,7 +523,7 @@ Partial Public Class frmMain
 
         If Open = False Then 'need to open it
             If System.IO.File.Exists(FileName) = False Then
-                ShowMessage(FileName & vbCrLf & "no longer exists.", MsgBoxStyle.Exclamation)
+                ShowMessage(FileName & vbCrLf & "no longer exists.", 1)
                 Exit Sub
             End If
             'if not used then do the open else create a new instance with new form

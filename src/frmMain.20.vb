@@ -125,7 +125,7 @@ Partial Public Class frmMain
             Dim CurrentText As String = String.Empty
             Dim InsertNewSceneCard As Boolean = True
             Dim sortOrder As Integer = 0
-            Dim sceneCard As New SceneCard
+            Dim sceneCard As New ScreenplayClasses.SceneCard
             Dim SceneHeading As String = String.Empty
             Dim SceneIntro As String = String.Empty
             Dim SceneIntroEndChar As String = String.Empty
@@ -579,9 +579,10 @@ Partial Public Class frmMain
 
                     'Assign data to the current sceneCard
                     'create a new scene card only on a new Scene Heading
-                    sceneCard = New SceneCard
+                    sceneCard = New ScreenplayClasses.SceneCard
                     'populate sceneCard values
                     sceneCard.SceneNumber = SceneHeading
+                    sceneCard.SceneLocationID = locationID
                     ' The page label is turned into its 1-based position in the locked-page list.
                     ' With locked pages "1", "2", "2A", "3", the label "3" gives PageNumber "4".
                     ' If no label matches, the card keeps its default page.
@@ -1052,7 +1053,7 @@ Partial Public Class frmMain
             ' Cards are spread across their beat section by page. A card on page 30 of a section
             ' covering pages 26 to 50 gets 4 / 25 = 0.16. If the page is in no section, the
             ' previous card's PositionUp and page count are reused.
-            For Each sc As SceneCard In _Screenplay.SceneCards
+            For Each sc As ScreenplayClasses.SceneCard In _Screenplay.SceneCards
                 'sort out the percentageHorizontal if the page numbers are identical
                 If sc.PageNumber = _BoardSections.Section1To Or sc.PageNumber = _BoardSections.Section2To Or sc.PageNumber = _BoardSections.Section3To Or sc.PageNumber = _BoardSections.Section4To Then
                     sc.PercentageHorizontal = _BoardSections.BeginningPercentageForBoardBeat(sc.CurrentBeatSection)
@@ -1096,7 +1097,7 @@ Partial Public Class frmMain
 
             ' Every card is saved again because the horizontal positions were worked out only
             ' after all cards were inserted.
-            For Each sc As SceneCard In _Screenplay.SceneCards
+            For Each sc As ScreenplayClasses.SceneCard In _Screenplay.SceneCards
                 If sc.Save(ErrorMessage) = False Then
                     e.Close()
                     e.Dispose()

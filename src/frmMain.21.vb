@@ -44,7 +44,7 @@ Partial Public Class frmMain
         End With
 
         'we have FD text - create a database to transfer it to
-        sFileName = sFDText.Substring(sFDText.LastIndexOf("\") + 1)
+        sFileName = sFDText.Substring(sFDText.LastIndexOf(Path.DirectorySeparatorChar) + 1)
         ' Takes the name without its extension, so "C:\Scripts\My Film.fdx" gives "My Film". The
         ' name must contain a dot, or Substring is given a length of -1 and throws.
         sFileName = sFileName.Substring(0, sFileName.LastIndexOf("."))
@@ -53,7 +53,7 @@ Partial Public Class frmMain
         If Not sDirectory = String.Empty Then
             ' Only the folder of the most recent file is wanted as the starting location. If that
             ' folder no longer exists, the dialog falls back to My Documents.
-            sDirectory = sDirectory.Substring(0, sDirectory.LastIndexOf("\"))
+            sDirectory = sDirectory.Substring(0, sDirectory.LastIndexOf(Path.DirectorySeparatorChar))
             If Not Directory.Exists(sDirectory) Then
                 sDirectory = String.Empty
             End If
@@ -73,7 +73,7 @@ Partial Public Class frmMain
 
             sSaveFileName = .FileName
             ' The new story file starts as a byte-for-byte copy of the embedded template database.
-            oResources = New Resources.ResourceManager("RensaVan.Databases", GetType(My.Resources.Databases).Assembly).GetObject("RensaVanStory")
+            oResources = New Resources.ResourceManager("SaveTheCat.Databases", GetType(My.Resources.Databases).Assembly).GetObject("SaveTheCatStory")
 
             Try
                 ' FileMode.Create overwrites an existing file of the same name, which the save
@@ -214,6 +214,14 @@ Partial Public Class frmMain
 #End Region
 
 #Region "SceneCard Tab"
+    ''' <summary>
+    ''' Orders a scene's script parts as they are typed: by SortOrder, then by ScriptPartID.
+    ''' </summary>
+    Public Shared Function SortScriptPartsBySortOrder(ByVal x As ScriptPart, ByVal y As ScriptPart) As Integer
+        If x.SortOrder <> y.SortOrder Then Return x.SortOrder.CompareTo(y.SortOrder)
+        Return x.ScriptPartID.CompareTo(y.ScriptPartID)
+    End Function
+
     Private Sub mnuRScript_Click(sender As Object, e As EventArgs) Handles mnuRScript.Click
         Dim oParagraphs As New List(Of ScriptParagraph)
         Dim oParagraph As ScriptParagraph = Nothing
@@ -229,7 +237,7 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        For Each oSceneCard As SceneCard In _Screenplay.SceneCards
+        For Each oSceneCard As ScreenplayClasses.SceneCard In _Screenplay.SceneCards
             'set the scene header
             oParagraph = New ScriptParagraph
             oParagraph.ElementType = "Scene Heading"

@@ -27,7 +27,7 @@ Partial Public Class frmMain
     ''' The .tmg file holds an XML-serialized DataSet, and the new file starts as a copy of an
     ''' embedded SQLite template. Demo builds stop here before any dialog is shown.
     ''' </summary>
-    Private Sub mnuFISTCWindows_Click(sender As System.Object, e As System.EventArgs) Handles mnuFISTCWindows.Click
+    Private Sub mnuFISTCWindows_Click(sender As System.Object, e As System.EventArgs) Handles mnuFISTCWindows.Click, mnuFISTCMac.Click
 
         Dim strMessage As String = String.Empty
 
@@ -78,7 +78,7 @@ Partial Public Class frmMain
 
         ' The default save name is the legacy file name without its folder and extension, e.g.
         ' "C:\Films\MyFilm.tmg" gives "MyFilm" and then "MyFilm.stcsf".
-        strScriptVersion = strFile.Substring(strFile.LastIndexOf("\") + 1)
+        strScriptVersion = strFile.Substring(strFile.LastIndexOf(Path.DirectorySeparatorChar) + 1)
 
         strScriptVersion = strScriptVersion.Substring(0, strScriptVersion.LastIndexOf("."))
 
@@ -87,7 +87,7 @@ Partial Public Class frmMain
         strTemp = My.Settings.MostRecentFile1
 
         If strTemp <> String.Empty Then
-            strTemp = strTemp.Substring(0, strTemp.LastIndexOf("\"))
+            strTemp = strTemp.Substring(0, strTemp.LastIndexOf(Path.DirectorySeparatorChar))
             If Not Directory.Exists(strTemp) Then
                 strTemp = String.Empty
             End If
@@ -205,7 +205,7 @@ Partial Public Class frmMain
 
                 Dim txtGeneralNotes As String
                 Dim arrayGeneralNotes As String()
-                Dim stickBoxNote As StickyNote
+                Dim stickBoxNote As ScreenplayClasses.StickyNote
                 Dim intLeft As Short
                 Dim intTop As Short
                 Dim i As Integer
@@ -223,7 +223,7 @@ Partial Public Class frmMain
 
                 For i = 0 To arrayGeneralNotes.Count - 1
                     If arrayGeneralNotes(i).Trim <> String.Empty Then
-                        stickBoxNote = New StickyNote
+                        stickBoxNote = New ScreenplayClasses.StickyNote
                         stickBoxNote.Title = "Scratch Pad"
                         stickBoxNote.Note = arrayGeneralNotes(i).Trim(vbLf).Trim(vbCr)
 
@@ -262,7 +262,7 @@ Partial Public Class frmMain
 
                 legacyLogLine = New Logline
                 legacyLogLine.ScreenplayID = scrLegacy.ScreenplayID
-                legacyLogLine.LoglineText = CType(rowParent.Item("Logline"), String)
+                legacyLogLine.Logline = CType(rowParent.Item("Logline"), String)
                 ' The imported logline is the only one, so it is flagged as current.
                 legacyLogLine.CurrentLoglineFlag = 1
 
@@ -326,13 +326,13 @@ Partial Public Class frmMain
 
                 Dim tblParent As DataTable
                 Dim datRow As Object
-                Dim legacySceneCard As SceneCard
+                Dim legacySceneCard As ScreenplayClasses.SceneCard
 
                 tblParent = dsDataset.Tables("tblSceneCard")
                 legacySceneCard = Nothing
 
                 For Each datRow In tblParent.Rows
-                    legacySceneCard = New SceneCard
+                    legacySceneCard = New ScreenplayClasses.SceneCard
                     ' The legacy SceneCardID is kept (see InsertNewRecordWithID below) because
                     ' tblSceneSetup and tblScenePayoff rows refer to cards by that ID.
                     legacySceneCard.SceneCardID = datRow.Item("SceneCardID")
@@ -407,9 +407,10 @@ Partial Public Class frmMain
                             intSortOrder = 0
 
                             If strScript.Trim.Length > 0 Then
-                                ' Each CR-separated piece has any CR or LF stripped from both ends
-                                ' before it is classified.
-                                arrayScript = strScript.Split(vbCr)
+                                ' Lines end in CR LF, or in LF alone in files exported for the Mac;
+                                ' each piece has any CR or LF stripped from both ends before it is
+                                ' classified.
+                                arrayScript = strScript.Split(New Char() {vbCr, vbLf})
 
                                 For Each scriptLine As String In arrayScript
                                     If scriptLine.Trim.Length > 0 Then
@@ -615,7 +616,7 @@ Partial Public Class frmMain
 
                     legacySceneSetup.SceneSetupID = datRow.Item("SceneSetupID")
                     legacySceneSetup.SceneCardID = datRow.Item("SceneCardID")
-                    legacySceneSetup.Setup = datRow.Item("Setup")
+                    legacySceneSetup.SceneSetup = datRow.Item("Setup")
 
                     ' A set-up without a pay-off is stored with ScenePayoffID 0 instead of DBNull.
                     If IsDBNull(datRow.Item("ScenePayoffID")) Then
@@ -646,7 +647,7 @@ Partial Public Class frmMain
 
                     legacyScenePayoff.ScenePayoffID = datRow.Item("ScenePayoffID")
                     legacyScenePayoff.SceneCardID = datRow.Item("SceneCardID")
-                    legacyScenePayoff.Payoff = datRow.Item("Payoff")
+                    legacyScenePayoff.ScenePayoff = datRow.Item("Payoff")
 
                     If Not legacyScenePayoff.InsertNewRecordWithID(legacyScenePayoff.ScenePayoffID, myConnection, strMessage) Then
                         SaveTheCatMain.ShowMessage("Unable to import pay-off due to: " & strMessage, SaveTheCatConstants.MessageBoxButtons.OK)

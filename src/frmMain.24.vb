@@ -48,7 +48,7 @@ Partial Public Class frmMain
         End If
         ' This is a notice only; export continues for any page count other than 110.
         If _Screenplay.PageCount <> 110 Then
-            ShowMessage("This screenplay has " & _Screenplay.PageCount & " pages and is only compatible with Save the Cat Version 2.0 or higher.")
+            ShowMessage("This screenplay has " & _Screenplay.PageCount & " pages and is only compatible with Save the Cat Version 2.0 or higher.", 1)
         End If
         ' The table and column names used below must exist in this empty data set, or the indexers
         ' throw.
@@ -129,10 +129,8 @@ Partial Public Class frmMain
         Next
 
         ' Litter box cards are written to the same table as board cards, marked OnBoard = False.
-        ' Only these rows set ScreenplayID.
         For Each scx As RensaVan.ScreenplayClasses.SceneCard In _Screenplay.LitterBoxCards
             dr = dtSceneCard.NewRow()
-            dr("ScreenplayID") = _Screenplay.ScreenplayID
             dr("SceneCardID") = scx.SceneCardID
             dr("Heading") = scx.Heading
             dr("Description") = scx.Description
@@ -179,7 +177,7 @@ Partial Public Class frmMain
                 dr = dtSceneSetup.NewRow()
                 dr("SceneSetupID") = ssx.SceneSetupID
                 dr("SceneCardID") = ssx.SceneCardID
-                dr("Setup") = ssx.Setup
+                dr("Setup") = ssx.SceneSetup
                 dr("ScenePayoffID") = ssx.ScenePayoffID
                 dtSceneSetup.Rows.Add(dr)
             End If
@@ -191,7 +189,7 @@ Partial Public Class frmMain
                 dr = dtScenePayoff.NewRow()
                 dr("ScenePayoffID") = spx.ScenePayoffID
                 dr("SceneCardID") = spx.SceneCardID
-                dr("PayOff") = spx.Payoff
+                dr("PayOff") = spx.ScenePayoff
                 dtScenePayoff.Rows.Add(dr)
             End If
         Next
@@ -201,7 +199,7 @@ Partial Public Class frmMain
             Dim tw As New StreamWriter(FN)
             serialise.Serialize(tw, ds)
             tw.Close()
-            ShowMessage("Screenplay Exported Successfully!")
+            ShowMessage("Screenplay Exported Successfully!", 1)
         Catch ex As Exception
             With frmError
                 .SerialNumber = My.Settings.SerialNumber
@@ -289,7 +287,7 @@ Partial Public Class frmMain
         Try
 
             Dim client As New System.Net.WebClient()
-            Dim stream As Stream = client.OpenRead("http://updates.example/CurrentWindowsVersion.htm")
+            Dim stream As Stream = client.OpenRead(My.Settings.CurrentWindowsVersionUrl)
             Dim reader As StreamReader = New StreamReader(stream)
             Dim CurrentVersion As String
             ' Only Major.Minor.Revision is compared, and Build is ignored. For example, 2.1.5
@@ -304,7 +302,7 @@ Partial Public Class frmMain
             ' A higher major version opens the store page and returns, so the update page below is
             ' never opened for it.
             If Val(MyVersion(0)) < Val(WebVersion(0)) Then
-                ShowMessage("A new version is available. You should check it out.")
+                ShowMessage("A new version is available. You should check it out.", 1)
                 System.Diagnostics.Process.Start("http://www.store.example/zencart")
                 Exit Sub
             End If
@@ -317,14 +315,14 @@ Partial Public Class frmMain
                 UpdateAvailable = True
             End If
             If UpdateAvailable = True Then
-                ShowMessage("An update is available.")
+                ShowMessage("An update is available.", 1)
                 System.Diagnostics.Process.Start("http://updates.example/SaveTheCatWindowsUpdate.aspx")
             Else
-                ShowMessage("You are up to date!")
+                ShowMessage("You are up to date!", 1)
             End If
             stream.Close()
         Catch ex As Exception
-            ShowMessage("Unable to check for updates at this time due to: " & ex.Message)
+            ShowMessage("Unable to check for updates at this time due to: " & ex.Message, 1)
         End Try
 
     End Sub
@@ -338,16 +336,16 @@ Partial Public Class frmMain
 
         Dim SerialNumber As String = My.Settings.SerialNumber
         Dim values(2) As String
-        values(0) = EncryptWord("PRODUCT_ID_PLACEHOLDER")
+        values(0) = Utilities.EncryptWord("PRODUCT_ID_PLACEHOLDER")
         ' Dashes are removed from the serial before it is encrypted.
-        values(1) = EncryptWord(SerialNumber.Replace("-", ""))
+        values(1) = Utilities.EncryptWord(SerialNumber.Replace("-", ""))
         Dim MACAddress As String = GetMacAddress()
         Dim MACAddress1 As String = ToolKitNET.DisguiseMACAddress(My.Computer.Name)
-        values(2) = EncryptWord(MACAddress1)
+        values(2) = Utilities.EncryptWord(MACAddress1)
         Dim asmx As New net.azurewebsites.beltaro.BeltaRo
         ' Local licence settings are cleared whatever Result holds. If the web call throws,
         ' nothing is cleared, because there is no Try here.
-        Dim Result As String = DecryptWord(asmx.a5SnxrK5(values))
+        Dim Result As String = Utilities.DecryptWord(asmx.a5SnxrK5(values))
         My.Settings.SerialNumber = ""
         My.Settings.ActivationCode = ""
         My.Settings.SerialNumberType = ""
@@ -355,7 +353,7 @@ Partial Public Class frmMain
         My.Settings.Save()
         ' The End that follows the message terminates the whole process at once. The form's
         ' closing handlers do not run.
-        ShowMessage("This computer has been deactivated.")
+        ShowMessage("This computer has been deactivated.", 1)
         End
     End Sub
 
@@ -376,7 +374,7 @@ Partial Public Class frmMain
 
     Private Sub mnuHChapter3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHChapter3.Click
         ' A fixed file in Temp is overwritten each time the chapter is opened.
-        Dim FileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Save the Cat! Strikes Back - Chapter 3.pdf"
+        Dim FileName As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, "Save the Cat! Strikes Back - Chapter 3.pdf")
         Try
 
             Dim rm As New System.Resources.ResourceManager("SaveTheCat.Tutorial", GetType(My.Resources.LicenseAgreement).Assembly)
@@ -386,7 +384,7 @@ Partial Public Class frmMain
             System.Diagnostics.Process.Start(FileName)
         Catch ex As Exception
             ' This also covers a missing resource and a failed launch of the PDF viewer.
-            ShowMessage("Unable to open the pdf. You may need to install Adobe Acrobat Reader.")
+            ShowMessage("Unable to open the pdf. You may need to install Adobe Acrobat Reader.", 1)
         End Try
 
 

@@ -50,7 +50,7 @@ Partial Public Class frmMain
 
         ' Figure out which directory to FTP
         Dim sourceFile As String = _FileName
-        Dim screenplayTitle As String = _FileName.Substring(_FileName.LastIndexOf("\") + 1)
+        Dim screenplayTitle As String = _FileName.Substring(_FileName.LastIndexOf(Path.DirectorySeparatorChar) + 1)
         credentials(3) = screenplayTitle.Substring(0, screenplayTitle.LastIndexOf("."))
 
         ' Setup the upload path
@@ -67,7 +67,7 @@ Partial Public Class frmMain
         _Screenplay.Database.Close()
 
         ' Upload the screenplay to the cloud
-        Dim FileTitle As String = sourceFile.Substring(sourceFile.LastIndexOf("\") + 1)
+        Dim FileTitle As String = sourceFile.Substring(sourceFile.LastIndexOf(Path.DirectorySeparatorChar) + 1)
         Dim title As String = FileTitle.Substring(0, FileTitle.IndexOf(".")) & ".txt"
         Try
             If Not FTPFile(params(0), uName, pWord, ftpPath & title, sourceFile) Then
@@ -77,7 +77,7 @@ Partial Public Class frmMain
             With frmError
                 .SerialNumber = My.Settings.SerialNumber
                 .FileName = _FileName
-                .ErrorMessage = "Unable to upload " & sourceFile.Substring(_FileName.LastIndexOf("\") + 1) & " to your cloud."
+                .ErrorMessage = "Unable to upload " & sourceFile.Substring(_FileName.LastIndexOf(Path.DirectorySeparatorChar) + 1) & " to your cloud."
                 .ex = ex
                 .ShowDialog()
             End With
@@ -166,7 +166,7 @@ Partial Public Class frmMain
             Dim dialog As New SaveFileDialog
             Dim DefaultFolder As String
             If My.Settings.MostRecentFile1.Length > 0 Then
-                DefaultFolder = My.Settings.MostRecentFile1.Substring(0, My.Settings.MostRecentFile1.LastIndexOf("\"))
+                DefaultFolder = My.Settings.MostRecentFile1.Substring(0, My.Settings.MostRecentFile1.LastIndexOf(Path.DirectorySeparatorChar))
             Else
                 DefaultFolder = My.Computer.FileSystem.SpecialDirectories.MyDocuments
             End If
@@ -236,7 +236,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuHUserGuide_Click(sender As Object, e As EventArgs) Handles mnuHUserGuide.Click
-        Dim tempname = My.Computer.FileSystem.SpecialDirectories.Temp + "\SaveTheCat3WindowsUserGuide.pdf"
+        Dim tempname = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, "SaveTheCat3WindowsUserGuide.pdf")
         Try
             Dim UserGuide As Object = (New System.Resources.ResourceManager("SaveTheCat.Tutorial", GetType(My.Resources.LicenseAgreement).Assembly)).GetObject("SaveTheCat3WindowsUserGuide")
             File.WriteAllBytes(tempname, CType(UserGuide, Byte()))
@@ -364,5 +364,22 @@ Partial Public Class frmMain
 
     End Sub
 
+    ''' <summary>
+    ''' Places the sticky notes and attachments on the resized notes panel at their stored
+    ''' fractions of its width and height.
+    ''' </summary>
+    Private Sub LayoutGeneralNotes()
+        For Each ctl As Control In pnlGeneralNotes.Controls
+            If TypeOf ctl Is StickyNote AndAlso CType(ctl, StickyNote).bd IsNot Nothing Then
+                With CType(ctl, StickyNote).bd
+                    ctl.Location = New Point(CInt(.PercentageHorizontal * pnlGeneralNotes.Width), CInt(.PercentageVertical * pnlGeneralNotes.Height))
+                End With
+            ElseIf TypeOf ctl Is AttachedObject AndAlso CType(ctl, AttachedObject).Attachment IsNot Nothing Then
+                With CType(ctl, AttachedObject).Attachment
+                    ctl.Location = New Point(CInt(.PercentageHorizontal * pnlGeneralNotes.Width), CInt(.PercentageVertical * pnlGeneralNotes.Height))
+                End With
+            End If
+        Next
+    End Sub
 
 End Class

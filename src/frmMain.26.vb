@@ -109,7 +109,7 @@ Partial Public Class frmMain
                         Dim strMrf As String = My.Settings.MostRecentFile1
 
                         If strMrf <> String.Empty Then
-                            strMrf = strMrf.Substring(0, strMrf.LastIndexOf("\"))
+                            strMrf = strMrf.Substring(0, strMrf.LastIndexOf(Path.DirectorySeparatorChar))
                             If Directory.Exists(strMrf) = False Then strMrf = String.Empty
                         End If
 
@@ -197,7 +197,7 @@ Partial Public Class frmMain
                         ' A "General Notes" sticky note is created only when the notes text is not
                         ' empty.
                         If strLongString <> String.Empty Then
-                            Dim objSN As New StickyNote
+                            Dim objSN As New ScreenplayClasses.StickyNote
 
                             objSN.ScreenplayID = _Screenplay.ScreenplayID
                             objSN.Title = "General Notes"
@@ -228,7 +228,7 @@ Partial Public Class frmMain
                         strSceneCard = ToolKitNET.GetValueForTag("SCENECARD", strSceneCards)
 
                         Do Until strSceneCard = String.Empty
-                            Dim objSceneCard As New SceneCard
+                            Dim objSceneCard As New ScreenplayClasses.SceneCard
 
                             objSceneCard.SceneCardID = CInt(ToolKitNET.GetValueForTag("SCENECARDID", strSceneCard))
                             objSceneCard.ScreenplayID = _Screenplay.ScreenplayID

@@ -56,7 +56,7 @@ Partial Public Class frmMain
         sXMLerrata &= "</COLORLEGEND>"
         sXMLerrata &= "<TITLE>" & ToolKitNET.StripChar(13, _Screenplay.ScreenplayTitle) & "</TITLE>"
 
-        sXMLerrata &= "<LOGLINE>" & ToolKitNET.StripChar(13, _Screenplay.CurrentLogline.Content) & "</LOGLINE>"
+        sXMLerrata &= "<LOGLINE>" & ToolKitNET.StripChar(13, _Screenplay.CurrentLogline.Logline) & "</LOGLINE>"
 
 
         sXMLerrata &= "<GENRE>" & _Screenplay.Genre & "</GENRE>"
@@ -195,7 +195,7 @@ Partial Public Class frmMain
             If SceneSetup.SceneCardID > 0 Then
                 sXMLerrata &= "<SETUP><SCENESETUPID>" & SceneSetup.SceneSetupID.ToString & "</SCENESETUPID>"
                 sXMLerrata &= "<SCENECARDID>" & SceneSetup.SceneCardID.ToString & "</SCENECARDID>"
-                sXMLerrata &= "<SCENESETUP>" & ToolKitNET.StripChar(13, SceneSetup.Setup) & "</SCENESETUP>"
+                sXMLerrata &= "<SCENESETUP>" & ToolKitNET.StripChar(13, SceneSetup.SceneSetup) & "</SCENESETUP>"
                 sXMLerrata &= "<PAYOFFID>" & SceneSetup.ScenePayoffID.ToString & "</PAYOFFID>"
                 sXMLerrata &= "</SETUP>"
             End If
@@ -207,7 +207,7 @@ Partial Public Class frmMain
             If ScenePayoff.SceneCardID > 0 Then
                 sXMLerrata &= "<PAYOFF><SCENEPAYOFFID>" & ScenePayoff.ScenePayoffID.ToString & "</SCENEPAYOFFID>"
                 sXMLerrata &= "<SCENECARDID>" & ScenePayoff.SceneCardID.ToString & "</SCENECARDID>"
-                sXMLerrata &= "<SCENEPAYOFF>" & ToolKitNET.StripChar(13, ScenePayoff.Payoff) & "</SCENEPAYOFF>"
+                sXMLerrata &= "<SCENEPAYOFF>" & ToolKitNET.StripChar(13, ScenePayoff.ScenePayoff) & "</SCENEPAYOFF>"
                 sXMLerrata &= "</PAYOFF>"
             End If
         Next
@@ -218,8 +218,8 @@ Partial Public Class frmMain
         ' always named test.txt and is overwritten on each send. The same name is passed to the
         ' service in sSaveArray(1).
         Dim sAttachmentFileName As String = My.Settings.MasterFileLocation
-        sAttachmentFileName = sAttachmentFileName.Substring(0, sAttachmentFileName.LastIndexOf("\"))
-        If Not sAttachmentFileName.EndsWith("\") Then sAttachmentFileName &= "\"
+        sAttachmentFileName = sAttachmentFileName.Substring(0, sAttachmentFileName.LastIndexOf(Path.DirectorySeparatorChar))
+        If Not sAttachmentFileName.EndsWith(Path.DirectorySeparatorChar) Then sAttachmentFileName &= Path.DirectorySeparatorChar
         sAttachmentFileName &= "test.txt"
 
         My.Computer.FileSystem.WriteAllText(sAttachmentFileName, sXMLerrata, False)
@@ -263,7 +263,7 @@ Partial Public Class frmMain
         If sFull = String.Empty Then sFull = My.Computer.FileSystem.SpecialDirectories.MyDocuments
         ' A trailing backslash is dropped. If the saved folder no longer exists, Documents is used
         ' instead.
-        If sFull.EndsWith("\") Then sFull = sFull.Substring(0, sFull.LastIndexOf("\"))
+        If sFull.EndsWith(Path.DirectorySeparatorChar) Then sFull = sFull.Substring(0, sFull.LastIndexOf(Path.DirectorySeparatorChar))
         If Not IO.Directory.Exists(sFull) Then sFull = My.Computer.FileSystem.SpecialDirectories.MyDocuments
 
         Dim frmSave As New SaveFileDialog
@@ -289,7 +289,7 @@ Partial Public Class frmMain
                 End Try
 
                 ' Only the folder part of the new name is remembered for the next save dialog.
-                My.Settings.LastSavePath = sNewFileName.Substring(0, sNewFileName.LastIndexOf("\"))
+                My.Settings.LastSavePath = sNewFileName.Substring(0, sNewFileName.LastIndexOf(Path.DirectorySeparatorChar))
                 My.Settings.Save()
             End If
         End With
@@ -437,7 +437,7 @@ Partial Public Class frmMain
         Dim Result As Boolean
         Try
             ' Any exception from the ping counts as no connection.
-            Result = My.Computer.Network.Ping("www.google.com")
+            Result = My.Computer.Network.Ping(New Uri(My.Settings.CurrentWindowsVersionUrl).Host)
         Catch
             Result = False
         End Try

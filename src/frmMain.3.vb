@@ -493,6 +493,17 @@ Partial Public Class frmMain
 
     End Sub
 
+    ''' <summary>
+    ''' Joined to the MouseEnter of the grids, the board, the litter box and its rows, the general
+    ''' notes and their scroll bars. The part under the pointer is remembered, and a grid or scroll
+    ''' bar there takes the focus unless it holds it already, so the mouse wheel scrolls what the
+    ''' pointer is over.
+    ''' </summary>
+    Private Sub grdBeats_MouseEnter(sender As Object, e As EventArgs) Handles grdBeats.MouseEnter, grdCharacters.MouseEnter, pnlBoard.MouseEnter, pnlBoardContainer.MouseEnter, pnlGeneralNotes.MouseEnter, pnlLitterBox.MouseEnter, splBoard.MouseEnter, sbrBoardHorizontal.MouseEnter, sbrBoardVertical.MouseEnter, sbrGeneralNotesVertical.MouseEnter, sbrListViewVertical.MouseEnter, sbrLitterBoxHorizontal.MouseEnter, sbrLitterBoxVertical.MouseEnter
+        _MouseOverControl = sender
+        If (TypeOf sender Is DataGridView OrElse TypeOf sender Is ScrollBar) AndAlso Not CType(sender, Control).ContainsFocus Then CType(sender, Control).Focus()
+    End Sub
+
 #End Region
 
 End Class

@@ -12,6 +12,18 @@ Imports System.Data.SQLite
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
+    ' Screenplay.BigSceneView: 0 the board, 1 a big scene card open.
+    Public Enum SceneViewType As Short
+        Normal = 0
+        Big = 1
+    End Enum
+
+    ' Screenplay.BoardView: 1 the cork board of scene frames, 2 the board list view.
+    Public Enum BoardViewType As Short
+        SceneFrame = 1
+        SceneList = 2
+    End Enum
+
 #Region " > SetupWindowForEmpty: This routine resets most of the window controls to a blank state."
 
     Private Sub SetupWindowForEmpty()
@@ -62,7 +74,7 @@ Partial Public Class frmMain
             'Dispose of all the scene cards.
             For Each kvp As KeyValuePair(Of Integer, SceneCard) In _SceneCardControls
                 'If on the litter box then remove from litter box.
-                If kvp.Value.Scene.OnBoard = 2 Then
+                If kvp.Value.SceneCard.OnBoard = 2 Then
                     ' Litter-box cards are detached before the litter box is cleared, so that they
                     ' are still live only in _SceneCardControls when that loop disposes them.
                     pnlLitterBox.Controls.Remove(kvp.Value)
@@ -282,10 +294,12 @@ Partial Public Class frmMain
             scrn.CreateDate = Date.Now
             ' A fresh GUID is generated for each new story file.
             scrn.ScreenplayGUID = System.Guid.NewGuid.ToString()
-            scrn.LogLineSplitterDistance = 60
-            scrn.GeneralNotesSplitterDistance = 580
-            scrn.BeatsSplitterDistance = 440
-            scrn.BoardSplitterDistance = 486
+            ' Splitter distances are percentages of each splitter's length, as the layout and the
+            ' SplitterMoved handlers read and store them.
+            scrn.LogLineSplitterDistance = 15
+            scrn.GeneralNotesSplitterDistance = 80
+            scrn.BeatsSplitterDistance = 40
+            scrn.BoardSplitterDistance = 60
             scrn.ParentWindowWidth = 1024
             scrn.ParentWindowHeight = 768
             ' The leading 2 is the digit that the close handler rewrites to mean maximized, so a
@@ -301,7 +315,7 @@ Partial Public Class frmMain
             Dim lgl As ScreenplayClasses.Logline
             lgl = New ScreenplayClasses.Logline
             lgl.ScreenplayID = scrn.ScreenplayID
-            lgl.LoglineText = String.Empty
+            lgl.Logline = String.Empty
             ' The only logline in a new file is flagged 1 as the current one.
             lgl.CurrentLoglineFlag = 1
             'Save the screenplay logline.
@@ -788,10 +802,8 @@ Partial Public Class frmMain
             'Get the most recently used path.
             Path = My.Settings.MostRecentFile1
             If Path <> String.Empty Then
-                ' This keeps the folder of the most recent file, cut at its last backslash. A
-                ' value with no backslash makes Substring throw, which lands in the Catch below,
-                ' and no dialog opens.
-                Path = Path.Substring(0, Path.LastIndexOf("\"))
+                ' This keeps the folder of the most recent file.
+                Path = System.IO.Path.GetDirectoryName(Path)
                 ' If the folder no longer exists, the dialog starts in My Documents instead.
                 If System.IO.Directory.Exists(Path) = False Then
                     'The path has been moved, deleted.

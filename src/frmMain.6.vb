@@ -23,14 +23,14 @@ Partial Public Class frmMain
             If splLogline.Visible Then
                 _Screenplay.ScreenplayTitle = txtTitle.Text
                 If Not _Screenplay.CurrentLogline Is Nothing Then
-                    _Screenplay.CurrentLogline.ScreenplayLogline = txtLogline.Text
+                    _Screenplay.CurrentLogline.Logline = txtLogline.Text
                 Else
                     ' With no current logline, a new one is created and flagged as current. A
                     ' failed insert skips adding it. On a read-only file it is added in memory
                     ' only.
                     Dim SceneCard As New Logline
                     SceneCard.ScreenplayID = _Screenplay.ScreenplayID
-                    SceneCard.ScreenplayLogline = txtLogline.Text
+                    SceneCard.Logline = txtLogline.Text
                     SceneCard.CurrentLoglineFlag = 1
                     Try
                         If _Screenplay.FileIsReadOnly = False Then
@@ -519,7 +519,7 @@ Partial Public Class frmMain
             If grdCharacters.RowCount = 1 And e.ColumnIndex = 0 Then
                 Dim strHelpTopic As String = "CHARACTERS"
                 Dim HelpForm As New frmHelp() With {
-                        .HelpType = frmHelp.HelpTypeEnum.PDF,
+                        .HelpType = 1,
                         .Topic = strHelpTopic
                     }
                 HelpForm.Show()
@@ -602,7 +602,7 @@ Partial Public Class frmMain
             ElseIf e.RowIndex Mod 3 = 1 And e.ColumnIndex = 0 Then
                 Dim strHelpTopic As String = "CHARACTERS"
                 Dim HelpForm As New frmHelp() With {
-                        .HelpType = frmHelp.HelpTypeEnum.PDF,
+                        .HelpType = 1,
                         .Topic = strHelpTopic
                     }
                 HelpForm.Show()

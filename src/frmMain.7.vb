@@ -85,7 +85,7 @@ Partial Public Class frmMain
                         ' thumbnail.
                         For Each co As CharacterObject In _Screenplay.Characters.Item(e.RowIndex \ 3).CharacterObjects
                             If co.PrimaryDisplayFlag = 1 Then
-                                For Each ao As AttachedObject In _Screenplay.AttachedObjects
+                                For Each ao As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
                                     If ao.AttachedObjectID = co.AttachedObjectID Then
                                         e.Value = GetThumbnailForAttachedObject(ao.AttachedObjectID)
                                         FoundImage = True
@@ -110,6 +110,88 @@ Partial Public Class frmMain
             frmError.ErrorMessage = "Error getting a cell value in the charactes grid."
             frmError.ex = ex
             frmError.ShowDialog()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Styles the locations grid the way grdCharacters_CellFormatting styles the characters grid.
+    ''' </summary>
+    Private Sub grdLocations_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles grdLocations.CellFormatting
+        Try
+            If _isClosing OrElse
+                (_Screenplay.SceneLocations.Count = 0 And e.RowIndex > 0) OrElse
+                (_Screenplay.SceneLocations.Count > 0 And e.RowIndex >= _Screenplay.SceneLocations.Count * 3) Then Exit Sub
+
+            If grdLocations.RowCount = 1 Then
+                e.CellStyle.BackColor = Color.Peru
+                e.CellStyle.ForeColor = Color.White
+                e.CellStyle.SelectionBackColor = Color.Peru
+                e.CellStyle.SelectionForeColor = Color.White
+                e.CellStyle.Font = New Font(e.CellStyle.Font, FontStyle.Bold)
+            ElseIf (e.RowIndex Mod 3) = 2 Then
+                e.CellStyle.BackColor = Color.Peru
+                e.CellStyle.SelectionBackColor = Color.Peru
+                e.CellStyle.SelectionForeColor = Color.White
+                e.CellStyle.Font = New Font(e.CellStyle.Font.FontFamily, 6, FontStyle.Regular)
+            Else
+                e.CellStyle.BackColor = Color.White
+
+                If (e.RowIndex Mod 3) = 0 Then
+                    e.CellStyle.Font = New Font(e.CellStyle.Font, FontStyle.Bold)
+                    If e.ColumnIndex = 0 Then
+                        e.CellStyle.SelectionBackColor = Color.White
+                        e.CellStyle.SelectionForeColor = Color.Black
+                    End If
+                Else
+                    e.CellStyle.SelectionBackColor = Color.White
+                    e.CellStyle.SelectionForeColor = Color.Black
+                End If
+            End If
+        Catch ex As Exception
+            SaveTheCatMain.ShowErrorMessage(_FileName, "Error formatting a cell in the locations grid.", ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Three rows per location (name, description, spacer), as in grdCharacters_CellValueNeeded.
+    ''' </summary>
+    Private Sub grdLocations_CellValueNeeded(sender As Object, e As DataGridViewCellValueEventArgs) Handles grdLocations.CellValueNeeded
+        Try
+            If _isClosing OrElse
+                grdLocations.RowCount = 0 OrElse
+                (_Screenplay.SceneLocations.Count = 0 And e.RowIndex > 0) OrElse
+                (_Screenplay.SceneLocations.Count > 0 And e.RowIndex >= _Screenplay.SceneLocations.Count * 3) Then Exit Sub
+
+            Dim rm As New Resources.ResourceManager("RensaVan.Images", GetType(My.Resources.Images).Assembly)
+            If grdLocations.RowCount = 1 Then
+                If e.ColumnIndex = 1 Then
+                    e.Value = "No Locations"
+                Else
+                    e.Value = rm.GetObject("cat60x60")
+                End If
+            ElseIf e.ColumnIndex = 1 Then
+                Select Case e.RowIndex Mod 3
+                    Case 0
+                        e.Value = _Screenplay.SceneLocations.Item(e.RowIndex \ 3).Location
+                    Case 1
+                        e.Value = _Screenplay.SceneLocations.Item(e.RowIndex \ 3).Description
+                    Case Else
+                        e.Value = String.Empty
+                End Select
+            ElseIf (e.RowIndex Mod 3) = 0 Then
+                e.Value = rm.GetObject("GenericLocation")
+                For Each lo As ScreenplayClasses.SceneLocationObject In _Screenplay.SceneLocations.Item(e.RowIndex \ 3).LocationObjects
+                    If lo.PrimaryDisplayFlag = 1 AndAlso _Screenplay.GetAttachedObjectForAttachedObjectID(lo.AttachedObjectID) IsNot Nothing Then
+                        e.Value = GetThumbnailForAttachedObject(lo.AttachedObjectID)
+                    End If
+                Next
+            ElseIf (e.RowIndex Mod 3) = 1 Then
+                e.Value = rm.GetObject("cat60x60")
+            Else
+                e.Value = rm.GetObject("BlankCat")
+            End If
+        Catch ex As Exception
+            SaveTheCatMain.ShowErrorMessage(_FileName, "Error getting a cell value in the locations grid.", ex)
         End Try
     End Sub
 
@@ -284,7 +366,7 @@ Partial Public Class frmMain
         Else
             If ActiveSceneCard IsNot Nothing Then
                 ' Beat sections outside these cases leave TipType empty, and then no tip is shown.
-                Select Case ActiveSceneCard.az.CurrentBeatSection
+                Select Case ActiveSceneCard.SceneCard.CurrentBeatSection
                     Case 1 To 7
                         Count = _Random.Next(1, 8)
                         If Count = 8 Then
@@ -363,6 +445,33 @@ Partial Public Class frmMain
         Me.sbrCharacterVertical.Visible = False
         Me.mnuSCharacterDelete.Visible = False
         Me.tbCharacterDelete.Visible = False
+    End Sub
+
+    Private Sub cmdCloseLocationDetail_Click(sender As Object, e As EventArgs) Handles cmdCloseLocationDetail.Click
+        Dim Msg As String = String.Empty
+
+        ' As for characters, a pending field edit is committed before _LocationInEdit is cleared.
+        Validate()
+
+        _LocationInEdit = Nothing
+        _LocationRowInEdit = -1
+
+        Try
+            If Not _Screenplay.FileIsReadOnly Then
+                If Not _Screenplay.Save(Msg) Then
+                    SaveTheCatMain.ShowMessage("Unable to save screenplay due to: " & Msg, 1)
+                End If
+            End If
+        Catch ex As Exception
+            SaveTheCatMain.ShowErrorMessage(_Screenplay.Database.ConnectionString, "Error saving screenplay.", ex)
+        End Try
+
+        Me.grdLocationAttachments.RowCount = 0
+        Me.pnlLocation.Visible = False
+        Me.grdLocations.Visible = True
+        Me.sbrLocationVertical.Visible = False
+        Me.mnuSLocationDelete.Visible = False
+        Me.tbLocationDelete.Visible = False
     End Sub
 
     Private Sub grdSixThings_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles grdSixThings.CellBeginEdit
@@ -692,4 +801,77 @@ Partial Public Class frmMain
             frmError.ShowDialog()
         End Try
     End Sub
+
+    Private Sub cmdPreviousCharacter_Click(sender As Object, e As EventArgs) Handles cmdPreviousCharacter.Click
+        Try
+            Validate()
+
+            _CharacterInEdit = Nothing
+            _CharacterRowInEdit = -1
+
+            If Me.cmdPreviousCharacter.Visible Then
+                ' -3 moves to the previous character's name row.
+                Me.grdCharacters.Rows.Item(Me.grdCharacters.SelectedCells.Item(0).RowIndex - 3).Cells(1).Selected = True
+                grdCharacters_CellClick(sender, New DataGridViewCellEventArgs(1, Me.grdCharacters.SelectedCells.Item(0).RowIndex))
+            End If
+        Catch ex As Exception
+            SaveTheCatMain.ShowErrorMessage(_FileName, "Error moving to the previous character.", ex)
+        End Try
+    End Sub
+
+    Private Sub cmdNextLocation_Click(sender As Object, e As EventArgs) Handles cmdNextLocation.Click, cmdPreviousLocation.Click
+        Try
+            Validate()
+
+            _LocationInEdit = Nothing
+            _LocationRowInEdit = -1
+
+            ' Each location takes three rows: +3 is the next location's name row, -3 the previous.
+            Dim RowStep As Integer = If(sender Is Me.cmdPreviousLocation, -3, 3)
+            If CType(sender, Control).Visible Then
+                Me.grdLocations.Rows.Item(Me.grdLocations.SelectedCells.Item(0).RowIndex + RowStep).Cells(1).Selected = True
+                grdLocations_CellClick(sender, New DataGridViewCellEventArgs(1, Me.grdLocations.SelectedCells.Item(0).RowIndex))
+            End If
+        Catch ex As Exception
+            SaveTheCatMain.ShowErrorMessage(_FileName, "Error moving to another location.", ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Stores the gender picked for the character in edit, as the other detail fields are stored.
+    ''' </summary>
+    Private Sub optGenderMale_CheckedChanged(sender As Object, e As EventArgs) Handles optGenderMale.CheckedChanged, optGenderFemale.CheckedChanged
+        Dim msg As String = String.Empty
+
+        If _skipit OrElse _CharacterInEdit Is Nothing OrElse Not CType(sender, RadioButton).Checked Then Exit Sub
+        _CharacterInEdit.Gender = If(sender Is Me.optGenderMale, "M", "F")
+
+        Try
+            If Not _Screenplay.FileIsReadOnly Then
+                If Not _Screenplay.Save(msg) Then
+                    SaveTheCatMain.ShowMessage("Unable to save screenplay due to: " & msg, 1)
+                End If
+            End If
+        Catch ex As Exception
+            SaveTheCatMain.ShowErrorMessage(_FileName, "Error saving screenplay.", ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Orders characters by name, for the characters grid.
+    ''' </summary>
+    Private Function SortCharactersByName(ByVal x As Character, ByVal y As Character) As Integer
+        Return String.Compare(x.CharacterName, y.CharacterName)
+    End Function
+
+    ''' <summary>
+    ''' The stored thumbnail of the attachment with this ID, or Nothing when there is none.
+    ''' </summary>
+    Private Function GetThumbnailForAttachedObject(ByVal AttachedObjectID As Integer) As Image
+        Dim msg As String = String.Empty
+        For Each ao As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
+            If ao.AttachedObjectID = AttachedObjectID Then Return Image.FromStream(ao.GetThumbnail(msg))
+        Next
+        Return Nothing
+    End Function
 End Class

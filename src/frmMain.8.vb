@@ -63,7 +63,7 @@ Partial Public Class frmMain
                     ' A read-only file keeps the change in memory only.
                     If Not _Screenplay.FileIsReadOnly Then
                         If Not _Screenplay.Save(Reason) Then
-                            ShowMessage("Unable to save screenplay due to: " & Reason, vbOKOnly)
+                            ShowMessage("Unable to save screenplay due to: " & Reason, 1)
                         End If
                     End If
                 Catch ex As Exception
@@ -90,6 +90,13 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Orders locations by name, for the locations grid.
+    ''' </summary>
+    Private Function SortLocationsByLocation(ByVal x As ScreenplayClasses.SceneLocation, ByVal y As ScreenplayClasses.SceneLocation) As Integer
+        Return String.Compare(x.Location, y.Location)
+    End Function
+
     Private Sub mnuSLocationAdd_Click(sender As Object, e As EventArgs) Handles mnuSLocationAdd.Click, tbLocationAdd.Click
         Dim NewLocation As ScreenplayClasses.SceneLocation
         Dim Reason As String
@@ -110,7 +117,7 @@ Partial Public Class frmMain
             ' record.
             If Not _Screenplay.FileIsReadOnly Then
                 If Not NewLocation.InsertNewRecord(_Screenplay.Database, Reason) Then
-                    ShowMessage("Unable to add the location due to: " & Reason, vbOKOnly)
+                    ShowMessage("Unable to add the location due to: " & Reason, 1)
                     Exit Sub
                 End If
             End If
@@ -148,9 +155,100 @@ Partial Public Class frmMain
         txtLocation.Focus()
     End Sub
 
+    Private Sub mnuSCharacterAdd_Click(sender As Object, e As EventArgs) Handles mnuSCharacterAdd.Click, tbCharacterAdd.Click
+        Dim NewCharacter As Character
+        Dim Reason As String = String.Empty
+        If Screenplay Is Nothing Then Exit Sub
+        If Not _CharacterInEdit Is Nothing Then
+            ' A pending edit of the current character is saved before the edit state is cleared.
+            Me.Validate()
+            _CharacterInEdit = Nothing
+            _CharacterRowInEdit = -1
+        End If
+        NewCharacter = New Character
+        NewCharacter.ScreenplayID = _Screenplay.ScreenplayID
+        Try
+            If Not _Screenplay.FileIsReadOnly Then
+                If Not NewCharacter.InsertNewRecord(_Screenplay.Database, Reason) Then
+                    ShowMessage("Unable to add the character due to: " & Reason, 1)
+                    Exit Sub
+                End If
+            End If
+        Catch ex As Exception
+            ShowErrorMessage(_Screenplay.Database.ConnectionString, "Error adding new character.", ex)
+            Exit Sub
+        End Try
+        _Screenplay.Characters.Add(NewCharacter)
+        grdCharacters.RowCount = 0
+        grdCharacters.RowCount = _Screenplay.Characters.Count * 3
+        grdCharacters.Refresh()
+        ' The new character is appended, so its block is the last three rows.
+        grdCharacters.Rows(grdCharacters.RowCount - 3).Cells(1).Selected = True
+        grdCharacters_CellClick(sender, New DataGridViewCellEventArgs(1, grdCharacters.SelectedCells(0).RowIndex))
+        cmdNextCharacter.Visible = False
+        cmdPreviousCharacter.Visible = False
+        txtCharacterName.Focus()
+    End Sub
+
+    Private Sub mnuSCharacterDelete_Click(sender As Object, e As EventArgs) Handles mnuSCharacterDelete.Click, tbCharacterDelete.Click
+        Dim CharacterToDelete As Character
+        Dim Reason As String = String.Empty
+        Dim ConfirmationMessage As String
+        If grdCharacters.SelectedCells.Count > 0 Then
+            CharacterToDelete = _Screenplay.Characters(grdCharacters.SelectedCells(0).RowIndex \ 3)
+            ' The character's links to scene cards (board and litter box).
+            Dim Links As List(Of SceneCardCharacter) = _Screenplay.SceneCardCharacters.FindAll(Function(l) l.CharacterID = CharacterToDelete.CharacterID)
+            If Links.Count > 0 Then
+                ConfirmationMessage = "This character has been selected for one or more scenes. Are you sure you want to delete" & vbNewLine & CharacterToDelete.CharacterName & "?"
+            Else
+                ConfirmationMessage = "Are you sure you want to delete" & vbNewLine & CharacterToDelete.CharacterName & "?"
+            End If
+            If ShowMessage(ConfirmationMessage, 2) <> vbYes Then Exit Sub
+            Try
+                If Not _Screenplay.FileIsReadOnly Then
+                    If Not CharacterToDelete.Delete(Reason) Then
+                        ShowMessage("Unable to delete the character due to: " & Reason, 1)
+                        Exit Sub
+                    End If
+                End If
+                grdCharacters.RowCount = 0
+                _Screenplay.Characters.Remove(CharacterToDelete)
+                ' The character leaves every scene it was in.
+                For Each Link As SceneCardCharacter In Links
+                    If Not _Screenplay.FileIsReadOnly Then Link.Delete(Reason)
+                    _Screenplay.SceneCardCharacters.Remove(Link)
+                    Dim Card As ScreenplayClasses.SceneCard = _Screenplay.GetSceneForSceneCardID(Link.SceneCardID)
+                    If Card IsNot Nothing Then
+                        Card.SceneCardCharacters.Remove(Link)
+                        RefreshSceneCardIndicators(Card)
+                    End If
+                Next
+                If Not _CharacterInEdit Is Nothing Then
+                    _CharacterInEdit = Nothing
+                    _CharacterRowInEdit = -1
+                    grdSixThings.RowCount = 0
+                    grdCharacterAttachments.RowCount = 0
+                    pnlCharacter.Visible = False
+                    sbrCharacterVertical.Visible = False
+                    mnuSCharacterDelete.Visible = False
+                    tbCharacterDelete.Visible = False
+                End If
+                If _Screenplay.Characters.Count = 0 Then
+                    grdCharacters.RowCount = 1
+                Else
+                    grdCharacters.RowCount = _Screenplay.Characters.Count * 3
+                End If
+                grdCharacters.Visible = True
+                If _Screenplay.BoardView = 2 Then RefreshCharacterFilterList()
+            Catch ex As Exception
+                ShowErrorMessage(_Screenplay.Database.ConnectionString, "Error deleting character " & CharacterToDelete.CharacterID & ".", ex)
+            End Try
+        End If
+    End Sub
+
     Private Sub mnuSLocationDelete_Click(sender As Object, e As EventArgs) Handles mnuSLocationDelete.Click, tbLocationDelete.Click
-        Dim Card As SceneCard
-        Dim LitterBoxCard As SceneCard
+        Dim Card As ScreenplayClasses.SceneCard
+        Dim LitterBoxCard As ScreenplayClasses.SceneCard
         Dim LocationToDelete As ScreenplayClasses.SceneLocation
         Dim Reason As String = String.Empty
         Dim InUse As Boolean
@@ -180,11 +278,11 @@ Partial Public Class frmMain
             Else
                 ConfirmationMessage = "Are you sure you want to delete" & vbNewLine & LocationToDelete.Location & "?"
             End If
-            If ShowMessage(ConfirmationMessage, vbYesNo) <> vbYes Then Exit Sub
+            If ShowMessage(ConfirmationMessage, 2) <> vbYes Then Exit Sub
             Try
                 If Not _Screenplay.FileIsReadOnly Then
                     If Not LocationToDelete.Delete(Reason) Then
-                        ShowMessage("Unable to delete the location due to: " & Reason, vbOKOnly)
+                        ShowMessage("Unable to delete the location due to: " & Reason, 1)
                         Exit Sub
                     End If
                 End If
@@ -236,6 +334,52 @@ Partial Public Class frmMain
         End If
     End Sub
 
+    ''' <summary>
+    ''' A click on a location's name row opens it in the detail panel, like grdCharacters_CellClick.
+    ''' </summary>
+    Private Sub grdLocations_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles grdLocations.CellClick
+        Try
+            If grdLocations.RowCount = 1 And e.ColumnIndex = 0 Then
+                Dim HelpForm As New frmHelp() With {.HelpType = frmHelp.HelpTypeEnum.PDF, .Topic = "LOCATIONS"}
+                HelpForm.Show()
+                Exit Sub
+            End If
+            If grdLocations.RowCount < 3 Then Exit Sub
+
+            If e.RowIndex Mod 3 = 0 Then
+                _LocationRowInEdit = CShort(e.RowIndex \ 3)
+                _LocationInEdit = _Screenplay.SceneLocations(_LocationRowInEdit)
+                picLocation.Image = DirectCast(grdLocations.Rows(e.RowIndex).Cells(0).Value, System.Drawing.Image)
+                grdLocationAttachments.RowCount = 0
+                grdLocationAttachments.RowCount = _LocationInEdit.LocationObjects.Count * 2
+                txtLocation.Text = _LocationInEdit.Location
+                txtLocationDescription.Text = _LocationInEdit.Description
+                txtLocationNotes.Text = _LocationInEdit.Notes
+                grdLocations.Visible = False
+                pnlLocation.Visible = True
+                ' The location panel gets a scroll bar when splBeats is under 580 px high.
+                sbrLocationVertical.Visible = splBeats.Height < 580
+                cmdPreviousLocation.Visible = e.RowIndex > 0
+                cmdNextLocation.Visible = e.RowIndex < grdLocations.RowCount - 3
+                txtLocation.Focus()
+                txtLocation.SelectionStart = txtLocation.Text.Length
+                mnuSLocationDelete.Visible = True
+                tbLocationDelete.Visible = True
+            ElseIf e.RowIndex Mod 3 = 1 And e.ColumnIndex = 0 Then
+                Dim HelpForm As New frmHelp() With {.HelpType = frmHelp.HelpTypeEnum.PDF, .Topic = "LOCATIONS"}
+                HelpForm.Show()
+            End If
+        Catch ex As Exception
+            With frmError
+                .SerialNumber = My.Settings.SerialNumber
+                .FileName = _FileName
+                .ErrorMessage = "Error clicking a cell in the locations grid."
+                .ex = ex
+                .ShowDialog()
+            End With
+        End Try
+    End Sub
+
     Public Sub DeleteStickyNote(ByVal Note As StickyNote)
         Dim Reason As String = String.Empty
         If ShowMessage("Are you sure you want to delete this note?", vbYesNo) <> vbYes Then Exit Sub
@@ -243,12 +387,12 @@ Partial Public Class frmMain
             If Not _Screenplay.FileIsReadOnly Then
                 ' The note is removed from the list and panel only after a successful delete, or
                 ' straight away when the file is read-only.
-                If Not Note._Note.Delete(Reason) Then
+                If Not Note.bd.Delete(Reason) Then
                     ShowMessage("Unable to delete the note due to: " & Reason, vbOKOnly)
                     Exit Sub
                 End If
             End If
-            _Screenplay.StickyNotes.Remove(Note._Note)
+            _Screenplay.StickyNotes.Remove(Note.bd)
             pnlGeneralNotes.Controls.Remove(Note)
             ' The removed control is disposed here, since removing it from the panel does not free
             ' it.
@@ -257,7 +401,7 @@ Partial Public Class frmMain
             With frmError
                 .SerialNumber = My.Settings.SerialNumber
                 .FileName = _Screenplay.Database.ConnectionString
-                .ErrorMessage = "Error deleting note " & Note._Note.Title & "."
+                .ErrorMessage = "Error deleting note " & Note.bd.Title & "."
                 .ex = ex
                 .ShowDialog()
             End With
@@ -269,16 +413,16 @@ Partial Public Class frmMain
         ' InUse changes only the wording of the confirmation. The links are removed either way.
         Dim InUse As Boolean = False
         Dim ConfirmationMessage As String
-        Dim Scene As SceneCard
+        Dim Scene As ScreenplayClasses.SceneCard
         For Each CharacterObject As CharacterObject In _Screenplay.CharacterObjects
-            If CharacterObject.AttachedObjectID = AttachedObject._AttachedObject.AttachedObjectID Then
+            If CharacterObject.AttachedObjectID = AttachedObject.Attachment.AttachedObjectID Then
                 InUse = True
                 Exit For
             End If
         Next
         If Not InUse Then
             For Each LocationObject As SceneLocationObject In _Screenplay.SceneLocationObjects
-                If LocationObject.AttachedObjectID = AttachedObject._AttachedObject.AttachedObjectID Then
+                If LocationObject.AttachedObjectID = AttachedObject.Attachment.AttachedObjectID Then
                     InUse = True
                     Exit For
                 End If
@@ -286,7 +430,7 @@ Partial Public Class frmMain
         End If
         If Not InUse Then
             For Each CardObject As SceneCardObject In _Screenplay.SceneCardObjects
-                If CardObject.AttachedObjectID = AttachedObject._AttachedObject.AttachedObjectID Then
+                If CardObject.AttachedObjectID = AttachedObject.Attachment.AttachedObjectID Then
                     InUse = True
                     Exit For
                 End If
@@ -311,7 +455,7 @@ Partial Public Class frmMain
             Do While CharacterObjectsToCheck
                 CharacterObjectsToCheck = False
                 For Each CharacterObject As CharacterObject In _Screenplay.CharacterObjects
-                    If CharacterObject.AttachedObjectID = AttachedObject._AttachedObject.AttachedObjectID Then
+                    If CharacterObject.AttachedObjectID = AttachedObject.Attachment.AttachedObjectID Then
                         Try
                             If Not _Screenplay.FileIsReadOnly AndAlso Not CharacterObject.Delete(Reason) Then
                                 ShowMessage("Unable to delete the attachment due to: " & Reason, vbOKOnly)
@@ -368,7 +512,7 @@ Partial Public Class frmMain
             Do While LocationObjectsToCheck
                 LocationObjectsToCheck = False
                 For Each LocationObject As SceneLocationObject In _Screenplay.SceneLocationObjects
-                    If LocationObject.AttachedObjectID = AttachedObject._AttachedObject.AttachedObjectID Then
+                    If LocationObject.AttachedObjectID = AttachedObject.Attachment.AttachedObjectID Then
                         Try
                             If Not _Screenplay.FileIsReadOnly AndAlso Not LocationObject.Delete(Reason) Then
                                 ShowMessage("Unable to delete the attachment due to: " & Reason, vbOKOnly)
@@ -409,7 +553,7 @@ Partial Public Class frmMain
             Do While CardObjectsToCheck
                 CardObjectsToCheck = False
                 For Each CardObject As SceneCardObject In _Screenplay.SceneCardObjects
-                    If CardObject.AttachedObjectID = AttachedObject._AttachedObject.AttachedObjectID Then
+                    If CardObject.AttachedObjectID = AttachedObject.Attachment.AttachedObjectID Then
                         Try
                             If Not _Screenplay.FileIsReadOnly AndAlso Not CardObject.Delete(Reason) Then
                                 ShowMessage("Unable to delete the attachment due to: " & Reason, vbOKOnly)
@@ -449,19 +593,19 @@ Partial Public Class frmMain
             ' the attachment stays.
             Try
                 If Not _Screenplay.FileIsReadOnly Then
-                    If Not AttachedObject._AttachedObject.Delete(Reason) Then
+                    If Not AttachedObject.Attachment.Delete(Reason) Then
                         ShowMessage("Unable to delete the attachment due to: " & Reason, vbOKOnly)
                         Exit Sub
                     End If
                 End If
-                _Screenplay.AttachedObjects.Remove(AttachedObject._AttachedObject)
+                _Screenplay.AttachedObjects.Remove(AttachedObject.Attachment)
                 pnlGeneralNotes.Controls.Remove(AttachedObject)
                 AttachedObject.Dispose()
             Catch ex As Exception
                 With frmError
                     .SerialNumber = My.Settings.SerialNumber
                     .FileName = _Screenplay.Database.ConnectionString
-                    .ErrorMessage = "Error deleting attached object " & AttachedObject._AttachedObject.AttachedObjectID & "."
+                    .ErrorMessage = "Error deleting attached object " & AttachedObject.Attachment.AttachedObjectID & "."
                     .ex = ex
                     .ShowDialog()
                 End With
@@ -546,7 +690,7 @@ Partial Public Class frmMain
                         Try
                             If Not _Screenplay.FileIsReadOnly Then
                                 If Not CharacterObject.Save(Reason) Then
-                                    ShowMessage("Unable to save the attachment due to: " & Reason, vbOKOnly)
+                                    ShowMessage("Unable to save the attachment due to: " & Reason, 1)
                                     Exit Sub
                                 End If
                             End If
@@ -569,7 +713,7 @@ Partial Public Class frmMain
                 Try
                     If Not _Screenplay.FileIsReadOnly Then
                         If Not _CharacterInEdit.CharacterObjects(e.RowIndex \ 2).Save(Reason) Then
-                            ShowMessage("Unable to save the attachment due to: " & Reason, vbOKOnly)
+                            ShowMessage("Unable to save the attachment due to: " & Reason, 1)
                             Exit Sub
                         End If
                     End If

@@ -42,11 +42,11 @@ Partial Public Class frmMain
                 Exit Sub
             End If
             Dim msg As String = String.Empty
-            For Each co As AttachedObject In _Screenplay.AttachedObjects
+            For Each co As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
                 If co.AttachedObjectID = _CharacterInEdit.CharacterObjects(e.RowIndex \ 2).AttachedObjectID Then
                     ' The attachment is written to the temp folder under its own file name, so
                     ' that Process.Start can pick the program registered for its extension.
-                    Dim FileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\"
+                    Dim FileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar
                     ' Stored names may use either separator. If neither is present, LastIndexOf
                     ' returns -1, the start becomes 0 and the whole name is kept.
                     If co.FileName.Contains("/") Then
@@ -115,7 +115,7 @@ Partial Public Class frmMain
             Select Case e.ColumnIndex
                 Case 0
                     If e.RowIndex Mod 2 = 0 Then
-                        For Each ato As AttachedObject In _Screenplay.AttachedObjects
+                        For Each ato As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
                             If ato.AttachedObjectID = co.AttachedObjectID Then
                                 ' ObjectType 1 shows the stored thumbnail, and ObjectType 2 shows
                                 ' the icon of the associated program. Any other type leaves the
@@ -130,7 +130,7 @@ Partial Public Class frmMain
                                             ' a file that exists. A name with no dot makes
                                             ' Substring(-1) throw, and the inner Catch reports
                                             ' that.
-                                            Dim tfn As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & ato.FileName.Substring(ato.FileName.LastIndexOf("."))
+                                            Dim tfn As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar & "Test" & ato.FileName.Substring(ato.FileName.LastIndexOf("."))
                                             File.WriteAllText(tfn, "Something")
                                             Dim ic As Icon = Icon.ExtractAssociatedIcon(tfn)
                                             e.Value = ic.ToBitmap
@@ -160,7 +160,7 @@ Partial Public Class frmMain
                     End If
                 Case 1
                     If e.RowIndex Mod 2 = 0 Then
-                        For Each ato As AttachedObject In _Screenplay.AttachedObjects
+                        For Each ato As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
                             If ato.AttachedObjectID = co.AttachedObjectID Then
                                 e.Value = ato.Title
                                 Exit For
@@ -229,7 +229,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub grdCharacterAttachments_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles grdCharacterAttachments.DragDrop
         Try
-            Dim ic As AttachedObject = e.Data.GetData(GetType(AttachedObject).FullName)
+            Dim ic As ScreenplayClasses.AttachedObject = e.Data.GetData(GetType(ScreenplayClasses.AttachedObject).FullName)
             Dim msg As String = String.Empty
             Dim co As New CharacterObject
             co.AttachedObjectID = ic.AttachedObjectID
@@ -284,7 +284,7 @@ Partial Public Class frmMain
     Private Sub grdCharacterAttachments_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles grdCharacterAttachments.DragOver
         ' Only AttachedObject data gets the Link effect and the custom cursor. Other data keeps
         ' the None effect, so it cannot be dropped.
-        If e.Data.GetDataPresent(GetType(AttachedObject).FullName) Then
+        If e.Data.GetDataPresent(GetType(ScreenplayClasses.AttachedObject).FullName) Then
             e.Effect = DragDropEffects.Link
             Cursor.Current = AttachedObjectCursor
         End If
@@ -624,9 +624,9 @@ Partial Public Class frmMain
                 Exit Sub
             End If
             Dim msg As String = String.Empty
-            For Each iob As AttachedObject In _Screenplay.AttachedObjects
+            For Each iob As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
                 If iob.AttachedObjectID = _LocationInEdit.LocationObjects(e.RowIndex \ 2).AttachedObjectID Then
-                    Dim FileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\"
+                    Dim FileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar
                     If iob.FileName.Contains("/") Then
                         FileName &= iob.FileName.Substring(iob.FileName.LastIndexOf("/") + 1)
                     Else

@@ -295,8 +295,8 @@ LabelActivationCode:
             If sDataFilesPath <> String.Empty Then
 
                 'Add an ending backslash if needed
-                If Not sDataFilesPath.EndsWith("\") Then
-                    sDataFilesPath &= "\"
+                If Not sDataFilesPath.EndsWith(Path.DirectorySeparatorChar) Then
+                    sDataFilesPath &= Path.DirectorySeparatorChar
                 End If
 
                 'Is there a Save the Cat 2.0 application data file?
@@ -485,7 +485,7 @@ labelMasterFileNotFound:
         If iAnswer = DialogResult.No Then
             Dim odlgMasterFile As New OpenFileDialog
             odlgMasterFile.Title = "Select Your Save the Cat Master File"
-            odlgMasterFile.FileName = sMasterFileLocation.Substring(sMasterFileLocation.LastIndexOf("\") + 1)
+            odlgMasterFile.FileName = Path.GetFileName(sMasterFileLocation)
             odlgMasterFile.CheckFileExists = True
             odlgMasterFile.Multiselect = False
             odlgMasterFile.Filter = "STC Master Files (*.stcmf)|*.stcmf"
@@ -526,15 +526,15 @@ labelNewMasterFile:
                     sdlgFolder.AddExtension = True
 
                     sDefaultPath = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-                    If Not sDefaultPath.EndsWith("\") Then
-                        sDefaultPath &= "\"
+                    If Not sDefaultPath.EndsWith(Path.DirectorySeparatorChar) Then
+                        sDefaultPath &= Path.DirectorySeparatorChar
                     End If
 
                     sDefaultPath &= "Save The Cat"
                     If Directory.Exists(sDefaultPath) Then
-                        If File.Exists(sDefaultPath & "\" & sMasterFileLocation) Then
-                            If ShowMessage("It appears that a Save the Cat! master file already exists at " & vbCrLf & sDefaultPath & "\" & sMasterFileLocation & vbCrLf & vbCrLf & "Would you like to keep the existing file?", 2) = DialogResult.Yes Then
-                                sMasterFileLocation = sDefaultPath & "\" & sMasterFileLocation
+                        If File.Exists(sDefaultPath & Path.DirectorySeparatorChar & sMasterFileLocation) Then
+                            If ShowMessage("It appears that a Save the Cat! master file already exists at " & vbCrLf & sDefaultPath & Path.DirectorySeparatorChar & sMasterFileLocation & vbCrLf & vbCrLf & "Would you like to keep the existing file?", 2) = DialogResult.Yes Then
+                                sMasterFileLocation = sDefaultPath & Path.DirectorySeparatorChar & sMasterFileLocation
                                 My.Settings.MasterFileLocation = sMasterFileLocation
 
                                 My.Settings.Save()
@@ -547,7 +547,7 @@ labelNewMasterFile:
                     Try
 
                         Directory.CreateDirectory(sDefaultPath)
-                        sMasterFileLocation = sDefaultPath & "\" & sMasterFileLocation
+                        sMasterFileLocation = sDefaultPath & Path.DirectorySeparatorChar & sMasterFileLocation
                     Catch ex As Exception
                         sDefaultPath = My.Computer.FileSystem.SpecialDirectories.MyDocuments
                         sdlgFolder.InitialDirectory = sDefaultPath
@@ -595,8 +595,8 @@ labelNewMasterFile:
                 If sDataFilesPath <> String.Empty Then
 
                     'Add an ending backslash if needed
-                    If Not sDataFilesPath.EndsWith("\") Then
-                        sDataFilesPath &= "\"
+                    If Not sDataFilesPath.EndsWith(Path.DirectorySeparatorChar) Then
+                        sDataFilesPath &= Path.DirectorySeparatorChar
                     End If
 
                     'Is there a Save the Cat 2.0 application data file?
@@ -639,7 +639,7 @@ labelNewMasterFile:
 
 
                         Next
-                        Dim sUserScreenplayPath As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\"
+                        Dim sUserScreenplayPath As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & Path.DirectorySeparatorChar
                         Dim sScreenplayFileName As String = String.Empty
 
                         Dim dtScreenplays As DataTable = dsAppData.Tables("tblScreenplay")
@@ -753,12 +753,12 @@ labelNewMasterFile:
                                 Dim sStickys As String = rowScreenplay("GeneralNotes") & String.Empty
                                 Dim asStickys() As String = sStickys.Split(vbCrLf)
 
-                                Dim ssNote As StickyNote = Nothing
+                                Dim ssNote As ScreenplayClasses.StickyNote = Nothing
                                 Dim lStickyColumn As Int16 = -1
                                 Dim lStickyTop As Int16 = 20
                                 For lCounter As Integer = 0 To asStickys.Count - 1
                                     If asStickys(lCounter).Trim <> String.Empty Then
-                                        ssNote = New StickyNote
+                                        ssNote = New ScreenplayClasses.StickyNote
                                         ssNote.Title = "Scratch Pad"
                                         ssNote.Note = asStickys(lCounter).Trim(vbLf).Trim(vbCr)
                                         lStickyColumn += 1
@@ -785,7 +785,7 @@ labelNewMasterFile:
                                 '3. Logline
                                 Dim llLogline As New Logline
                                 llLogline.ScreenplayID = scrPlay.ScreenplayID
-                                llLogline.LoglineText = rowScreenplay("Logline")
+                                llLogline.Logline = rowScreenplay("Logline")
                                 llLogline.CurrentLoglineFlag = 1
                                 If llLogline.InsertNewRecord(scrDatabase, sNotes) Then
                                     scrPlay.Loglines.Add(llLogline)
@@ -828,9 +828,9 @@ labelNewMasterFile:
                                 'Now spin through the SceneCards
                                 'Get the SceneCard data in the dsScreenplay data set
                                 Dim dtSceneCard As DataTable = dsScreenplay.Tables("tblSceneCard")
-                                Dim sceneCard As SceneCard = Nothing
+                                Dim sceneCard As ScreenplayClasses.SceneCard = Nothing
                                 For Each scene As Object In dtSceneCard.Rows
-                                    sceneCard = New SceneCard
+                                    sceneCard = New ScreenplayClasses.SceneCard
                                     sceneCard.SceneCardID = scene("SceneCardID")
                                     sceneCard.ScreenplayID = scrPlay.ScreenplayID
                                     sceneCard.Heading = scene("Heading") & String.Empty
@@ -1041,7 +1041,7 @@ labelNewMasterFile:
                                     Else
                                         sceneSetup.SceneCardID = scene("SceneCardID")
                                     End If
-                                    sceneSetup.Setup = scene("Setup")
+                                    sceneSetup.SceneSetup = scene("Setup")
                                     If IsDBNull(scene("ScenePayoffID")) Then
                                         sceneSetup.ScenePayoffID = 0
                                     Else
@@ -1066,7 +1066,7 @@ labelNewMasterFile:
                                     Else
                                         scenePayoff.SceneCardID = scene("SceneCardID")
                                     End If
-                                    scenePayoff.Payoff = scene("Payoff")
+                                    scenePayoff.ScenePayoff = scene("Payoff")
                                     scenePayoff.InsertNewRecordWithID(scenePayoff.ScenePayoffID, scrDatabase, sNotes)
 
                                     scrPlay.ScenePayoffs.Add(scenePayoff)
@@ -1252,7 +1252,7 @@ labelOpendMasterFile:
 
                 Dim wcTest As New System.Net.WebClient
 
-                stream = wcTest.OpenRead("http://updates.vendor.example/CurrentWindowsVersion.htm")
+                stream = wcTest.OpenRead(My.Settings.CurrentWindowsVersionUrl)
 
                 Dim reader As New StreamReader(stream)
 
@@ -1293,7 +1293,7 @@ labelOpendMasterFile:
                 Dim fsSTCF As FileStream
 
                 bytFiles = rmSampleFiles.GetObject("Spider_Man_2")
-                Dim sSampleFilePath As String = My.Settings.MasterFileLocation.Substring(0, My.Settings.MasterFileLocation.LastIndexOf("\")) & "\Spider-Man 2.stcsf"
+                Dim sSampleFilePath As String = Path.Combine(Path.GetDirectoryName(My.Settings.MasterFileLocation), "Spider-Man 2.stcsf")
                 fsSTCF = New FileStream(sSampleFilePath, FileMode.Create)
                 fsSTCF.Write(bytFiles, 0, bytFiles.length)
                 fsSTCF.Close()
@@ -1306,7 +1306,7 @@ labelOpendMasterFile:
                 frmMN.Show()
 
                 bytFiles = rmSampleFiles.GetObject("How_to_Train_Your_Dragon")
-                sSampleFilePath = My.Settings.MasterFileLocation.Substring(0, My.Settings.MasterFileLocation.LastIndexOf("\")) & "\How to Train Your Dragon.stcsf"
+                sSampleFilePath = Path.Combine(Path.GetDirectoryName(My.Settings.MasterFileLocation), "How to Train Your Dragon.stcsf")
                 fsSTCF = New FileStream(sSampleFilePath, FileMode.Create)
                 fsSTCF.Write(bytFiles, 0, bytFiles.length)
                 fsSTCF.Close()
@@ -1321,7 +1321,7 @@ labelOpendMasterFile:
                 My.Settings.SampleFilesShown = True
                 My.Settings.Save()
 
-                Dim oPath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\SaveTheCat3WindowsUserGuide.pdf"
+                Dim oPath As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, "SaveTheCat3WindowsUserGuide.pdf")
 
                 'Load the user guide
                 Dim objData As New ResourceManager("SaveTheCat.Tutorial", GetType(My.Resources.LicenseAgreement).Assembly)

@@ -18,6 +18,13 @@ Public Class AttachedObject
     Private _Title As String
     Private _Description As String
     Private _TextDescription As String
+    ''' <summary>
+    ''' The two views of an image attachment, as CurrentView stores them.
+    ''' </summary>
+    Public Enum Views As Short
+        Thumbnail = 1
+        FullImage = 2
+    End Enum
     Private _ObjectType As Short
     Private _CurrentView As Short
     Private _FileName As String

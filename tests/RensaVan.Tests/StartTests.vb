@@ -1,0 +1,301 @@
+Imports System.Reflection
+Imports System.Data.SQLite
+Imports System.Windows.Forms
+Imports RensaVan
+
+' The start (frmStartup, frmActivation, the master file) and the story windows (frmMain: new, open,
+' recent files, edit, layout, close), through the program's own handlers. Timer ticks answer the
+' windows the handlers open, as a user would.
+<Collection("Windows")>
+Public Class StartTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "rv-start-" & Guid.NewGuid.ToString("N"))).FullName
+    Private ReadOnly _answers As New Queue(Of String)
+    Private ReadOnly _messages As New List(Of String)
+    Private ReadOnly _errors As New List(Of String)
+    Private ReadOnly _seen As New List(Of Form)
+    ' What the user does in the activation dialog, each time it shows.
+    Private ReadOnly _activation As New Queue(Of Action(Of frmActivation))
+    Private WithEvents _timer As New Timer With {.Interval = 100}
+    Private ReadOnly _formsBefore As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
+    Private ReadOnly Settings As RensaVan.My.MySettings = RensaVan.My.MySettings.Default
+
+    Public Sub New()
+        SaveTheCatMain.gbDemo = False
+        Settings.CallUpgrade = False
+        Settings.Version4UpgradeShown = True
+        Settings.ShowedHowToVideo = True
+        Settings.SampleFilesShown = True
+        Settings.NextCheckForUpdates = Nothing
+        Settings.SerialNumber = ""
+        Settings.ActivationCode = ""
+        Settings.AgreedToLicense = "YES"
+        _timer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _timer.Stop()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Except(_formsBefore).ToList()
+            f.Dispose()
+        Next
+    End Sub
+
+    ' Messages are read and answered with OK or Yes, the licence is accepted, the activation dialog
+    ' does what the test queued, a file dialog takes the next queued path and an error is noted.
+    Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If _seen.Contains(f) OrElse Not f.Visible Then Continue For
+            If TypeOf f Is frmMessage Then
+                _messages.Add(CType(f, frmMessage).lblMessage.Text)
+                f.DialogResult = If(CType(f, frmMessage).cmdYes.Visible, DialogResult.Yes, DialogResult.OK)
+            ElseIf TypeOf f Is frmError Then
+                _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
+                f.DialogResult = DialogResult.Cancel
+            ElseIf TypeOf f Is frmBrowser AndAlso f.Modal Then
+                CType(f, frmBrowser).cmdAccept.PerformClick()
+            ElseIf TypeOf f Is frmActivation AndAlso _activation.Count > 0 Then
+                _seen.Add(f)
+                _activation.Dequeue()(CType(f, frmActivation))
+            ElseIf f.GetType().Name = "MessageBoxForm" Then
+                _seen.Add(f)
+                _messages.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                Dim answer As String = _answers.Dequeue()
+                f.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = answer).PerformClick()
+            ElseIf f.GetType().Name = "DialogForm" AndAlso _answers.Count > 0 Then
+                Dim dialog As FileDialog = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+                Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
+                CType(field("fileNameComboBox"), ComboBox).Text = _answers.Dequeue()
+                CType(field("openSaveButton"), Button).PerformClick()
+            End If
+        Next
+    End Sub
+
+    ' A master file and user as frmStartup makes them after Demo.
+    Private Function NewUser(name As String) As UserClasses.UserInformation
+        Dim master As String = Path.Combine(_dir, name & ".stcmf")
+        File.WriteAllBytes(master, RensaVan.My.Resources.Databases.SaveTheCatUserData)
+        Dim db As New SQLiteConnection("data source=" & master)
+        db.Open()
+        Dim user As New UserClasses.UserInformation With {.Database = db, .FirstName = "Ann"}
+        Dim err As String = ""
+        Assert.True(user.InsertNewRecord(db, err), err)
+        Assert.True(user.CreateDefaultColorCodes(err), err)
+        Settings.MasterFileLocation = master
+        Settings.Save()
+        Return user
+    End Function
+
+    Private Function NewMain() As frmMain
+        Dim frm As New frmMain With {.UserInformation = NewUser("Master" & _formsBefore.Count)}
+        frm.Show()
+        Return frm
+    End Function
+
+    ' A new story through File > New.
+    Private Function NewStory(frm As frmMain, name As String) As String
+        Dim story As String = Path.Combine(_dir, name & ".stcsf")
+        _answers.Enqueue(story)
+        frm.menuFNew.PerformClick()
+        Assert.Empty(_errors)
+        Return story
+    End Function
+
+    ' The start as the program runs it, up to the main window it opens last.
+    Private Function RunStartup() As frmStartup
+        Settings.Save()
+        Dim frm As New frmStartup
+        frm.Show()
+        Dim deadline As Date = Date.Now.AddSeconds(20)
+        Do Until Application.OpenForms.OfType(Of frmMain)().Any() OrElse Date.Now > deadline
+            Application.DoEvents()
+        Loop
+        Return frm
+    End Function
+
+    Private Shared Function StoredWindowState(story As String) As String
+        Using db As New SQLiteConnection("data source=" & story)
+            db.Open()
+            Return New SQLiteCommand("SELECT WindowState FROM Screenplay", db).ExecuteScalar().ToString()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub FirstStartWithDemoMakesTheMasterFileAndOpensTheSampleStories()
+        Dim folder As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "Save The Cat")
+        Dim master As String = Path.Combine(folder, "STCMasterFile.stcmf")
+        Dim made As String() = {master, Path.Combine(folder, "Spider-Man 2.stcsf"), Path.Combine(folder, "How to Train Your Dragon.stcsf")}.Where(Function(f) Not File.Exists(f)).ToArray()
+        Settings.AgreedToLicense = ""
+        Settings.MasterFileLocation = ""
+        Settings.SampleFilesShown = False
+        _activation.Enqueue(Sub(a) a.cmdDemo.PerformClick())
+        Dim startup As frmStartup = RunStartup()
+        Dim deadline As Date = Date.Now.AddSeconds(20)
+        Do While Application.OpenForms.OfType(Of frmMain)().Count < 2 AndAlso Date.Now < deadline
+            Application.DoEvents()
+        Loop
+        Try
+            Assert.Empty(_errors)
+            Assert.True(SaveTheCatMain.gbDemo)
+            Assert.Equal("YES", Settings.AgreedToLicense)
+            Assert.Equal(Date.Today.AddDays(30), Settings.NextCheckForUpdates)
+            Assert.Equal(master, Settings.MasterFileLocation)
+            Assert.NotEmpty(startup.UserInformation.ColorCodes)
+            Assert.Equal({"How to Train Your Dragon.stcsf", "Spider-Man 2.stcsf"}, Application.OpenForms.OfType(Of frmMain)().Select(Function(f) Path.GetFileName(f.FileName)).OrderBy(Function(n) n).ToArray())
+            Assert.Contains(Application.OpenForms.Cast(Of Form)(), Function(f) TypeOf f Is frmBrowser AndAlso f.Text.Contains("Tutorial"))
+        Finally
+            For Each f As frmMain In Application.OpenForms.OfType(Of frmMain)().ToList()
+                f.Dispose()
+            Next
+            startup.UserInformation.Database.Close()
+            For Each f As String In made
+                File.Delete(f)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OnlineActivationIsRefusedAndTheDialogComesBack()
+        Try
+            Dim server As New StandInServer.StandIn(8731, _dir)
+            server.Start()
+        Catch ex As Exception
+            ' The stand-in of the start command already listens there.
+        End Try
+        NewUser("Master")
+        _activation.Enqueue(Sub(a)
+                                a.txtSerialNumber.Text = "STC30" : a.txtSN2.Text = "AAAAA" : a.txtSN3.Text = "BBBBB"
+                                a.txtSN4.Text = "CCCCC" : a.txtSN5.Text = "DDDDD"
+                                a.cmdActivate.PerformClick()
+                            End Sub)
+        _activation.Enqueue(Sub(a) a.cmdDemo.PerformClick())
+        RunStartup()
+        Assert.Empty(_activation)
+        Assert.NotEmpty(_messages)
+        Assert.Equal("", Settings.SerialNumber)
+        Assert.True(SaveTheCatMain.gbDemo)
+        Assert.Equal("", Application.OpenForms.OfType(Of frmMain)().Single().FileName)
+    End Sub
+
+    <Fact>
+    Public Sub EmailActivationRefusesAWrongCode()
+        NewUser("Master")
+        _activation.Enqueue(Sub(a)
+                                a.optEmail.PerformClick()
+                                a.txtEmailSerialNumber.Text = "STC30" : a.txtEmailSerial2.Text = "AAAAA" : a.txtEmailSerial3.Text = "BBBBB"
+                                a.txtEmailSerial4.Text = "CCCCC" : a.txtEmailSerial5.Text = "DDDDD"
+                                a.txtActivationCode.Text = "12345"
+                                a.cmdActivateEmail.PerformClick()
+                            End Sub)
+        _activation.Enqueue(Sub(a)
+                                Assert.Equal("12345", a.txtActivationCode.Text)
+                                a.cmdDemo.PerformClick()
+                            End Sub)
+        RunStartup()
+        Assert.Empty(_activation)
+        Assert.Contains("The Activation Code you entered is incorrect.", _messages)
+        Assert.Equal("", Settings.ActivationCode)
+    End Sub
+
+    <Fact>
+    Public Sub MovedMasterFileIsPickedWhenTheStartMissesIt()
+        NewUser("Moved")
+        Dim moved As String = Settings.MasterFileLocation
+        Settings.MasterFileLocation = Path.Combine(_dir, "gone", "Master.stcmf")
+        _activation.Enqueue(Sub(a) a.cmdDemo.PerformClick())
+        _answers.Enqueue("No")
+        _answers.Enqueue(moved)
+        Dim startup As frmStartup = RunStartup()
+        Assert.Contains(_messages, Function(m) m IsNot Nothing AndAlso m.Contains("Unable to find your Save the Cat master file"))
+        Assert.Equal(moved, Settings.MasterFileLocation)
+        Assert.Equal("Ann", startup.UserInformation.FirstName)
+    End Sub
+
+    <Fact>
+    Public Sub SecondLaunchHandsItsFileToTheEmptyWindow()
+        Dim frm As frmMain = NewMain()
+        Dim story As String = NewStory(frm, "Handed")
+        frm.mnuFClose.PerformClick()
+        Dim args As New ObjectModel.ReadOnlyCollection(Of String)({story})
+        GetType(Microsoft.VisualBasic.ApplicationServices.WindowsFormsApplicationBase).GetMethod("OnStartupNextInstance", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .Invoke(RensaVan.My.MyProject.Application, {New Microsoft.VisualBasic.ApplicationServices.StartupNextInstanceEventArgs(args, True)})
+        Assert.Equal(story, frm.FileName)
+        Assert.True(frm.lblCloseScreenplay.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub NewStoryOpensAndItsWindowStateIsWrittenAtClose()
+        Dim frm As frmMain = NewMain()
+        Dim story As String = NewStory(frm, "Heist")
+        Assert.Equal(story, frm.FileName)
+        Assert.Equal(15, frm.Screenplay.Beats.Count)
+        Assert.Equal(30, frm.grdBeats.RowCount)
+        Assert.True(frm.menuView.Available)
+        frm.mnuFClose.PerformClick()
+        Assert.Equal(If(frm.WindowState = FormWindowState.Maximized, "2", "1") & "01111", StoredWindowState(story))
+    End Sub
+
+    <Fact>
+    Public Sub RecentFilesKeepTheNewestFirst()
+        Dim frm As frmMain = NewMain()
+        Dim stories As String() = {NewStory(frm, "A"), NewStory(frm, "B"), NewStory(frm, "C"), NewStory(frm, "D"), NewStory(frm, "E")}
+        For Each f As frmMain In Application.OpenForms.OfType(Of frmMain)().Where(Function(m) m IsNot frm).ToList()
+            f.Dispose()
+        Next
+        Assert.Equal({stories(4), stories(3), stories(2), stories(1)}, {Settings.MostRecentFile1, Settings.MostRecentFile2, Settings.MostRecentFile3, Settings.MostRecentFile4})
+        frm.mnuFClose.PerformClick()
+        frm.menuORF3.PerformClick()
+        Assert.Equal(stories(2), frm.FileName)
+        Assert.Equal({stories(2), stories(4), stories(3), stories(1)}, {frm.menuORF1.Text, frm.menuORF2.Text, frm.menuORF3.Text, frm.menuORF4.Text})
+        frm.menuORClearList.PerformClick()
+        Assert.False(frm.menuORF1.Available)
+        Assert.Equal("", Settings.MostRecentFile1)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheStoryEmptiesTheWindow()
+        Dim frm As frmMain = NewMain()
+        NewStory(frm, "Closed")
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.lblCloseScreenplay, {EventArgs.Empty})
+        Assert.Equal("", frm.FileName)
+        Assert.Null(frm.Screenplay)
+        Assert.False(frm.menuView.Available)
+        Assert.False(frm.splLogline.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub TitleLoglineGenreAndPageCountEditsAreSaved()
+        Dim frm As frmMain = NewMain()
+        Dim story As String = NewStory(frm, "Edited")
+        frm.txtTitle.Text = "The Heist"
+        frm.txtLogline.Text = "A crew robs a vault."
+        frm.txtPageCount.Text = "95"
+        frm.cmbGenre.Text = frm.cmbGenre.Items(1).ToString
+        frm.ActiveControl = frm.txtTitle
+        frm.ActiveControl = frm.txtPageCount
+        frm.ActiveControl = frm.txtLogline
+        frm.mnuFClose.PerformClick()
+        frm.FileName = story
+        Assert.Equal("The Heist", frm.Screenplay.ScreenplayTitle)
+        Assert.Equal("A crew robs a vault.", frm.Screenplay.CurrentLogline.Logline)
+        Assert.Equal(95, frm.Screenplay.PageCount)
+        Assert.Equal(frm.cmbGenre.Items(1).ToString, frm.Screenplay.Genre)
+        Assert.Equal("The Heist", frm.txtTitle.Text)
+        Assert.Equal("95", frm.txtPageCount.Text)
+    End Sub
+
+    <Fact>
+    Public Sub HiddenSectionStaysHiddenAfterReopening()
+        Dim frm As frmMain = NewMain()
+        Dim story As String = NewStory(frm, "Hidden")
+        frm.mnuVHideBeats.PerformClick()
+        Assert.True(frm.splBeats.Panel1Collapsed)
+        frm.mnuFClose.PerformClick()
+        frm.FileName = story
+        Assert.True(frm.splBeats.Panel1Collapsed)
+        Assert.Equal("Show Beats", frm.mnuVHideBeats.Text)
+        frm.mnuVHideBeats.PerformClick()
+        Assert.False(frm.splBeats.Panel1Collapsed)
+    End Sub
+
+End Class
