@@ -51,16 +51,15 @@ Partial Public Class BigSceneCard
     End Sub
 
     ''' <summary>
-    ''' Page Down and Page Up go to the next and previous card, as in the board's cards; Escape
-    ''' closes the card.
+    ''' Page Down and Page Up go to the next and previous card, as on the board's cards.
     ''' </summary>
-    Private Sub BigSceneCard_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub BigSceneCard_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.PageDown AndAlso lblCardNext.Visible Then lblCardNext_Click(lblCardNext, e)
         If e.KeyCode = Keys.PageUp AndAlso lblCardPrevious.Visible Then lblCardPrevious_Click(lblCardPrevious, e)
     End Sub
 
-    Private Sub BigSceneCard_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
-        If e.KeyChar = ChrW(Keys.Escape) Then lblCloseBigSceneCard_Click(lblCloseBigSceneCard, e)
+    Private Sub BigSceneCard_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode = Keys.Escape Then lblCloseBigSceneCard_Click(lblCloseBigSceneCard, e)
     End Sub
 
     Private Sub lblCharacters_Click(sender As Object, e As EventArgs) Handles lblCharacters.Click, lblSetups.Click, lblPayoffs.Click

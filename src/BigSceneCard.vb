@@ -113,7 +113,7 @@ Partial Public Class BigSceneCard
 
     ''' <summary>
     ''' The tab the next SceneCard assignment opens: 1 Notes, 2 Set-ups, 3 Pay-offs, 4 Characters,
-    ''' 5 Attachments, 6 Script; 0 keeps the tab shown.
+    ''' 5 Attachments, 6 Script; 0 keeps the tab shown (Notes on a new card).
     ''' </summary>
     Public Property SelectedTabID() As Int16
         Get
@@ -177,6 +177,7 @@ Partial Public Class BigSceneCard
                 SetupScript()
 
                 Dim Tabs() As RadioButton = {optNotes, optSetups, optPayoffs, optCharacters, optAttachments, optScript}
+                If _SelectedTab Is Nothing AndAlso _SelectedTabID = 0 Then _SelectedTabID = 1
                 If _SelectedTabID > 0 Then
                     Tabs(_SelectedTabID - 1).Checked = True
                     _SelectedTabID = 0

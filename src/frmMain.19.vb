@@ -15,7 +15,7 @@ Partial Public Class frmMain
     ''' card flagged DrawSceneCardFooter.
     ''' </summary>
     Private Sub mnuRCSAveryBusinessCards_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuRCSAveryBusinessCards.Click
-        Dim srcNew As SceneCard 'Holds an intermediate scene card 
+        Dim srcNew As ScreenplayClasses.SceneCard 'Holds an intermediate scene card 
         Dim strNotesLeft As String 'Holds text not yet printed
         Dim rptR As rptAveryBusinessCards 'Runs on a single card to determine how much text it will take
         Dim shtLastIndex As Int16 = 0 'Last character index in the string above
@@ -28,19 +28,19 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        Dim colNewCards As New List(Of SceneCard) 'A collection to hold the new cards to print
-        Dim colSRCs As New List(Of SceneCard) 'A collection used to create a set of report pages
+        Dim colNewCards As New List(Of ScreenplayClasses.SceneCard) 'A collection to hold the new cards to print
+        Dim colSRCs As New List(Of ScreenplayClasses.SceneCard) 'A collection used to create a set of report pages
 
         Try
             'Get all the scene cards, reformatted to fit on pages:
-            Dim src As SceneCard
+            Dim src As ScreenplayClasses.SceneCard
             Dim strDescriptionLength As String = String.Empty
             Dim strDescriptionLeft As String 'Holds the description until we know how much space it is going to take
             Dim strCharacterLeft As String
             Dim fDescriptionFits As Boolean
             Dim blnEnough As Boolean = False
 
-            Dim src2Use As List(Of SceneCard) = Nothing
+            Dim src2Use As List(Of ScreenplayClasses.SceneCard) = Nothing
             ' The big-scene view always prints SceneCards, whatever the board view.
             If _Screenplay.BigSceneView = CommonEnumerations.NoYes.Yes Then
                 src2Use = _Screenplay.SceneCards
@@ -53,9 +53,9 @@ Partial Public Class frmMain
                 End Select
             End If
 
-            For Each srcOrig As SceneCard In src2Use
+            For Each srcOrig As ScreenplayClasses.SceneCard In src2Use
                 fDescriptionFits = True
-                src = New SceneCard
+                src = New ScreenplayClasses.SceneCard
                 ' This is written onto the screenplay's own card before the copy is made. srcOrig
                 ' then holds the list for the restores made at each spill.
                 srcOrig.CharactersInSceneDescription = CharactersDescriptionForScene(srcOrig)
@@ -125,7 +125,7 @@ Partial Public Class frmMain
                         ' The card goes into colNewCards by reference. The next card works on a
                         ' fresh copy, so later edits do not reach the card already queued.
                         colNewCards.Add(src)
-                        srcNew = New SceneCard
+                        srcNew = New ScreenplayClasses.SceneCard
                         src.Copy(srcNew)
                         src = srcNew
                         ' The continuation starts just after the last period kept, so it may begin
@@ -158,7 +158,7 @@ Partial Public Class frmMain
                         End If
                         fDescriptionFits = False
 
-                        srcNew = New SceneCard
+                        srcNew = New ScreenplayClasses.SceneCard
                         src.Copy(srcNew)
                         ' src still points to the card already added to colNewCards, so these
                         ' clear that card. The copy made just above keeps the notes and characters
@@ -170,7 +170,7 @@ Partial Public Class frmMain
                     Else 'Could still fit the notes on this card
                         ' The notes stay on this card. The card is not queued yet, because the
                         ' notes pass below decides where it ends.
-                        srcNew = New SceneCard
+                        srcNew = New ScreenplayClasses.SceneCard
                         src.Copy(srcNew)
                         src = srcNew
                     End If
@@ -202,8 +202,8 @@ Partial Public Class frmMain
                             colSRCs.Add(src)
                             rptR.Screenplay = _Screenplay
                             rptR.Scenes = colSRCs
-                            rptR.IncludeNotes = mnuRCSI3IncludeNotes.Checked
-                            rptR.IncludeCharacters = mnuRCSI3IncludeCharacters.Checked
+                            rptR.IncludeNotes = mnuRCSBIncludeNotes.Checked
+                            rptR.IncludeCharacters = mnuRCSBIncludeCharacters.Checked
                             rptR.Run()
 
                             If (fDescriptionFits And rptR.NotesBottom > 1.28) Or (fDescriptionFits = False And rptR.NotesBottom > 1.85) Then
@@ -228,7 +228,7 @@ Partial Public Class frmMain
                                     shtExtendedSceneCount += CType(1, Int16)
                                     src.ExtendedSceneCount = shtExtendedSceneCount
                                     colNewCards.Add(src)
-                                    srcNew = New SceneCard
+                                    srcNew = New ScreenplayClasses.SceneCard
                                     src.Copy(srcNew)
                                     src.CharactersInSceneDescription = String.Empty
                                     src = srcNew
@@ -236,7 +236,7 @@ Partial Public Class frmMain
                                     src.Notes = String.Empty
 
                                 Else 'Could still fit the characters on this card
-                                    srcNew = New SceneCard
+                                    srcNew = New ScreenplayClasses.SceneCard
                                     src.Copy(srcNew)
                                     src = srcNew
                                 End If
@@ -251,8 +251,8 @@ Partial Public Class frmMain
                                         colSRCs.Add(src)
                                         rptR.Screenplay = _Screenplay
                                         rptR.Scenes = colSRCs
-                                        rptR.IncludeNotes = mnuRCSI3IncludeNotes.Checked
-                                        rptR.IncludeCharacters = mnuRCSI3IncludeCharacters.Checked
+                                        rptR.IncludeNotes = mnuRCSBIncludeNotes.Checked
+                                        rptR.IncludeCharacters = mnuRCSBIncludeCharacters.Checked
                                         rptR.Run()
 
                                         If (fDescriptionFits And rptR.CharactersBottom > 1.28) Or (fDescriptionFits = False And rptR.CharactersBottom > 1.85) Then '1 + .1212 * linecount
@@ -290,7 +290,7 @@ Partial Public Class frmMain
                                             src.ExtendedSceneCount = shtExtendedSceneCount
                                         End If
                                         fDescriptionFits = False
-                                        srcNew = New SceneCard
+                                        srcNew = New ScreenplayClasses.SceneCard
                                         src.Copy(srcNew)
                                         src = srcNew
                                         src.Notes = String.Empty
@@ -327,7 +327,7 @@ Partial Public Class frmMain
                                 src.ExtendedSceneCount = shtExtendedSceneCount
                             End If
                             fDescriptionFits = False
-                            srcNew = New SceneCard
+                            srcNew = New ScreenplayClasses.SceneCard
                             src.Copy(srcNew)
                             src.CharactersInSceneDescription = String.Empty
                             src = srcNew
@@ -353,7 +353,7 @@ Partial Public Class frmMain
                         End If
                         fDescriptionFits = False
 
-                        srcNew = New SceneCard
+                        srcNew = New ScreenplayClasses.SceneCard
                         src.Copy(srcNew)
                         src.CharactersInSceneDescription = String.Empty
                         src = srcNew
@@ -361,7 +361,7 @@ Partial Public Class frmMain
                         src.Notes = String.Empty
                     Else 'Could still fit the characters on this card
 
-                        srcNew = New SceneCard
+                        srcNew = New ScreenplayClasses.SceneCard
                         src.Copy(srcNew)
                         src = srcNew
                     End If
@@ -376,8 +376,8 @@ Partial Public Class frmMain
                             colSRCs.Add(src)
                             rptR.Screenplay = _Screenplay
                             rptR.Scenes = colSRCs
-                            rptR.IncludeNotes = mnuRCSI3IncludeNotes.Checked
-                            rptR.IncludeCharacters = mnuRCSI3IncludeCharacters.Checked
+                            rptR.IncludeNotes = mnuRCSBIncludeNotes.Checked
+                            rptR.IncludeCharacters = mnuRCSBIncludeCharacters.Checked
                             rptR.Run()
 
                             If (fDescriptionFits And rptR.CharactersBottom > 1.28) Or (fDescriptionFits = False And rptR.CharactersBottom > 1.85) Then '1 + .1212 * linecount
@@ -406,7 +406,7 @@ Partial Public Class frmMain
                                 src.ExtendedSceneCount = shtExtendedSceneCount
                             End If
                             fDescriptionFits = False
-                            srcNew = New SceneCard
+                            srcNew = New ScreenplayClasses.SceneCard
                             src.Copy(srcNew)
                             src = srcNew
                             src.Description = String.Empty
@@ -460,7 +460,7 @@ Partial Public Class frmMain
             Dim sngVerticalPlacement As Single = 0
             Dim cc As ColorCode
 
-            For Each src As SceneCard In colNewCards
+            For Each src As ScreenplayClasses.SceneCard In colNewCards
                 'If we have completed a scene card, draw the lines over it:
                 If src.DrawSceneCardFooter Then
                     intPageCounter = CType(intCardCounter \ 10, Integer)
@@ -597,6 +597,20 @@ Partial Public Class frmMain
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' The characters of a scene for the card reports, one line each (lines end in vbLf, where
+    ''' the business cards cut them): the name, then the character's part in this scene if any.
+    ''' </summary>
+    Private Function CharactersDescriptionForScene(ByVal Scene As ScreenplayClasses.SceneCard) As String
+        Dim strLines As New List(Of String)
+        For Each objCharacter As ScreenplayClasses.SceneCardCharacter In Scene.SceneCardCharacters
+            Dim strLine As String = _Screenplay.GetCharacterForCharacterID(objCharacter.CharacterID).CharacterName
+            If Not String.IsNullOrEmpty(objCharacter.Description) Then strLine &= ": " & objCharacter.Description
+            strLines.Add(strLine)
+        Next
+        Return String.Join(vbLf, strLines)
+    End Function
 
 #End Region 'Methods
 

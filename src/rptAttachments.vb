@@ -1,6 +1,11 @@
 Imports System.IO
 
 Public Class rptAttachments
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
     Public Screenplay As ScreenplayClasses.Screenplay
     Public Attachments As List(Of Object)
     Dim _RowCounter As Integer = 0

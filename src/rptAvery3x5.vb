@@ -4,6 +4,11 @@ Imports System.Collections.Generic
 Partial Public Class rptAvery3x5
     Inherits DataDynamics.ActiveReports.ActiveReport
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
     Public Screenplay As ScreenplayClasses.Screenplay
     Public Scenes As New List(Of ScreenplayClasses.SceneCard)
     Dim _RowCounter As Short = 0

@@ -1,6 +1,11 @@
 Imports DataDynamics.ActiveReports
 Imports System.IO
 Public Class rptCharacterBiographies
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
     Public Screenplay As ScreenplayClasses.Screenplay
 
     Private _RowCounter As Integer = 0

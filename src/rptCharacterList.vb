@@ -1,5 +1,10 @@
 Imports RensaVan.ScreenplayClasses
 Public Class rptCharacterList
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
     Public Screenplay As Screenplay
     Private _RowCounter As Integer = 0
     Private _CurrentCharacter As Character

@@ -4,9 +4,9 @@ Imports RensaVan.ScreenplayClasses
 
 Partial Public Class rptIndividual3x5
     Public Screenplay As Screenplay
-    Public Scenes As New List(Of SceneCard)
+    Public Scenes As New List(Of ScreenplayClasses.SceneCard)
     Private _RowCounter As Int16 = 0
-    Private _CurrentScene As SceneCard
+    Private _CurrentScene As ScreenplayClasses.SceneCard
     Public IncludeNotes As Boolean
     Public IncludeCharacters As Boolean
 
@@ -37,7 +37,7 @@ Partial Public Class rptIndividual3x5
     Private Sub rptIndividual3x5_FetchData(ByVal sender As Object, ByVal eArgs As FetchEventArgs) _
         Handles Me.FetchData
 
-        Dim scene As SceneCard
+        Dim scene As ScreenplayClasses.SceneCard
         ' Scenes is read by position through _RowCounter. Once it reaches Count the report ends,
         ' and an empty list ends it before any card prints.
         If (Scenes.Count = 0) Or (_RowCounter >= Scenes.Count) Then

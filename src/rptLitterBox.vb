@@ -1,5 +1,10 @@
 Public Class rptLitterBox
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
     Public Screenplay As ScreenplayClasses.Screenplay
     Private _RowCounter As Integer = 0
     Public Scenes As List(Of ScreenplayClasses.SceneCard)

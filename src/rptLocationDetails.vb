@@ -13,6 +13,11 @@ Imports System.IO
 Partial Public Class rptLocationDetails
     Inherits DataDynamics.ActiveReports.ActiveReport
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
     ''' <summary>
     ''' Must be set before the report runs, because every event reads it.
     ''' </summary>
@@ -63,7 +68,7 @@ Partial Public Class rptLocationDetails
         ' matched wins.
         For Each slo As SceneLocationObject In Screenplay.SceneLocationObjects
             If slo.SceneLocationID = _CurrentLocation.SceneLocationID And slo.PrimaryDisplayFlag = 1 Then
-                For Each co As AttachedObject In Screenplay.AttachedObjects
+                For Each co As ScreenplayClasses.AttachedObject In Screenplay.AttachedObjects
                     If co.AttachedObjectID = slo.AttachedObjectID Then
                         Select Case co.ObjectType
                             Case 1

@@ -61,7 +61,7 @@ Public Class rptLocationList
 
     For Each sceneLocationObject As SceneLocationObject In Me.Screenplay.SceneLocationObjects
       If sceneLocationObject.SceneLocationID = Me._CurrentLocation.SceneLocationID And sceneLocationObject.PrimaryDisplayFlag = 1 Then
-        For Each attachedObject As AttachedObject In Me.Screenplay.AttachedObjects
+        For Each attachedObject As ScreenplayClasses.AttachedObject In Me.Screenplay.AttachedObjects
           If attachedObject.AttachedObjectID = sceneLocationObject.AttachedObjectID Then
             Select Case attachedObject.ObjectType
               Case 1

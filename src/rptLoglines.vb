@@ -21,7 +21,7 @@ Public Class rptLoglines
         End If
 
         lblGenre.Text = Screenplay.Genre
-        txtLogline.Text = Screenplay.CurrentLogline.LoglineText
+        txtLogline.Text = Screenplay.CurrentLogline.Logline
 
     End Sub
 
@@ -40,7 +40,7 @@ Public Class rptLoglines
                 If log IsNot Screenplay.CurrentLogline Then
                     If index = _RowCounter Then
 
-                        txtOtherLogline.Text = log.LoglineText
+                        txtOtherLogline.Text = log.Logline
 
                         Exit For
                     End If

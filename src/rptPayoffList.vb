@@ -3,6 +3,11 @@ Imports DataDynamics.ActiveReports
 Public Class rptPayoffList
     Inherits DataDynamics.ActiveReports.ActiveReport
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
     Public Screenplay As ScreenplayClasses.Screenplay
     Private _RowCounter As Integer = 0
 
@@ -33,9 +38,9 @@ Public Class rptPayoffList
             Dim Payoff As ScreenplayClasses.ScenePayoff = Screenplay.ScenePayoffs(_RowCounter)
             ' An ID of zero or less means no linked scene, so only the payoff text is printed.
             If Payoff.SceneCardID > 0 Then
-                _Text = Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).PageNumber & ")" & vbCrLf & Payoff.bc
+                _Text = Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).PageNumber & ")" & vbCrLf & Payoff.ScenePayoff
             Else
-                _Text = Payoff.bc
+                _Text = Payoff.ScenePayoff
             End If
 
             Me.txtPayoff.Text = _Text
@@ -47,9 +52,9 @@ Public Class rptPayoffList
 
                 Dim _Text2 As String = String.Empty
                 If _Setup.SceneCardID > 0 Then
-                    _Text2 = Screenplay.GetSceneForSceneCardID(_Setup.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(_Setup.SceneCardID).PageNumber & ")" & vbCrLf & _Setup.bb
+                    _Text2 = Screenplay.GetSceneForSceneCardID(_Setup.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(_Setup.SceneCardID).PageNumber & ")" & vbCrLf & _Setup.SceneSetup
                 Else
-                    _Text2 = _Setup.bb
+                    _Text2 = _Setup.SceneSetup
                 End If
 
                 Me.txtSetup.Text = _Text2

@@ -1,4 +1,9 @@
 Partial Public Class rptSceneCardDetails
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
     Public Screenplay As ScreenplayClasses.Screenplay
     Public BoardSections As GeneralClasses.BoardSections
 

@@ -8,7 +8,7 @@ Imports SaveTheCat.StorageClasses
 Public Class rptSceneCardSummary
     Public Screenplay As Screenplay
     Dim _RowCounter As Integer = 0
-    Public Scenes As List(Of SceneCard)
+    Public Scenes As List(Of ScreenplayClasses.SceneCard)
     Public Filtering As String = String.Empty
     Public HidePageNumbers As Boolean = False
 
@@ -35,7 +35,7 @@ Public Class rptSceneCardSummary
             eArgs.EOF = True
             Exit Sub
         End If
-        Dim SC As SceneCard = Scenes(_RowCounter)
+        Dim SC As ScreenplayClasses.SceneCard = Scenes(_RowCounter)
         txtHeading.Text = SC.Heading
         txtDescription.Text = SC.Description
         txtEmotionalChange.Text = SC.EmotionalChange

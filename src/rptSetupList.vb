@@ -36,9 +36,9 @@ Public Class rptSetupList
 
         'setup moments
         If SceneSetup.SceneCardID > 0 Then
-            strSetup = Screenplay.GetSceneForSceneCardID(SceneSetup.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(SceneSetup.SceneCardID).PageNumber & ")" & vbCrLf & SceneSetup.SetupText
+            strSetup = Screenplay.GetSceneForSceneCardID(SceneSetup.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(SceneSetup.SceneCardID).PageNumber & ")" & vbCrLf & SceneSetup.SceneSetup
         Else
-            strSetup = SceneSetup.SetupText
+            strSetup = SceneSetup.SceneSetup
         End If
 
         txtSetup.Text = strSetup
@@ -55,9 +55,9 @@ Public Class rptSetupList
             Dim ScenePayoff As ScreenplayClasses.ScenePayoff = Screenplay.GetPayoffForPayoffID(SceneSetup.ScenePayoffID)
 
             If ScenePayoff.SceneCardID > 0 Then
-                strPayoff = Screenplay.GetSceneForSceneCardID(ScenePayoff.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(ScenePayoff.SceneCardID).PageNumber & ")" & vbCrLf & ScenePayoff.PayoffText
+                strPayoff = Screenplay.GetSceneForSceneCardID(ScenePayoff.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(ScenePayoff.SceneCardID).PageNumber & ")" & vbCrLf & ScenePayoff.ScenePayoff
             Else
-                strPayoff = ScenePayoff.PayoffText
+                strPayoff = ScenePayoff.ScenePayoff
             End If
 
             txtPayoff.Text = strPayoff

@@ -1,6 +1,11 @@
 Imports DataDynamics.ActiveReports
 
 Public Class rptShowScript
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
     Public Screenplay As ScreenplayClasses.Screenplay
     Public Paragraphs As List(Of GeneralClasses.ScriptParagraph)
     Private _CurrentParagraph As GeneralClasses.ScriptParagraph

@@ -12,6 +12,11 @@ Imports RensaVan.ScreenplayClasses
 ''' </summary>
 Public Class srptAttachments
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
     Public Screenplay As Screenplay
     Public CharacterAttachments As New List(Of CharacterObject)
     Public LocationAttachments As New List(Of SceneLocationObject)
@@ -160,7 +165,7 @@ Public Class srptAttachments
 
         Dim SourcePath As String = String.Empty
         Dim ExtractedImage As System.Drawing.Image
-        Dim wrkAttachedObject As AttachedObject
+        Dim wrkAttachedObject As ScreenplayClasses.AttachedObject
 
         wrkAttachedObject = Screenplay.GetAttachedObjectForAttachedObjectID(CInt(_CurrentAttachment.AttachedObjectID))
 

@@ -9,8 +9,13 @@ Imports RensaVan.ScreenplayClasses
 ''' SceneCard must be set before the report runs.
 ''' </summary>
 Public Class srptColorCoding
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
     Public Screenplay As Screenplay
-    Public SceneCard As SceneCard
+    Public SceneCard As ScreenplayClasses.SceneCard
 
     Private _RowCounter As Integer = 0
     Private _ColorsUsed As Int16 = 0

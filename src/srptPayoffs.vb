@@ -1,5 +1,10 @@
 Public Class srptPayoffs
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
     Public Screenplay As ScreenplayClasses.Screenplay
     Public SceneCard As ScreenplayClasses.SceneCard
     ''' <summary>
@@ -13,7 +18,7 @@ Public Class srptPayoffs
             Exit Sub
         Else
             Dim ScenePayoff As ScreenplayClasses.ScenePayoff = SceneCard.Payoffs.Item(_RowCounter)
-            Me.txtPayoff.Text = ScenePayoff.bc
+            Me.txtPayoff.Text = ScenePayoff.ScenePayoff
             Dim SceneSetup As ScreenplayClasses.SceneSetup = Me.Screenplay.GetSetupForPayoff(ScenePayoff.ScenePayoffID)
             If SceneSetup Is Nothing Then
                 Me.txtSetup.Text = "NO SET-UP"
@@ -22,9 +27,9 @@ Public Class srptPayoffs
                 ' A setup whose scene card ID is not above zero prints only its own text, with no
                 ' heading or page.
                 If SceneSetup.SceneCardID > 0 Then
-                    strSceneSetup = Me.Screenplay.GetSceneForSceneCardID(SceneSetup.SceneCardID).Heading & " (p. " & Me.Screenplay.GetSceneForSceneCardID(SceneSetup.SceneCardID).PageNumber & ")" & vbNewLine & SceneSetup.bb
+                    strSceneSetup = Me.Screenplay.GetSceneForSceneCardID(SceneSetup.SceneCardID).Heading & " (p. " & Me.Screenplay.GetSceneForSceneCardID(SceneSetup.SceneCardID).PageNumber & ")" & vbNewLine & SceneSetup.SceneSetup
                 Else
-                    strSceneSetup = SceneSetup.bb
+                    strSceneSetup = SceneSetup.SceneSetup
                 End If
                 Me.txtSetup.Text = strSceneSetup
             End If

@@ -12,8 +12,13 @@ Imports RensaVan.ScreenplayClasses
 ''' </summary>
 Public Class srptSceneCharacters
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
     Public Screenplay As Screenplay
-    Public SceneCard As SceneCard
+    Public SceneCard As ScreenplayClasses.SceneCard
 
     ''' <summary>
     ''' Indexes SceneCardCharacters directly. It is advanced in FetchData before Format runs for the

@@ -10,7 +10,7 @@ Public Class srptSetups
 
     Public Screenplay As Screenplay
 
-    Public SceneCard As SceneCard
+    Public SceneCard As ScreenplayClasses.SceneCard
 
     'holds the row number of the result set.
     Private _RowCounter As Integer = 0
@@ -29,7 +29,7 @@ Public Class srptSetups
 
         Setup = SceneCard.Setups(_RowCounter)
 
-        txtSetup.Text = Setup.bb
+        txtSetup.Text = Setup.SceneSetup
         'now set the pay-off
         If Setup.ScenePayoffID = 0 Then
             txtPayoff.Text = "NO PAY-OFF"
@@ -41,10 +41,10 @@ Public Class srptSetups
             ' prints.
             If Payoff.SceneCardID > 0 Then
                 strPayoff = Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).Heading & _
-                            " (p. " & Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).PageNumber & ")" & vbNewLine & Payoff.bc
+                            " (p. " & Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).PageNumber & ")" & vbNewLine & Payoff.ScenePayoff
 
             Else
-                strPayoff = Payoff.bc
+                strPayoff = Payoff.ScenePayoff
             End If
 
             txtPayoff.Text = strPayoff
