@@ -573,7 +573,7 @@ Public Class AttachedObject
             Me.Refresh()
         Else
             'File.
-            Dim TempFileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\"
+            Dim TempFileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & Path.DirectorySeparatorChar
             ' Names with either separator keep only the last segment. With no separator,
             ' LastIndexOf returns -1, so the whole name is used.
             If _AttachedObject.FileName.Contains("/") Then
@@ -923,11 +923,8 @@ Public Class AttachedObject
 
     Private Sub rtfNotes_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles rtfNotes.Validating
 
-        ' When the notes are empty, Description and TextDescription keep their previous values.
-        If rtfNotes.Text.Length > 0 Then
-            _AttachedObject.Description = rtfNotes.Rtf
-            _AttachedObject.TextDescription = rtfNotes.Text
-        End If
+        _AttachedObject.Description = rtfNotes.Rtf
+        _AttachedObject.TextDescription = rtfNotes.Text
     End Sub
 
     ''' <summary>
@@ -1054,7 +1051,7 @@ Public Class AttachedObject
     Private Sub mnuOpenAttachment_Click(sender As Object, e As EventArgs) Handles mnuOpenAttachment.Click
 
         Dim ErrMessage As String = String.Empty
-        Dim FileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & _AttachedObject.FileName.Substring(_AttachedObject.FileName.LastIndexOf("\") + 1)
+        Dim FileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & Path.DirectorySeparatorChar & _AttachedObject.FileName.Substring(_AttachedObject.FileName.LastIndexOfAny({"\"c, "/"c}) + 1)
         'Save the file to the temp folder.
         If DirectCast(Me.FindForm(), frmMain).Screenplay.FileIsReadOnly = True OrElse _AttachedObject.SaveAttachedObjectToFile(FileName, ErrMessage) = True Then
             Try

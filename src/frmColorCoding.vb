@@ -497,7 +497,7 @@ Public Class frmColorCoding
             grdColors.RowCount = _Screenplay.ColorCodes.Count
             ' Moves to the Meaning cell of the last row so the user can type its description; if
             ' the insert failed, this is the existing last row.
-            grdColors.Rows(grdColors.RowCount - 1).Cells(1).Selected = True
+            grdColors.CurrentCell = grdColors.Rows(grdColors.RowCount - 1).Cells(1)
             grdColors.Focus()
         Else
             oColorCode = New UserClasses.ColorCode
@@ -519,7 +519,7 @@ Public Class frmColorCoding
 
             oColorCode = Nothing
             grdColors.RowCount = _UserInformation.ColorCodes.Count
-            grdColors.Rows(grdColors.RowCount - 1).Cells(1).Selected = True    ' ensure we are in the desc cell.
+            grdColors.CurrentCell = grdColors.Rows(grdColors.RowCount - 1).Cells(1)    ' ensure we are in the desc cell.
             grdColors.Focus()
         End If
     End Sub

@@ -182,7 +182,7 @@ Partial Public Class frmMain
       grdLocations.RowCount = 0
       grdLocations.RowCount = _Screenplay.SceneLocations.Count * 3
       grdLocationAttachments.RowCount = _LocationInEdit.LocationObjects.Count * 2
-      grdLocations.Rows(SelectedRow).Cells(SelectedColumn).Selected = True
+      grdLocations.CurrentCell = grdLocations.Rows(SelectedRow).Cells(SelectedColumn)
       LocationObject = Nothing
     Catch ex As Exception
       With frmError
@@ -326,13 +326,14 @@ Partial Public Class frmMain
       .Width = 0
       .Height = 0
     End With
-    ' Cursor.Position is in screen coordinates, while the picture box is placed in panel
-    ' coordinates.
-    Dim BeamLocation As Point = pnlGeneralNotes.PointToClient(AtLocation)
+    ' Cursor.Position is in screen coordinates, while the picture box is placed in the window's
+    ' coordinates, above every other control, so it shows wherever the delete happened.
+    Dim BeamLocation As Point = Me.PointToClient(AtLocation)
 
     Dim SizeFactor As Int16 = 40
     Dim VerticalFactor As Int16 = 40
-    pnlGeneralNotes.Controls.Add(Explosion)
+    Me.Controls.Add(Explosion)
+    Explosion.BringToFront()
     For Sequence As Int16 = 1 To 8
       Explosion.Width += SizeFactor / 8
       Explosion.Height += VerticalFactor / 8
@@ -346,7 +347,7 @@ Partial Public Class frmMain
       Application.DoEvents()
     Next
 
-    pnlGeneralNotes.Controls.Remove(Explosion)
+    Me.Controls.Remove(Explosion)
     Explosion = Nothing
 
   End Sub

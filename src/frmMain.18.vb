@@ -241,7 +241,7 @@ Partial Public Class frmMain
                 grdLocations.RowCount = 0
                 grdLocations.RowCount = _Screenplay.SceneLocations.Count * 3
                 grdLocations.Refresh()
-                grdLocations.Rows(intX).Cells(intY).Selected = True
+                grdLocations.CurrentCell = grdLocations.Rows(intX).Cells(intY)
                 LocationObject = Nothing
 
             End If
@@ -426,7 +426,7 @@ Partial Public Class frmMain
                 grdCharacters.RowCount = 0
                 grdCharacters.RowCount = _Screenplay.Characters.Count * 3
                 grdCharacters.Refresh()
-                grdCharacters.Rows(intX).Cells(intY).Selected = True
+                grdCharacters.CurrentCell = grdCharacters.Rows(intX).Cells(intY)
 
             End If
 

@@ -27,7 +27,7 @@ Partial Public Class frmMain
 #Region "Menu Events"
 #Region "File"
 
-    Private Sub mnuFESTCWindows_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuFESTCWindows_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFESTCWindows.Click
         Dim DirectoryName As String = String.Empty
         ' A path ending in "\Draft.v2.stc" gives "Draft.v2", because the extension is cut at the
         ' last dot. The name must contain a dot after its last backslash.

@@ -365,11 +365,27 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Places the sticky notes and attachments on the resized notes panel at their stored
-    ''' fractions of its width and height.
+    ''' Sizes the notes panel as the story stores it (at least as the container's Resize wants it),
+    ''' puts on it the controls a story just opened still lacks (its notes, its attachments and the
+    ''' greenlight checklist), then places the notes and attachments at their stored fractions of
+    ''' its width and height and the checklist at its top right.
     ''' </summary>
     Private Sub LayoutGeneralNotes()
+        pnlGeneralNotesContainer_Resize(pnlGeneralNotesContainer, EventArgs.Empty)
+        pnlGeneralNotes.Size = New Size(_Screenplay.GeneralNotesWidth, _Screenplay.GeneralNotesHeight)
+        sbrGeneralNotesVertical_Resize(sbrGeneralNotesVertical, EventArgs.Empty)
+        sbrGeneralNoteHorizontal_Resize(sbrGeneralNoteHorizontal, EventArgs.Empty)
+        For Each Note As ScreenplayClasses.StickyNote In _Screenplay.StickyNotes
+            If Not pnlGeneralNotes.Controls.OfType(Of StickyNote).Any(Function(c) c.bd Is Note) Then AddStickyNoteControl(Note)
+        Next
+        For Each Attachment As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
+            If Not pnlGeneralNotes.Controls.OfType(Of AttachedObject).Any(Function(c) c.Attachment Is Attachment) Then AddAttachedObjectControl(Attachment)
+        Next
+        If Not pnlGeneralNotes.Controls.OfType(Of ctrGreenlightChecklist).Any() Then
+            pnlGeneralNotes.Controls.Add(New ctrGreenlightChecklist With {.Screenplay = _Screenplay})
+        End If
         For Each ctl As Control In pnlGeneralNotes.Controls
+            If TypeOf ctl Is ctrGreenlightChecklist Then ctl.Location = New Point(pnlGeneralNotes.Width - ctl.Width - 4, 4)
             If TypeOf ctl Is StickyNote AndAlso CType(ctl, StickyNote).bd IsNot Nothing Then
                 With CType(ctl, StickyNote).bd
                     ctl.Location = New Point(CInt(.PercentageHorizontal * pnlGeneralNotes.Width), CInt(.PercentageVertical * pnlGeneralNotes.Height))

@@ -733,7 +733,7 @@ Partial Public Class frmMain
                 For Each c As Character In _Screenplay.Characters
                     If c Is _CharacterInEdit Then
                         _CharacterRowInEdit = _Screenplay.Characters.IndexOf(c)
-                        Me.grdCharacters.Rows.Item(_CharacterRowInEdit * 3).Cells(1).Selected = True
+                        Me.grdCharacters.CurrentCell = Me.grdCharacters.Rows.Item(_CharacterRowInEdit * 3).Cells(1)
                         Me.cmdNextCharacter.Visible = False
                         Me.cmdPreviousCharacter.Visible = False
                         If _CharacterRowInEdit * 3 > 0 Then Me.cmdPreviousCharacter.Visible = True
@@ -788,7 +788,7 @@ Partial Public Class frmMain
             If Me.cmdNextCharacter.Visible Then
                 ' Each character takes three rows, so +3 moves from this name row to the next
                 ' character's name row. The button is only made visible when such a row exists.
-                Me.grdCharacters.Rows.Item(Me.grdCharacters.SelectedCells.Item(0).RowIndex + 3).Cells(1).Selected = True
+                Me.grdCharacters.CurrentCell = Me.grdCharacters.Rows.Item(Me.grdCharacters.SelectedCells.Item(0).RowIndex + 3).Cells(1)
                 ' Reuses the click handler with the newly selected row to load that character into
                 ' the detail panel.
                 grdCharacters_CellClick(sender, New DataGridViewCellEventArgs(1, Me.grdCharacters.SelectedCells.Item(0).RowIndex))
@@ -811,7 +811,7 @@ Partial Public Class frmMain
 
             If Me.cmdPreviousCharacter.Visible Then
                 ' -3 moves to the previous character's name row.
-                Me.grdCharacters.Rows.Item(Me.grdCharacters.SelectedCells.Item(0).RowIndex - 3).Cells(1).Selected = True
+                Me.grdCharacters.CurrentCell = Me.grdCharacters.Rows.Item(Me.grdCharacters.SelectedCells.Item(0).RowIndex - 3).Cells(1)
                 grdCharacters_CellClick(sender, New DataGridViewCellEventArgs(1, Me.grdCharacters.SelectedCells.Item(0).RowIndex))
             End If
         Catch ex As Exception
@@ -829,7 +829,7 @@ Partial Public Class frmMain
             ' Each location takes three rows: +3 is the next location's name row, -3 the previous.
             Dim RowStep As Integer = If(sender Is Me.cmdPreviousLocation, -3, 3)
             If CType(sender, Control).Visible Then
-                Me.grdLocations.Rows.Item(Me.grdLocations.SelectedCells.Item(0).RowIndex + RowStep).Cells(1).Selected = True
+                Me.grdLocations.CurrentCell = Me.grdLocations.Rows.Item(Me.grdLocations.SelectedCells.Item(0).RowIndex + RowStep).Cells(1)
                 grdLocations_CellClick(sender, New DataGridViewCellEventArgs(1, Me.grdLocations.SelectedCells.Item(0).RowIndex))
             End If
         Catch ex As Exception

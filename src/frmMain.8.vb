@@ -25,7 +25,7 @@ Partial Public Class frmMain
                             _LocationRowInEdit = _Screenplay.SceneLocations.IndexOf(iLocation)
                             ' Each location takes three grid rows, so list index i starts at grid
                             ' row i * 3.
-                            grdLocations.Rows(_LocationRowInEdit * 3).Cells(1).Selected = True
+                            grdLocations.CurrentCell = grdLocations.Rows(_LocationRowInEdit * 3).Cells(1)
                             cmdNextLocation.Visible = False
                             cmdPreviousLocation.Visible = False
                             ' The previous arrow is shown only when this is not the first
@@ -146,7 +146,7 @@ Partial Public Class frmMain
         grdLocations.Refresh()
         ' A new location is appended at the end and is not sorted until it is renamed, so its
         ' block is the last three rows.
-        grdLocations.Rows(grdLocations.RowCount - 3).Cells(1).Selected = True
+        grdLocations.CurrentCell = grdLocations.Rows(grdLocations.RowCount - 3).Cells(1)
         ' Calls the click handler directly so the edit panel loads the new location as if the user
         ' had selected it.
         grdLocations_CellClick(sender, New DataGridViewCellEventArgs(1, grdLocations.SelectedCells(0).RowIndex))
@@ -183,7 +183,7 @@ Partial Public Class frmMain
         grdCharacters.RowCount = _Screenplay.Characters.Count * 3
         grdCharacters.Refresh()
         ' The new character is appended, so its block is the last three rows.
-        grdCharacters.Rows(grdCharacters.RowCount - 3).Cells(1).Selected = True
+        grdCharacters.CurrentCell = grdCharacters.Rows(grdCharacters.RowCount - 3).Cells(1)
         grdCharacters_CellClick(sender, New DataGridViewCellEventArgs(1, grdCharacters.SelectedCells(0).RowIndex))
         cmdNextCharacter.Visible = False
         cmdPreviousCharacter.Visible = False
@@ -382,13 +382,13 @@ Partial Public Class frmMain
 
     Public Sub DeleteStickyNote(ByVal Note As StickyNote)
         Dim Reason As String = String.Empty
-        If ShowMessage("Are you sure you want to delete this note?", vbYesNo) <> vbYes Then Exit Sub
+        If ShowMessage("Are you sure you want to delete this note?", 2) <> vbYes Then Exit Sub
         Try
             If Not _Screenplay.FileIsReadOnly Then
                 ' The note is removed from the list and panel only after a successful delete, or
                 ' straight away when the file is read-only.
                 If Not Note.bd.Delete(Reason) Then
-                    ShowMessage("Unable to delete the note due to: " & Reason, vbOKOnly)
+                    ShowMessage("Unable to delete the note due to: " & Reason, 1)
                     Exit Sub
                 End If
             End If
@@ -397,6 +397,7 @@ Partial Public Class frmMain
             ' The removed control is disposed here, since removing it from the panel does not free
             ' it.
             Note.Dispose()
+            ShowExplosionAt(Cursor.Position)
         Catch ex As Exception
             With frmError
                 .SerialNumber = My.Settings.SerialNumber
@@ -444,7 +445,7 @@ Partial Public Class frmMain
         ' Supplies the generic character and location images used when a primary picture is
         ' removed.
         Dim Resources As New System.Resources.ResourceManager("SaveTheCat.Images", GetType(My.Resources.Images).Assembly)
-        If ShowMessage(ConfirmationMessage, vbYesNo) = vbYes Then
+        If ShowMessage(ConfirmationMessage, 2) = vbYes Then
             Dim CharacterObjectsToCheck As Boolean = True
             Dim LocationObjectsToCheck As Boolean = True
             Dim CardObjectsToCheck As Boolean = True
@@ -458,7 +459,7 @@ Partial Public Class frmMain
                     If CharacterObject.AttachedObjectID = AttachedObject.Attachment.AttachedObjectID Then
                         Try
                             If Not _Screenplay.FileIsReadOnly AndAlso Not CharacterObject.Delete(Reason) Then
-                                ShowMessage("Unable to delete the attachment due to: " & Reason, vbOKOnly)
+                                ShowMessage("Unable to delete the attachment due to: " & Reason, 1)
                             Else
                                 _Screenplay.CharacterObjects.Remove(CharacterObject)
                                 'if deleted object is attached to a character that is
@@ -515,7 +516,7 @@ Partial Public Class frmMain
                     If LocationObject.AttachedObjectID = AttachedObject.Attachment.AttachedObjectID Then
                         Try
                             If Not _Screenplay.FileIsReadOnly AndAlso Not LocationObject.Delete(Reason) Then
-                                ShowMessage("Unable to delete the attachment due to: " & Reason, vbOKOnly)
+                                ShowMessage("Unable to delete the attachment due to: " & Reason, 1)
                             Else
                                 _Screenplay.SceneLocationObjects.Remove(LocationObject)
                                 'if deleted object is attached to a location that is
@@ -556,7 +557,7 @@ Partial Public Class frmMain
                     If CardObject.AttachedObjectID = AttachedObject.Attachment.AttachedObjectID Then
                         Try
                             If Not _Screenplay.FileIsReadOnly AndAlso Not CardObject.Delete(Reason) Then
-                                ShowMessage("Unable to delete the attachment due to: " & Reason, vbOKOnly)
+                                ShowMessage("Unable to delete the attachment due to: " & Reason, 1)
                             Else
                                 _Screenplay.SceneCardObjects.Remove(CardObject)
                                 ' The card's own list is updated as well as the screenplay-wide
@@ -594,13 +595,14 @@ Partial Public Class frmMain
             Try
                 If Not _Screenplay.FileIsReadOnly Then
                     If Not AttachedObject.Attachment.Delete(Reason) Then
-                        ShowMessage("Unable to delete the attachment due to: " & Reason, vbOKOnly)
+                        ShowMessage("Unable to delete the attachment due to: " & Reason, 1)
                         Exit Sub
                     End If
                 End If
                 _Screenplay.AttachedObjects.Remove(AttachedObject.Attachment)
                 pnlGeneralNotes.Controls.Remove(AttachedObject)
                 AttachedObject.Dispose()
+                ShowExplosionAt(Cursor.Position)
             Catch ex As Exception
                 With frmError
                     .SerialNumber = My.Settings.SerialNumber
@@ -727,7 +729,7 @@ Partial Public Class frmMain
                     grdCharacters.RowCount = 0
                     grdCharacters.Refresh()
                     grdCharacters.RowCount = _Screenplay.Characters.Count * 3
-                    grdCharacters.Rows(r).Cells(c).Selected = True
+                    grdCharacters.CurrentCell = grdCharacters.Rows(r).Cells(c)
                 Catch ex As Exception
                     With frmError
                         .SerialNumber = My.Settings.SerialNumber

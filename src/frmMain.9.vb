@@ -268,7 +268,7 @@ Partial Public Class frmMain
             grdCharacters.RowCount = 0
             grdCharacters.RowCount = _Screenplay.Characters.Count * 3
             grdCharacterAttachments.RowCount = _CharacterInEdit.CharacterObjects.Count * 2
-            grdCharacters.Rows(RowIndex).Cells(ColumnIndex).Selected = True
+            grdCharacters.CurrentCell = grdCharacters.Rows(RowIndex).Cells(ColumnIndex)
             co = Nothing
         Catch ex As Exception
             With frmError
@@ -586,7 +586,7 @@ Partial Public Class frmMain
                         grdLocations.RowCount = 0
                         grdLocations.Refresh()
                         grdLocations.RowCount = _Screenplay.SceneLocations.Count * 3
-                        grdLocations.Rows(RowIndex).Cells(ColumnIndex).Selected = True
+                        grdLocations.CurrentCell = grdLocations.Rows(RowIndex).Cells(ColumnIndex)
                     End If
                 Catch ex As Exception
                     With frmError

@@ -7,6 +7,7 @@ Partial Class frmMain
   Friend WithEvents grdLocationAttachments As DataGridView
   Friend WithEvents txtLogline As RichTextBox
   Friend WithEvents cmdMyLoglines As Button
+  Friend WithEvents mnuFESTCWindows As System.Windows.Forms.ToolStripMenuItem
 
   'NOTE: The following procedure is required by the Windows Form Designer
   <System.Diagnostics.DebuggerStepThrough()>
@@ -34,6 +35,7 @@ Partial Class frmMain
     Me.mnuFISTCMac = New System.Windows.Forms.ToolStripMenuItem()
     Me.mnuFExport = New System.Windows.Forms.ToolStripMenuItem()
     Me.mnuFEFinalDraft = New System.Windows.Forms.ToolStripMenuItem()
+    Me.mnuFESTCWindows = New System.Windows.Forms.ToolStripMenuItem()
     Me.ToolStripSeparator10 = New System.Windows.Forms.ToolStripSeparator()
     Me.mnuFTransfer = New System.Windows.Forms.ToolStripMenuItem()
     Me.mnuFRetrieve = New System.Windows.Forms.ToolStripMenuItem()
@@ -379,12 +381,14 @@ Partial Class frmMain
     Me.mnuFISTCWindows.Text = "Earlier Windows Edition File..."
     Me.mnuFISTCMac.Name = "mnuFISTCMac"
     Me.mnuFISTCMac.Text = "Mac Edition File..."
-    Me.mnuFExport.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFEFinalDraft})
+    Me.mnuFExport.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFEFinalDraft, Me.mnuFESTCWindows})
     Me.mnuFExport.Name = "mnuFExport"
     Me.mnuFExport.Text = "&Export"
     Me.mnuFExport.Visible = False
     Me.mnuFEFinalDraft.Name = "mnuFEFinalDraft"
     Me.mnuFEFinalDraft.Text = "Final Draft Script..."
+    Me.mnuFESTCWindows.Name = "mnuFESTCWindows"
+    Me.mnuFESTCWindows.Text = "Export for the Mac..."
     Me.ToolStripSeparator10.Name = "ToolStripSeparator10"
     Me.mnuFTransfer.Name = "mnuFTransfer"
     Me.mnuFTransfer.Text = "Upload to the Cloud..."

@@ -18,11 +18,18 @@ Public Class BigSceneCardTests
 
     Public Sub New()
         RensaVan.SaveTheCatMain.gbDemo = False
+        AddHandler Application.ThreadException, AddressOf NoteException
         _timer.Start()
+    End Sub
+
+    ' An exception out of an event handler is noted, as the program has no handler of its own.
+    Private Sub NoteException(sender As Object, e As Threading.ThreadExceptionEventArgs)
+        _errors.Add(e.Exception.ToString())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         _timer.Stop()
+        RemoveHandler Application.ThreadException, AddressOf NoteException
         For Each f As Form In Application.OpenForms.Cast(Of Form)().Except(_formsBefore).ToList()
             f.Dispose()
         Next

@@ -29,7 +29,7 @@ Public Class CharactersTests
         For Each f As Form In Application.OpenForms.Cast(Of Form)().Except(_formsBefore).ToList()
             f.Dispose()
         Next
-        Assert.Empty(_errors)
+        Assert.True(_errors.Count = 0, String.Join(vbLf, _errors))
     End Sub
 
     Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
@@ -121,8 +121,10 @@ Public Class CharactersTests
         Return scrn
     End Function
 
-    Private Shared Sub ClickRow(grid As DataGridView, row As Integer)
-        grid.Rows(row).Cells(1).Selected = True
+    ' Clicks the name row of the item with this name.
+    Private Shared Sub ClickRow(grid As DataGridView, name As String)
+        Dim row As Integer = Enumerable.Range(0, grid.RowCount).First(Function(r) CStr(grid.Rows(r).Cells(1).Value) = name)
+        grid.CurrentCell = grid.Rows(row).Cells(1)
         Raise(grid, "OnCellClick", New DataGridViewCellEventArgs(1, row))
     End Sub
 
@@ -153,7 +155,7 @@ Public Class CharactersTests
 
         frm = Open(story)
         frm.optCharacters.Checked = True
-        ClickRow(frm.grdCharacters, 0)
+        ClickRow(frm.grdCharacters, "AMY")
         Assert.Equal({"AMY", "31", "A thief", "Left-handed", "Money", "Trust"},
                      {frm.txtCharacterName.Text, frm.txtAge.Text, frm.txtCharacterDescription.Text, frm.txtCharacterNotes.Text, frm.txtCharacterWants.Text, frm.txtCharacterNeeds.Text})
         Assert.True(frm.optGenderFemale.Checked)
@@ -186,7 +188,7 @@ Public Class CharactersTests
 
         frm = Open(story)
         frm.optLocations.Checked = True
-        ClickRow(frm.grdLocations, 0)
+        ClickRow(frm.grdLocations, "BANK")
         Assert.True(frm.pnlLocation.Visible)
         Assert.Equal({"BANK", "Marble hall", "Cameras"}, {frm.txtLocation.Text, frm.txtLocationDescription.Text, frm.txtLocationNotes.Text})
         frm.mnuSLocationDelete.PerformClick()
@@ -200,18 +202,18 @@ Public Class CharactersTests
         Using bmp As New Drawing.Bitmap(8, 8)
             bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
         End Using
-        Dim attachment As AttachedObject = Nothing
+        Dim attachment As ScreenplayClasses.AttachedObject = Nothing
         Dim story As String = NewStory(Sub(s)
                                            Dim err As String = ""
                                            Assert.True(New Character With {.ScreenplayID = s.ScreenplayID, .CharacterName = "AMY"}.InsertNewRecord(s.Database, err))
-                                           attachment = New AttachedObject With {.ScreenplayID = s.ScreenplayID, .Title = "Face", .ObjectType = 1, .FileName = png}
+                                           attachment = New ScreenplayClasses.AttachedObject With {.ScreenplayID = s.ScreenplayID, .Title = "Face", .ObjectType = 1, .FileName = png}
                                            Assert.True(attachment.InsertNewRecord(s.Database, err))
                                            Assert.True(attachment.SaveObject(New MemoryStream(File.ReadAllBytes(png)), err))
                                            Assert.True(attachment.SaveThumbnail(New MemoryStream(File.ReadAllBytes(png)), err))
                                        End Sub)
         Dim frm As frmMain = Open(story)
         frm.optCharacters.Checked = True
-        frm.grdCharacters.Rows(0).Cells(1).Selected = True
+        frm.grdCharacters.CurrentCell = frm.grdCharacters.Rows(0).Cells(1)
         Dim rowCentre As Drawing.Rectangle = frm.grdCharacters.GetCellDisplayRectangle(1, 1, False)
         Dim at As Drawing.Point = frm.grdCharacters.PointToScreen(New Drawing.Point(rowCentre.X + 5, rowCentre.Y + 5))
         Dim data As New DataObject(frm.Screenplay.AttachedObjects(0))
@@ -254,7 +256,7 @@ Public Class CharactersTests
                                  Sub(dlg)
                                      ' Tick the first logline current, then delete the template one.
                                      Raise(dlg.grdLoglines, "OnCellContentClick", New DataGridViewCellEventArgs(0, 0))
-                                     dlg.grdLoglines.Rows(1).Cells(1).Selected = True
+                                     dlg.grdLoglines.CurrentCell = dlg.grdLoglines.Rows(1).Cells(1)
                                      dlg.cmdDelete.PerformClick()
                                      dlg.cmdClose.PerformClick()
                                  End Sub)

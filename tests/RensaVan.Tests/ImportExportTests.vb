@@ -1,6 +1,7 @@
 Imports System.Reflection
 Imports System.Data.SQLite
 Imports System.Windows.Forms
+Imports System.Xml.Serialization
 Imports RensaVan.ScreenplayClasses
 
 ' Final Draft, .tmg and the converter of earlier data, through the menus and the start as the
@@ -12,11 +13,13 @@ Public Class ImportExportTests
     Private ReadOnly _dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "rv-io-" & Guid.NewGuid.ToString("N"))).FullName
     Private ReadOnly _answers As New Queue(Of String)
     Private ReadOnly _errors As New List(Of String)
+    Private ReadOnly _messages As New List(Of String)
     Private WithEvents _timer As New Timer With {.Interval = 100}
     Private ReadOnly _formsBefore As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
+    Private ReadOnly Settings As RensaVan.My.MySettings = RensaVan.My.MySettings.Default
 
     Public Sub New()
-        RensaVan.SaveTheCatMain.gbDemo = False
+        SaveTheCatMain.gbDemo = False
         _timer.Start()
     End Sub
 
@@ -27,15 +30,19 @@ Public Class ImportExportTests
         Next
     End Sub
 
-    ' Answers the windows the handlers open: a file dialog takes the next queued path, a message
-    ' its OK, and an error window is noted and closed.
+    ' Answers the windows the handlers open: a message with OK or Yes, the activation with Demo, a
+    ' file dialog with the next queued path; an error window is noted and closed.
     Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not f.Visible Then Continue For
             If TypeOf f Is frmMessage Then
-                CType(f, frmMessage).DialogResult = DialogResult.OK
+                _messages.Add(CType(f, frmMessage).lblMessage.Text)
+                f.DialogResult = If(CType(f, frmMessage).cmdYes.Visible, DialogResult.Yes, DialogResult.OK)
             ElseIf TypeOf f Is frmError Then
                 _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
                 f.DialogResult = DialogResult.Cancel
+            ElseIf TypeOf f Is frmActivation Then
+                CType(f, frmActivation).cmdDemo.PerformClick()
             ElseIf f.GetType().Name = "DialogForm" AndAlso _answers.Count > 0 Then
                 Dim dialog As FileDialog = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
                 Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
@@ -45,18 +52,31 @@ Public Class ImportExportTests
         Next
     End Sub
 
+    ' A window of a user with a master file, as the start leaves it.
     Private Function NewMain() As frmMain
-        Dim frm As New frmMain With {.UserInformation = New UserClasses.UserInformation}
+        Dim master As String = Path.Combine(_dir, Guid.NewGuid.ToString("N") & ".stcmf")
+        File.WriteAllBytes(master, RensaVan.My.Resources.Databases.SaveTheCatUserData)
+        Dim db As New SQLiteConnection("data source=" & master)
+        db.Open()
+        Dim user As New UserClasses.UserInformation With {.Database = db, .FirstName = "Ann"}
+        Dim err As String = ""
+        Assert.True(user.InsertNewRecord(db, err), err)
+        Assert.True(user.CreateDefaultColorCodes(err), err)
+        Dim frm As New frmMain With {.UserInformation = user}
         frm.Show()
         Return frm
     End Function
 
-    Private Function OpenMain(fileName As String) As frmMain
+    Private Shared Function WindowOf(fileName As String) As frmMain
         Return Application.OpenForms.OfType(Of frmMain)().Single(Function(f) f.FileName = fileName)
     End Function
 
-    ' A Final Draft 8/9 script: two scenes on locked pages 1 and 2, Position counting each
-    ' paragraph's text plus one.
+    Private Shared Function Parts(scrn As Screenplay, card As ScreenplayClasses.SceneCard) As String()
+        Return card.ScriptParts.Select(Function(sp) scrn.ElementForElementID(sp.ElementTypeID).ElementType & ":" & sp.ScriptText).ToArray()
+    End Function
+
+    ' A Final Draft 8/9 script: two scenes on locked pages 1 and 2, each Position counting the
+    ' paragraphs before it, their text plus one.
     Private Function WriteFdx() As String
         Dim paras = {({"Scene Heading", "INT. HOUSE - NIGHT", "1"}), ({"Action", "Rain hits the window.", ""}),
                      ({"Character", "ANN", ""}), ({"Dialogue", "Who's there?", ""}),
@@ -89,16 +109,15 @@ Public Class ImportExportTests
         _answers.Enqueue(story)
         frm.mnuFIFinalDraft.PerformClick()
         Assert.Empty(_errors)
-        Assert.Equal(story, frm.FileName)
+        Assert.True(story = frm.FileName, String.Join(" | ", _messages) & " answers left " & _answers.Count & " exists " & File.Exists(story))
         Return frm.Screenplay
     End Function
 
     Private Shared Sub AssertScript(scrn As Screenplay)
-        Dim parts = Function(card As ScreenplayClasses.SceneCard) card.ScriptParts.Select(Function(sp) scrn.ElementForElementID(sp.ElementTypeID).ElementType & ":" & sp.ScriptText).ToArray()
         Assert.Equal({"INT. HOUSE - NIGHT", "EXT. GARDEN - DAY"}, scrn.SceneCards.Select(Function(c) c.Heading).ToArray())
         Assert.Equal({"1", "2"}, scrn.SceneCards.Select(Function(c) c.PageNumber).ToArray())
-        Assert.Equal({"Action:Rain hits the window.", "Character:ANN", "Dialogue:Who's there?"}, parts(scrn.SceneCards(0)))
-        Assert.Equal({"Character:BOB (V.O.)", "Parenthetical:(whispering)", "Dialogue:Only me."}, parts(scrn.SceneCards(1)))
+        Assert.Equal({"Action:Rain hits the window.", "Character:ANN", "Dialogue:Who's there?"}, Parts(scrn, scrn.SceneCards(0)))
+        Assert.Equal({"Character:BOB (V.O.)", "Parenthetical:(whispering)", "Dialogue:Only me."}, Parts(scrn, scrn.SceneCards(1)))
         Assert.Equal({"ANN", "BOB"}, scrn.Characters.Select(Function(c) c.CharacterName).OrderBy(Function(n) n).ToArray())
         Assert.Equal("BOB", scrn.GetCharacterForCharacterID(Assert.Single(scrn.SceneCards(1).SceneCardCharacters).CharacterID).CharacterName)
         Assert.Equal("HOUSE", scrn.GetLocationForLocationID(scrn.SceneCards(0).SceneLocationID).Location)
@@ -106,12 +125,12 @@ Public Class ImportExportTests
 
     <Fact>
     Public Sub FinalDraftImportAndExportKeepScenesCharactersAndScript()
-        Dim first As Screenplay = ImportFdx(WriteFdx(), Path.Combine(_dir, "first.stcsf"))
-        AssertScript(first)
+        Dim story As String = Path.Combine(_dir, "first.stcsf")
+        AssertScript(ImportFdx(WriteFdx(), story))
 
         Dim exported As String = Path.Combine(_dir, "again.fdx")
         _answers.Enqueue(exported)
-        OpenMain(Path.Combine(_dir, "first.stcsf")).mnuFEFinalDraft.PerformClick()
+        WindowOf(story).mnuFEFinalDraft.PerformClick()
         Assert.Empty(_errors)
         AssertScript(ImportFdx(exported, Path.Combine(_dir, "second.stcsf")))
     End Sub
@@ -119,7 +138,7 @@ Public Class ImportExportTests
     <Fact>
     Public Sub FinalDraftFileWithoutLockedPagesIsRefusedAndLeavesNoStory()
         Dim fdx As String = WriteFdx()
-        File.WriteAllText(fdx, File.ReadAllText(fdx).Replace("<LockedPages>", "<Unlocked>").Replace("</LockedPages>", "</Unlocked>"))
+        File.WriteAllText(fdx, File.ReadAllText(fdx).Replace("LockedPages>", "Unlocked>"))
         Dim story As String = Path.Combine(_dir, "refused.stcsf")
         Dim frm As frmMain = NewMain()
         _answers.Enqueue(fdx)
@@ -136,7 +155,7 @@ Public Class ImportExportTests
         Using db As New SQLiteConnection("data source=" & story)
             db.Open()
             Dim err As String = ""
-            Dim scrn As New Screenplay With {.ScreenplayTitle = "Heist", .PageCount = 110, .WindowState = 2, .Genre = "Golden Fleece"}
+            Dim scrn As New Screenplay With {.ScreenplayTitle = "Heist", .PageCount = 110, .WindowState = 2}
             Assert.True(scrn.InsertNewRecord(db, err), err)
             Assert.True(scrn.LoadScriptElements(err), err)
             Assert.True(New Logline With {.ScreenplayID = scrn.ScreenplayID, .Logline = "A crew robs a vault.", .CurrentLoglineFlag = 1}.InsertNewRecord(db, err), err)
@@ -163,18 +182,89 @@ Public Class ImportExportTests
         frm.mnuFISTCWindows.PerformClick()
         Assert.Empty(_errors)
 
-        Dim scr As Screenplay = OpenMain(imported).Screenplay
+        Dim scr As Screenplay = WindowOf(imported).Screenplay
         Assert.Equal("Heist", scr.ScreenplayTitle)
         Assert.Equal("A crew robs a vault.", scr.CurrentLogline.Logline)
         Assert.Equal(Enumerable.Range(1, 15).Select(Function(n) "Beat " & n).ToArray(), scr.Beats.Select(Function(b) b.Description).ToArray())
         Dim card As ScreenplayClasses.SceneCard = Assert.Single(scr.SceneCards)
         Assert.Equal("INT. VAULT - NIGHT", card.Heading)
-        Assert.Equal("Dialogue:Open it.", String.Join("|", card.ScriptParts.Select(Function(sp) scr.ElementForElementID(sp.ElementTypeID).ElementType & ":" & sp.ScriptText)))
+        Assert.Equal({"Dialogue:Open it."}, Parts(scr, card))
         Assert.Equal("EXT. DOCKS - DAY", Assert.Single(scr.LitterBoxCards).Heading)
         Dim setup As SceneSetup = Assert.Single(scr.SceneSetups)
+        Assert.Equal(card.SceneCardID, setup.SceneCardID)
         Assert.Equal("a gun", setup.SceneSetup)
         Assert.Equal("the gun fires", scr.GetPayoffForPayoffID(setup.ScenePayoffID).ScenePayoff)
-        Assert.Equal(card.SceneCardID, setup.SceneCardID)
+    End Sub
+
+    Private Sub WriteDataSet(ds As DataSet, fileName As String)
+        Using writer As New StreamWriter(fileName)
+            Call New XmlSerializer(GetType(DataSet)).Serialize(writer, ds)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FirstStartConvertsTheEarlierEditionsStories()
+        ' The earlier edition's data folder: its application data listing one story, and the story.
+        Dim data As String = Directory.CreateDirectory(Path.Combine(_dir, "Earlier")).FullName
+        Dim title As String = "Converted " & Guid.NewGuid.ToString("N")
+        Dim app As New DataSet
+        With app.Tables.Add("atblAppInfo")
+            .Columns.Add("Property") : .Columns.Add("Value") : .Rows.Add("ActivationVersion", "2")
+        End With
+        With app.Tables.Add("tblLegend")
+            .Columns.Add("LegendID", GetType(Integer)) : .Columns.Add("Description") : .Columns.Add("Color", GetType(Integer))
+        End With
+        With app.Tables.Add("tblScreenplay")
+            .Columns.Add("ScreenplayID", GetType(Integer)) : .Columns.Add("Title") : .Rows.Add(7, title)
+        End With
+        WriteDataSet(app, Path.Combine(data, "SaveTheCatApplicationData.stc"))
+        Dim old As DataSet = SaveTheCatMain.GetEmptyScreenPlay()
+        Dim row As DataRow = old.Tables("tblScreenPlay").NewRow()
+        row("Title") = title : row("LogLine") = "A crew robs a vault." : row("CreatedDate") = Date.Today
+        row("FormWidth") = 1000 : row("PageCount") = 110
+        For n As Integer = 1 To 15
+            row("Beat" & n) = "Beat " & n
+        Next
+        old.Tables("tblScreenPlay").Rows.Add(row)
+        old.Tables("tblSceneCard").Rows.Add(3, "INT. VAULT - NIGHT", "", "", "", "", 55, 40, 0, 184, 1, 0.5, 0, 0, 0, 0, 0, True, vbTab & vbTab & "ANN" & vbCrLf & vbTab & "Open it." & vbCrLf)
+        old.Tables("tblSceneSetup").Rows.Add(1, 3, "a gun", 2)
+        old.Tables("tblScenePayoff").Rows.Add(2, 3, "the gun fires")
+        WriteDataSet(old, Path.Combine(data, "SaveTheCatScreenPlay7.stc"))
+
+        Dim folder As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "Save The Cat")
+        Dim converted As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, title & ".stcsf")
+        Dim made As String() = {Path.Combine(folder, "STCMasterFile.stcmf"), converted}.Where(Function(f) Not File.Exists(f)).ToArray()
+        Interaction.SaveSetting("SaveTheCat", "Settings", "DataPath", data)
+        Settings.CallUpgrade = False : Settings.Version4UpgradeShown = True : Settings.ShowedHowToVideo = True
+        Settings.SampleFilesShown = True : Settings.SerialNumber = "" : Settings.ActivationCode = ""
+        Settings.AgreedToLicense = "YES" : Settings.MasterFileLocation = ""
+        Settings.Save()
+        Dim startup As New frmStartup
+        Try
+            startup.Show()
+            Dim deadline As Date = Date.Now.AddSeconds(30)
+            Do Until Application.OpenForms.OfType(Of frmMain)().Any() OrElse Date.Now > deadline
+                Application.DoEvents()
+            Loop
+            Assert.Empty(_errors)
+            Using db As New SQLiteConnection("data source=" & converted)
+                db.Open()
+                Dim scr As New Screenplay
+                Dim err As String = ""
+                Assert.True(scr.LoadScreenplay(db, err), err)
+                Assert.Equal(title, scr.ScreenplayTitle)
+                Assert.Equal("A crew robs a vault.", scr.CurrentLogline.Logline)
+                Dim card As ScreenplayClasses.SceneCard = Assert.Single(scr.SceneCards)
+                Assert.Equal({"Character:ANN", "Dialogue:Open it."}, Parts(scr, card))
+                Assert.Equal("the gun fires", scr.GetPayoffForPayoffID(Assert.Single(scr.SceneSetups).ScenePayoffID).ScenePayoff)
+            End Using
+        Finally
+            Interaction.DeleteSetting("SaveTheCat", "Settings", "DataPath")
+            startup.UserInformation.Database?.Close()
+            For Each f As String In made
+                File.Delete(f)
+            Next
+        End Try
     End Sub
 
 End Class
