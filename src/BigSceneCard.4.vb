@@ -493,8 +493,8 @@ Partial Public Class BigSceneCard
         'in these situations the edit object will be nothing
         If _SetupInEdit IsNot Nothing AndAlso e.RowIndex < _Setups.Count Then
             Try
-                'copy back the values
-                _SetupInEdit.Copy(_Setups.Item(e.RowIndex))
+                'copy back the text, the only value the grid edits; a link or tick made since stays
+                _Setups.Item(e.RowIndex).SceneSetup = _SetupInEdit.SceneSetup
 
                 'save the file
                 If Screenplay.FileIsReadOnly = True OrElse _Screenplay.Save(TheMessage) Then

@@ -223,7 +223,8 @@ Partial Public Class BigSceneCard
         ' Only rows inside the list that have a working copy are saved. The placeholder row is
         ' never saved.
         If Not Me._PayoffInEdit Is Nothing AndAlso e.RowIndex < Me._Payoffs.Count Then
-            Me._PayoffInEdit.copy(Me._Payoffs.Item(e.RowIndex))
+            ' Only the text goes back, the one value the grid edits; a tick made since stays.
+            Me._Payoffs.Item(e.RowIndex).ScenePayoff = Me._PayoffInEdit.ScenePayoff
             Try
                 If Not Screenplay.FileIsReadOnly Then If Me._Screenplay.Save(FileName) = False Then ShowMessage("Unable to save the screenplay due to: " & FileName, 1)
                 ' Only the pay-off text cell of this row is redrawn.

@@ -48,7 +48,7 @@ Partial Public Class frmMain
                 End If
             ElseIf e.RowIndex Mod 3 = 1 And e.ColumnIndex = 2 Then
                 ' Jump to Pay-off
-                If (Setup.ScenePayoffID = 0) Then Exit Sub
+                If (Setup.ScenePayoffID = 0) OrElse _Screenplay.GetPayoffForPayoffID(Setup.ScenePayoffID).SceneCardID = 0 Then Exit Sub
                 OpenBigSceneCard(_Screenplay.GetSceneForSceneCardID(_Screenplay.GetPayoffForPayoffID(Setup.ScenePayoffID).SceneCardID), False, ScreenplayComponents.PayOff)
             ElseIf e.RowIndex Mod 3 = 1 And e.ColumnIndex = 0 Then
                 ' Maybe Set-up/Pay-off link
@@ -399,8 +399,8 @@ Partial Public Class frmMain
             ElseIf e.RowIndex Mod 3 = 1 And e.ColumnIndex = 2 Then
                 ' Jump to Set-up
                 Dim Setup As SceneSetup = _Screenplay.GetSetupForPayoff(PayOff.ScenePayoffID)
-                ' A pay-off that no set-up points to has nothing to jump to.
-                If Setup Is Nothing Then Exit Sub
+                ' A pay-off that no set-up points to, or whose set-up is on no scene, has nothing to jump to.
+                If Setup Is Nothing OrElse Setup.SceneCardID = 0 Then Exit Sub
                 Dim Scene As ScreenplayClasses.SceneCard = _Screenplay.GetSceneForSceneCardID(Setup.SceneCardID)
                 OpenBigSceneCard(Scene, False, ScreenplayComponents.Setup)
             ElseIf e.RowIndex Mod 3 = 1 And e.ColumnIndex = 0 Then

@@ -487,8 +487,15 @@ Partial Public Class frmMain
         If _skipit = False Then
             sbrLitterBoxVertical.Minimum = 0
             sbrLitterBoxVertical.Maximum = 1000
-            sbrLitterBoxVertical.SmallChange = CInt((splBoard.Panel2.Height - 25) / 20)
-            sbrLitterBoxVertical.LargeChange = CInt((splBoard.Panel2.Height - 25) / 10)
+            ' A scroll bar rejects negative steps, so a Panel2 under 25 pixels (as while the window
+            ' is built) gives 0, as in LayoutLitterBox.
+            If splBoard.Panel2.Height < 25 Then
+                sbrLitterBoxVertical.SmallChange = 0
+                sbrLitterBoxVertical.LargeChange = 0
+            Else
+                sbrLitterBoxVertical.SmallChange = CInt((splBoard.Panel2.Height - 25) / 20)
+                sbrLitterBoxVertical.LargeChange = CInt((splBoard.Panel2.Height - 25) / 10)
+            End If
             If pnlLitterBox.Height - sbrBoardVertical.Height < 0 Then
                 sbrLitterBoxVertical.Maximum = 0
                 ' The litter box panel is placed relative to the bar's Top, not 0, in all three

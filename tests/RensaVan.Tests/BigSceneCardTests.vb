@@ -35,7 +35,7 @@ Public Class BigSceneCardTests
         Next
     End Sub
 
-    ' Yes or OK to a message, Link in the link picker, the queued button in a script pop-up; an
+    ' Yes or OK to a message, the cat's tip closed, Link in the link picker, the queued button in a script pop-up; an
     ' error window is noted and closed.
     Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -45,6 +45,8 @@ Public Class BigSceneCardTests
             ElseIf TypeOf f Is frmError Then
                 _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
                 f.DialogResult = DialogResult.Cancel
+            ElseIf TypeOf f Is frmHelp Then
+                f.Close()
             ElseIf TypeOf f Is frmSetupPayoffSelector Then
                 CType(f, frmSetupPayoffSelector).cmdOK.PerformClick()
             ElseIf (TypeOf f Is frmScriptPopUpMenu OrElse TypeOf f Is frmScriptPopUpInsertMenu) AndAlso _clicks.Count > 0 Then
@@ -53,7 +55,7 @@ Public Class BigSceneCardTests
         Next
     End Sub
 
-    ' A story whose cards seed adds.
+    ' A story with the 15 beats of a new one; seed adds its cards.
     Private Function NewStory(seed As Action(Of SQLiteConnection, Screenplay)) As String
         Dim story As String = Path.Combine(_dir, Guid.NewGuid.ToString("N") & ".stcsf")
         File.WriteAllBytes(story, RensaVan.My.Resources.Databases.SaveTheCatStory)
@@ -64,6 +66,9 @@ Public Class BigSceneCardTests
             Assert.True(scrn.InsertNewRecord(db, err), err)
             Assert.True(scrn.LoadScriptElements(err), err)
             Assert.True(New Logline With {.ScreenplayID = scrn.ScreenplayID, .CurrentLoglineFlag = 1}.InsertNewRecord(db, err), err)
+            For n As Short = 1 To 15
+                Assert.True(New Beat With {.ScreenplayID = scrn.ScreenplayID, .BeatNumber = n}.InsertNewRecord(db, err), err)
+            Next
             seed(db, scrn)
         End Using
         Return story
@@ -211,10 +216,11 @@ Public Class BigSceneCardTests
         card.cmdSetupAdd.PerformClick()
         Dim setup As SceneSetup = frm.Screenplay.SceneSetups.Single()
         Assert.Equal(1, card.grdSetups.RowCount)
+        ' Typed, linked in the same row, and only then the row is left.
         card.grdSetups.EditingControl.Text = "a gun in the drawer"
         card.grdSetups.EndEdit()
-        Raise(card.grdSetups, "OnRowValidated", New DataGridViewCellEventArgs(1, 0))
         Raise(card.grdSetups, "OnCellClick", New DataGridViewCellEventArgs(card.grdSetups.Columns("Unlink").Index, 0))
+        Raise(card.grdSetups, "OnRowValidated", New DataGridViewCellEventArgs(1, 0))
 
         Assert.Equal(payoffID, setup.ScenePayoffID)
         Assert.Equal("INT. OFFICE" & vbCrLf & "the gun fires", card.grdSetups.Rows(0).Cells("SetupPayoff").Value)
@@ -248,21 +254,26 @@ Public Class BigSceneCardTests
     End Sub
 
     <Fact>
-    Public Sub AMainGridSetupIsLinkedThroughThePicker()
+    Public Sub AMainGridSetupIsLinkedThroughThePickerAndJumpsToItsPayoff()
         Dim payoffID As Integer
         Dim story As String = NewStory(Sub(db, scrn)
                                            Dim vault = AddCard(db, scrn, "INT. VAULT", 1)
+                                           Dim office = AddCard(db, scrn, "INT. OFFICE", 80)
                                            Assert.True(New SceneSetup With {.SceneCardID = vault.SceneCardID, .SceneSetup = "a gun"}.InsertNewRecord(db, ""))
-                                           Dim payoff As New ScenePayoff With {.ScenePayoff = "the gun fires"}
+                                           Dim payoff As New ScenePayoff With {.SceneCardID = office.SceneCardID, .ScenePayoff = "the gun fires"}
                                            Assert.True(payoff.InsertNewRecord(db, ""))
                                            payoffID = payoff.ScenePayoffID
                                        End Sub)
         Dim frm As frmMain = Open(story)
 
         Raise(frm.grdSetups, "OnCellClick", New DataGridViewCellEventArgs(0, 1))
-
         Assert.Equal(payoffID, Reload(story).SceneSetups.Single().ScenePayoffID)
-        Assert.Equal("the gun fires", frm.grdSetups.Rows(1).Cells(1).Value)
+        Assert.Equal("INT. OFFICE (p. 80)" & vbCrLf & "the gun fires", frm.grdSetups.Rows(1).Cells(1).Value)
+
+        Raise(frm.grdSetups, "OnCellClick", New DataGridViewCellEventArgs(2, 1))
+        Dim card As BigSceneCard = frm.pnlBoardContainer.Controls.OfType(Of BigSceneCard)().Single()
+        Assert.Equal("INT. OFFICE", card.SceneCard.Heading)
+        Assert.True(card.optPayoffs.Checked)
         Assert.Empty(_errors)
     End Sub
 

@@ -28,8 +28,8 @@ Public Class GeneralNotesTests
         Next
     End Sub
 
-    ' Yes to a question, OK to a message, the queued colour in the colour picker; an error window is
-    ' noted and closed.
+    ' Yes to a question, OK to a message, the chosen colour in the colour picker, a tip closed; an
+    ' error window is noted and closed.
     Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If TypeOf f Is frmMessage Then
@@ -37,13 +37,15 @@ Public Class GeneralNotesTests
             ElseIf TypeOf f Is frmError Then
                 _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
                 f.DialogResult = DialogResult.Cancel
+            ElseIf TypeOf f Is frmHelp AndAlso f.Visible Then
+                f.Close()
             ElseIf TypeOf f Is frmPickCardColor AndAlso f.Visible Then
                 f.Controls.OfType(Of Button)().First(Function(b) CShort(b.Tag) = _pickColor).PerformClick()
             End If
         Next
     End Sub
 
-    ' A story as File > New makes it, with its 55 greenlight questions.
+    ' A story as File > New makes it, with its 15 beats and 55 greenlight questions.
     Private Function NewStory() As String
         Dim story As String = Path.Combine(_dir, Guid.NewGuid.ToString("N") & ".stcsf")
         File.WriteAllBytes(story, RensaVan.My.Resources.Databases.SaveTheCatStory)
@@ -53,6 +55,9 @@ Public Class GeneralNotesTests
             Dim scrn As New Screenplay With {.ScreenplayTitle = "Heist", .PageCount = 110, .WindowState = 2}
             Assert.True(scrn.InsertNewRecord(db, err), err)
             Assert.True(scrn.LoadScriptElements(err), err)
+            For n As Short = 1 To 15
+                Assert.True(New Beat With {.ScreenplayID = scrn.ScreenplayID, .BeatNumber = n}.InsertNewRecord(db, err), err)
+            Next
             For n As Short = 1 To 55
                 Assert.True(New GreenlightChecklistQuestion With {.ScreenplayID = scrn.ScreenplayID, .QuestionNumber = n, .Answer = "N"}.InsertNewRecord(db, err), err)
             Next

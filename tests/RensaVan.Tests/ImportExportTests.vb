@@ -62,6 +62,8 @@ Public Class ImportExportTests
         Dim err As String = ""
         Assert.True(user.InsertNewRecord(db, err), err)
         Assert.True(user.CreateDefaultColorCodes(err), err)
+        Settings.MasterFileLocation = master
+        Settings.Save()
         Dim frm As New frmMain With {.UserInformation = user}
         frm.Show()
         Return frm

@@ -7,6 +7,7 @@ Imports RensaVan.ScreenplayClasses
 ''' the stand-in server on a free local port. The tests begin behind the trial and licence checks:
 ''' the trial flag is off and a serial number is set, as an activation leaves them.
 ''' </summary>
+<Collection("Windows")>
 Public Class ServicesTests
     Implements IClassFixture(Of StandInFixture)
 

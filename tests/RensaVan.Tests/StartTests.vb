@@ -41,7 +41,7 @@ Public Class StartTests
         Next
     End Sub
 
-    ' Messages are read and answered with OK or Yes, the licence is accepted, the activation dialog
+    ' Messages are read and answered with OK or Yes, an auto tip is closed, the licence is accepted, the activation dialog
     ' does what the test queued, a file dialog takes the next queued path and an error is noted.
     Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -52,6 +52,8 @@ Public Class StartTests
             ElseIf TypeOf f Is frmError Then
                 _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
                 f.DialogResult = DialogResult.Cancel
+            ElseIf TypeOf f Is frmHelp AndAlso f.Modal Then
+                f.Close()
             ElseIf TypeOf f Is frmBrowser AndAlso f.Modal Then
                 CType(f, frmBrowser).cmdAccept.PerformClick()
             ElseIf TypeOf f Is frmActivation AndAlso _activation.Count > 0 Then
