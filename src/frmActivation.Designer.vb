@@ -494,7 +494,7 @@ Partial Class frmActivation
         '
         'frmActivation
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(14.0!, 26.0!)
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Peru
         Me.ClientSize = New System.Drawing.Size(471, 520)

@@ -128,7 +128,8 @@ Public Class frmReportPreview
             ' being thrown on.
             With frmError
                 .SerialNumber = My.Settings.SerialNumber
-                .FileName = CType(Me.FindForm, frmMain).Screenplay.Database.ConnectionString
+                ' Every report keeps the story it was run on in its Screenplay field.
+                .FileName = CObj(_report).Screenplay.Database.ConnectionString
                 .ErrorMessage = "Error exporting report."
                 .ex = ex
                 .ShowDialog()

@@ -6,6 +6,7 @@ Public Class rptAttachments
         MyBase.New()
         InitializeComponent()
     End Sub
+
     Public Screenplay As ScreenplayClasses.Screenplay
     Public Attachments As List(Of Object)
     Dim _RowCounter As Integer = 0

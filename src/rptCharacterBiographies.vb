@@ -6,6 +6,7 @@ Public Class rptCharacterBiographies
         MyBase.New()
         InitializeComponent()
     End Sub
+
     Public Screenplay As ScreenplayClasses.Screenplay
 
     Private _RowCounter As Integer = 0

@@ -5,6 +5,7 @@ Public Class rptCharacterList
         MyBase.New()
         InitializeComponent()
     End Sub
+
     Public Screenplay As Screenplay
     Private _RowCounter As Integer = 0
     Private _CurrentCharacter As Character

@@ -4,6 +4,7 @@ Partial Public Class rptSceneCardDetails
         MyBase.New()
         InitializeComponent()
     End Sub
+
     Public Screenplay As ScreenplayClasses.Screenplay
     Public BoardSections As GeneralClasses.BoardSections
 

@@ -6,6 +6,7 @@ Public Class rptShowScript
         MyBase.New()
         InitializeComponent()
     End Sub
+
     Public Screenplay As ScreenplayClasses.Screenplay
     Public Paragraphs As List(Of GeneralClasses.ScriptParagraph)
     Private _CurrentParagraph As GeneralClasses.ScriptParagraph

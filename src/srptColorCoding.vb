@@ -14,6 +14,7 @@ Public Class srptColorCoding
         MyBase.New()
         InitializeComponent()
     End Sub
+
     Public Screenplay As Screenplay
     Public SceneCard As ScreenplayClasses.SceneCard
 

@@ -26,7 +26,7 @@ Public Class BoardTests
         Next
     End Sub
 
-    ' Yes to a question, OK to a message; an error window is noted and closed.
+    ' Yes to a question, OK to a message; an error window is noted and closed, a tip closed.
     Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If TypeOf f Is frmMessage Then
@@ -34,11 +34,13 @@ Public Class BoardTests
             ElseIf TypeOf f Is frmError Then
                 _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
                 f.DialogResult = DialogResult.Cancel
+            ElseIf TypeOf f Is frmHelp AndAlso f.Modal Then
+                f.Close()
             End If
         Next
     End Sub
 
-    ' A story with title, logline and genre; seed adds its cards.
+    ' A story with title, logline, genre and the 15 beats; seed adds its cards.
     Private Function NewStory(seed As Action(Of SQLiteConnection, Screenplay)) As String
         Dim story As String = Path.Combine(_dir, Guid.NewGuid.ToString("N") & ".stcsf")
         File.WriteAllBytes(story, RensaVan.My.Resources.Databases.SaveTheCatStory)
@@ -49,6 +51,9 @@ Public Class BoardTests
             Assert.True(scrn.InsertNewRecord(db, err), err)
             Assert.True(scrn.LoadScriptElements(err), err)
             Assert.True(New Logline With {.ScreenplayID = scrn.ScreenplayID, .Logline = "A crew robs a vault.", .CurrentLoglineFlag = 1}.InsertNewRecord(db, err), err)
+            For n As Short = 1 To 15
+                Assert.True(New Beat With {.ScreenplayID = scrn.ScreenplayID, .BeatNumber = n, .Description = "Beat " & n}.InsertNewRecord(db, err), err)
+            Next
             seed(db, scrn)
         End Using
         Return story
@@ -121,7 +126,7 @@ Public Class BoardTests
         Assert.Equal(restored.SceneCardID, setup.SceneCardID)
         Assert.Same(setup, Assert.Single(restored.Setups))
         Assert.Equal(1L, Scalar(story, "SELECT COUNT(*) FROM SceneSetup WHERE SceneCardID = " & restored.SceneCardID))
-        Assert.Empty(_errors)
+        Assert.True(_errors.Count = 0, String.Join(vbLf, _errors))
     End Sub
 
     <Fact>
@@ -141,7 +146,7 @@ Public Class BoardTests
         Assert.Empty(frm.Screenplay.LitterBoxCards)
         Assert.Same(frm.pnlBoard, frm._SceneCardControls(card.SceneCardID).Parent)
         Assert.Equal(1L, Scalar(story, "SELECT OnBoard FROM SceneCard"))
-        Assert.Empty(_errors)
+        Assert.True(_errors.Count = 0, String.Join(vbLf, _errors))
     End Sub
 
     <Fact>
@@ -191,7 +196,7 @@ Public Class BoardTests
         frm.cmbBoardFilterCharacter.SelectedIndex = 0
         frm.cmbBoardFilterLocation.SelectedItem = frm.Screenplay.GetLocationForLocationID(locationID)
         Assert.Equal("B", shown())
-        Assert.Empty(_errors)
+        Assert.True(_errors.Count = 0, String.Join(vbLf, _errors))
     End Sub
 
     <Fact>
@@ -213,7 +218,7 @@ Public Class BoardTests
         Assert.Equal(2S, frm.Screenplay.BoardZoomFactor)
         Assert.Equal(CInt(width / 0.9166), frm.Screenplay.BoardWidth)
         Assert.Equal(CInt(height / 0.9166), frm.pnlBoard.Height)
-        Assert.Empty(_errors)
+        Assert.True(_errors.Count = 0, String.Join(vbLf, _errors))
     End Sub
 
 End Class

@@ -271,7 +271,7 @@ Public Class CharactersTests
     Public Sub RenamedStoryColourIsPickedForACardStripe()
         Dim story As String = NewStory(Sub(s)
                                            Dim err As String = ""
-                                           Assert.True(New ScreenplayClasses.SceneCard With {.ScreenplayID = s.ScreenplayID, .OnBoard = 1, .CurrentBeatSection = 1}.InsertNewRecord(s.Database, err))
+                                           Assert.True(New ScreenplayClasses.SceneCard With {.ScreenplayID = s.ScreenplayID, .OnBoard = 1, .CurrentBeatSection = 1, .PageNumber = "1", .Heading = "VAULT"}.InsertNewRecord(s.Database, err))
                                        End Sub)
         Dim frm As frmMain = Open(story)
         frm.mnuEPPColorCoding.PerformClick()

@@ -31,7 +31,7 @@ Public Class ImportExportTests
     End Sub
 
     ' Answers the windows the handlers open: a message with OK or Yes, the activation with Demo, a
-    ' file dialog with the next queued path; an error window is noted and closed.
+    ' file dialog with the next queued path; the story's tip is closed, an error noted and closed.
     Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If Not f.Visible Then Continue For
@@ -41,6 +41,8 @@ Public Class ImportExportTests
             ElseIf TypeOf f Is frmError Then
                 _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
                 f.DialogResult = DialogResult.Cancel
+            ElseIf TypeOf f Is frmHelp AndAlso f.Modal Then
+                f.Close()
             ElseIf TypeOf f Is frmActivation Then
                 CType(f, frmActivation).cmdDemo.PerformClick()
             ElseIf f.GetType().Name = "DialogForm" AndAlso _answers.Count > 0 Then
@@ -111,7 +113,7 @@ Public Class ImportExportTests
         _answers.Enqueue(story)
         frm.mnuFIFinalDraft.PerformClick()
         Assert.Empty(_errors)
-        Assert.True(story = frm.FileName, String.Join(" | ", _messages) & " answers left " & _answers.Count & " exists " & File.Exists(story))
+        Assert.True(story = frm.FileName, String.Join(" | ", _messages))
         Return frm.Screenplay
     End Function
 
@@ -166,7 +168,8 @@ Public Class ImportExportTests
             Next
             Dim vault As New ScreenplayClasses.SceneCard With {.ScreenplayID = scrn.ScreenplayID, .Heading = "INT. VAULT - NIGHT", .PageNumber = "55", .OnBoard = 1}
             Assert.True(vault.InsertNewRecord(db, err), err)
-            Assert.True(New ScriptPart With {.SceneCardID = vault.SceneCardID, .SortOrder = 1, .ElementTypeID = scrn.ElementForType("Dialogue").ScriptElementID, .ScriptText = "Open it."}.InsertNewRecord(db, err), err)
+            Assert.True(New ScriptPart With {.SceneCardID = vault.SceneCardID, .SortOrder = 1, .ElementTypeID = scrn.ElementForType("Character").ScriptElementID, .ScriptText = "ANN"}.InsertNewRecord(db, err), err)
+            Assert.True(New ScriptPart With {.SceneCardID = vault.SceneCardID, .SortOrder = 2, .ElementTypeID = scrn.ElementForType("Dialogue").ScriptElementID, .ScriptText = "Open it."}.InsertNewRecord(db, err), err)
             Assert.True(New ScreenplayClasses.SceneCard With {.ScreenplayID = scrn.ScreenplayID, .Heading = "EXT. DOCKS - DAY", .PageNumber = "5", .OnBoard = 2}.InsertNewRecord(db, err), err)
             Dim payoff As New ScenePayoff With {.SceneCardID = vault.SceneCardID, .ScenePayoff = "the gun fires"}
             Assert.True(payoff.InsertNewRecord(db, err), err)
@@ -190,7 +193,7 @@ Public Class ImportExportTests
         Assert.Equal(Enumerable.Range(1, 15).Select(Function(n) "Beat " & n).ToArray(), scr.Beats.Select(Function(b) b.Description).ToArray())
         Dim card As ScreenplayClasses.SceneCard = Assert.Single(scr.SceneCards)
         Assert.Equal("INT. VAULT - NIGHT", card.Heading)
-        Assert.Equal({"Dialogue:Open it."}, Parts(scr, card))
+        Assert.Equal({"Character:ANN", "Dialogue:Open it."}, Parts(scr, card))
         Assert.Equal("EXT. DOCKS - DAY", Assert.Single(scr.LitterBoxCards).Heading)
         Dim setup As SceneSetup = Assert.Single(scr.SceneSetups)
         Assert.Equal(card.SceneCardID, setup.SceneCardID)
@@ -233,9 +236,10 @@ Public Class ImportExportTests
         old.Tables("tblScenePayoff").Rows.Add(2, 3, "the gun fires")
         WriteDataSet(old, Path.Combine(data, "SaveTheCatScreenPlay7.stc"))
 
-        Dim folder As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "Save The Cat")
+        ' The start converts only while it makes a new master file, so one already there is put aside.
+        Dim master As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "Save The Cat", "STCMasterFile.stcmf")
         Dim converted As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, title & ".stcsf")
-        Dim made As String() = {Path.Combine(folder, "STCMasterFile.stcmf"), converted}.Where(Function(f) Not File.Exists(f)).ToArray()
+        If File.Exists(master) Then File.Move(master, master & ".kept")
         Interaction.SaveSetting("SaveTheCat", "Settings", "DataPath", data)
         Settings.CallUpgrade = False : Settings.Version4UpgradeShown = True : Settings.ShowedHowToVideo = True
         Settings.SampleFilesShown = True : Settings.SerialNumber = "" : Settings.ActivationCode = ""
@@ -249,6 +253,7 @@ Public Class ImportExportTests
                 Application.DoEvents()
             Loop
             Assert.Empty(_errors)
+            Assert.True(File.Exists(converted))
             Using db As New SQLiteConnection("data source=" & converted)
                 db.Open()
                 Dim scr As New Screenplay
@@ -263,9 +268,9 @@ Public Class ImportExportTests
         Finally
             Interaction.DeleteSetting("SaveTheCat", "Settings", "DataPath")
             startup.UserInformation.Database?.Close()
-            For Each f As String In made
-                File.Delete(f)
-            Next
+            File.Delete(converted)
+            If File.Exists(master) Then File.Delete(master)
+            If File.Exists(master & ".kept") Then File.Move(master & ".kept", master)
         End Try
     End Sub
 

@@ -28,7 +28,7 @@ Public Class ReportTests
     End Sub
 
     ' Answers the windows a report opens: the whole story's choice proceeds, the note colour picker
-    ' takes colour 2, a file dialog the next queued path, a message its OK; an error is noted.
+    ' takes colour 2, a file dialog the next queued path, a message its OK, a tip is closed; an error is noted.
     Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If TypeOf f Is frmTheWholeStory AndAlso f.Visible Then
@@ -37,6 +37,8 @@ Public Class ReportTests
                 f.Controls.OfType(Of Button)().Single(Function(b) CShort(b.Tag) = 2).PerformClick()
             ElseIf TypeOf f Is frmMessage Then
                 f.DialogResult = DialogResult.OK
+            ElseIf TypeOf f Is frmHelp Then
+                f.DialogResult = DialogResult.Cancel
             ElseIf TypeOf f Is frmError Then
                 _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
                 f.DialogResult = DialogResult.Cancel
@@ -195,7 +197,7 @@ Public Class ReportTests
         Dim pre As frmReportPreview = Report(frm, frm.mnuRCSAveryBusinessCards)
         Dim text As String = PagesText(pre)
         Assert.True(text.Split({"INT. VAULT - NIGHT"}, StringSplitOptions.None).Length > 3, text)
-        AssertHolds(text, sentences)
+        AssertHolds(System.Text.RegularExpressions.Regex.Replace(text, "\s+", " "), sentences)
         AssertHolds(text, "+/-", "Hope to fear", "Guards", "EXT. DOCKS - DAY")
     End Sub
 
@@ -214,7 +216,7 @@ Public Class ReportTests
             _answers.Enqueue(file)
             ClickTool(pre, export(0))
             Assert.Empty(_errors)
-            AssertHolds(IO.File.ReadAllText(file, Text.Encoding.GetEncoding(1252)), "The safecracker.", "The driver.")
+            AssertHolds(IO.File.ReadAllText(file, System.Text.Encoding.GetEncoding(1252)), "The safecracker.", "The driver.")
         Next
         Assert.StartsWith("%PDF", IO.File.ReadAllText(Path.Combine(_dir, "report.pdf")))
     End Sub

@@ -126,7 +126,12 @@ Public Class StartTests
     Public Sub FirstStartWithDemoMakesTheMasterFileAndOpensTheSampleStories()
         Dim folder As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "Save The Cat")
         Dim master As String = Path.Combine(folder, "STCMasterFile.stcmf")
-        Dim made As String() = {master, Path.Combine(folder, "Spider-Man 2.stcsf"), Path.Combine(folder, "How to Train Your Dragon.stcsf")}.Where(Function(f) Not File.Exists(f)).ToArray()
+        ' Files already there are put aside for the run and brought back after it.
+        Dim made As String() = {master, Path.Combine(folder, "Spider-Man 2.stcsf"), Path.Combine(folder, "How to Train Your Dragon.stcsf")}
+        Dim kept As String() = made.Where(Function(f) File.Exists(f)).ToArray()
+        For Each f As String In kept
+            File.Move(f, f & ".rv-test")
+        Next
         Settings.AgreedToLicense = ""
         Settings.MasterFileLocation = ""
         Settings.SampleFilesShown = False
@@ -153,6 +158,9 @@ Public Class StartTests
             For Each f As String In made
                 File.Delete(f)
             Next
+            For Each f As String In kept
+                File.Move(f & ".rv-test", f)
+            Next
         End Try
     End Sub
 
@@ -166,6 +174,7 @@ Public Class StartTests
         End Try
         NewUser("Master")
         _activation.Enqueue(Sub(a)
+                                a.optInternet.PerformClick()
                                 a.txtSerialNumber.Text = "STC30" : a.txtSN2.Text = "AAAAA" : a.txtSN3.Text = "BBBBB"
                                 a.txtSN4.Text = "CCCCC" : a.txtSN5.Text = "DDDDD"
                                 a.cmdActivate.PerformClick()
