@@ -136,12 +136,13 @@ Public Class StartTests
         Settings.MasterFileLocation = ""
         Settings.SampleFilesShown = False
         _activation.Enqueue(Sub(a) a.cmdDemo.PerformClick())
-        Dim startup As frmStartup = RunStartup()
-        Dim deadline As Date = Date.Now.AddSeconds(20)
-        Do While Application.OpenForms.OfType(Of frmMain)().Count < 2 AndAlso Date.Now < deadline
-            Application.DoEvents()
-        Loop
+        Dim startup As frmStartup = Nothing
         Try
+            startup = RunStartup()
+            Dim deadline As Date = Date.Now.AddSeconds(20)
+            Do While Application.OpenForms.OfType(Of frmMain)().Count < 2 AndAlso Date.Now < deadline
+                Application.DoEvents()
+            Loop
             Assert.Empty(_errors)
             Assert.True(SaveTheCatMain.gbDemo)
             Assert.Equal("YES", Settings.AgreedToLicense)
@@ -154,7 +155,7 @@ Public Class StartTests
             For Each f As frmMain In Application.OpenForms.OfType(Of frmMain)().ToList()
                 f.Dispose()
             Next
-            startup.UserInformation.Database.Close()
+            startup?.UserInformation.Database?.Close()
             For Each f As String In made
                 File.Delete(f)
             Next
@@ -182,7 +183,7 @@ Public Class StartTests
         _activation.Enqueue(Sub(a) a.cmdDemo.PerformClick())
         RunStartup()
         Assert.Empty(_activation)
-        Assert.NotEmpty(_messages)
+        Assert.Equal({"You have entered an invalid Serial Number."}, _messages)
         Assert.Equal("", Settings.SerialNumber)
         Assert.True(SaveTheCatMain.gbDemo)
         Assert.Equal("", Application.OpenForms.OfType(Of frmMain)().Single().FileName)
