@@ -41,8 +41,9 @@ Public Class StartTests
         Next
     End Sub
 
-    ' Messages are read and answered with OK or Yes, an auto tip is closed, the licence is accepted, the activation dialog
-    ' does what the test queued, a file dialog takes the next queued path and an error is noted.
+    ' Messages are read and answered with OK or Yes, an auto tip is closed, the licence is accepted,
+    ' the activation dialog does what the test queued, a file dialog or message box takes the next
+    ' queued answer and an error is noted.
     Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If _seen.Contains(f) OrElse Not f.Visible Then Continue For
@@ -174,6 +175,11 @@ Public Class StartTests
             ' The stand-in of the start command already listens there.
         End Try
         NewUser("Master")
+        ' A several-user serial whose subscription date has passed is checked again first.
+        Settings.SerialNumber = "STC30AAAAABBBBBCCCCCDDDDD"
+        Settings.ActivationCode = "1"
+        Settings.SerialNumberType = Utilities.EncryptWord("5|" & Date.Today.AddDays(-1).ToString)
+        Dim subscription As String = Settings.SerialNumberType
         _activation.Enqueue(Sub(a)
                                 a.optInternet.PerformClick()
                                 a.txtSerialNumber.Text = "STC30" : a.txtSN2.Text = "AAAAA" : a.txtSN3.Text = "BBBBB"
@@ -184,6 +190,7 @@ Public Class StartTests
         RunStartup()
         Assert.Empty(_activation)
         Assert.Equal({"You have entered an invalid Serial Number."}, _messages)
+        Assert.Equal(subscription, Settings.SerialNumberType)
         Assert.Equal("", Settings.SerialNumber)
         Assert.True(SaveTheCatMain.gbDemo)
         Assert.Equal("", Application.OpenForms.OfType(Of frmMain)().Single().FileName)
@@ -207,6 +214,21 @@ Public Class StartTests
         Assert.Empty(_activation)
         Assert.Contains("The Activation Code you entered is incorrect.", _messages)
         Assert.Equal("", Settings.ActivationCode)
+    End Sub
+
+    <Fact>
+    Public Sub ExpiredTrialGreysOutDemo()
+        NewUser("Master")
+        Settings.NextCheckForUpdates = Date.Today.AddDays(-1)
+        Dim demo As String = Nothing
+        _activation.Enqueue(Sub(a)
+                                demo = a.cmdDemo.Enabled & " " & a.cmdDemo.Text
+                                ' Only a purchase goes on from here; the test leaves through Demo.
+                                a.cmdDemo.Enabled = True
+                                a.cmdDemo.PerformClick()
+                            End Sub)
+        RunStartup()
+        Assert.Equal("False Expired", demo)
     End Sub
 
     <Fact>
@@ -256,9 +278,13 @@ Public Class StartTests
         Next
         Assert.Equal({stories(4), stories(3), stories(2), stories(1)}, {Settings.MostRecentFile1, Settings.MostRecentFile2, Settings.MostRecentFile3, Settings.MostRecentFile4})
         frm.mnuFClose.PerformClick()
+        _answers.Enqueue(stories(0))
+        frm.menuFOpen.PerformClick()
+        Assert.Equal(stories(0), frm.FileName)
+        frm.mnuFClose.PerformClick()
         frm.menuORF3.PerformClick()
-        Assert.Equal(stories(2), frm.FileName)
-        Assert.Equal({stories(2), stories(4), stories(3), stories(1)}, {frm.menuORF1.Text, frm.menuORF2.Text, frm.menuORF3.Text, frm.menuORF4.Text})
+        Assert.Equal(stories(3), frm.FileName)
+        Assert.Equal({stories(3), stories(0), stories(4), stories(2)}, {frm.menuORF1.Text, frm.menuORF2.Text, frm.menuORF3.Text, frm.menuORF4.Text})
         frm.menuORClearList.PerformClick()
         Assert.False(frm.menuORF1.Available)
         Assert.Equal("", Settings.MostRecentFile1)
