@@ -19,8 +19,6 @@ Partial Public Class frmMain
 
             Dim SceneCardControl As SceneCard = Nothing
             For Each mSceneCard In _Screenplay.SceneCards
-                Dim PageNumber As Double = mSceneCard.PageNumber
-                Dim ScreenplayPageCount As Double = _Screenplay.PageCount
 
                 ' Find the scene card control associated with this scene card.
                 SceneCardControl = _SceneCardControls.Item(mSceneCard.SceneCardID)

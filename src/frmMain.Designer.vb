@@ -1141,6 +1141,7 @@ Partial Class frmMain
     Me.grdCharacters.Dock = System.Windows.Forms.DockStyle.Fill
     Me.grdCharacters.Location = New System.Drawing.Point(0, 23)
     Me.grdCharacters.MultiSelect = False
+    Me.grdCharacters.AllowDrop = True
     Me.grdCharacters.Name = "grdCharacters"
     Me.grdCharacters.ReadOnly = True
     Me.grdCharacters.RowHeadersVisible = False

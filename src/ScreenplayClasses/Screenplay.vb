@@ -669,8 +669,8 @@ Public Class Screenplay
             Dim cards As New List(Of SceneCard)
             If Not LoadList("SELECT BeatID FROM Beat WHERE ScreenplayID = @ScreenplayID ORDER BY BeatNumber", _Beats, ErrorMessage) OrElse
                 Not LoadList("SELECT LoglineID FROM Logline WHERE ScreenplayID = @ScreenplayID ORDER BY LoglineID", _Loglines, ErrorMessage) OrElse
-                Not LoadList("SELECT CharacterID FROM Character WHERE ScreenplayID = @ScreenplayID ORDER BY CharacterID", _Characters, ErrorMessage) OrElse
-                Not LoadList("SELECT SceneLocationID FROM SceneLocation WHERE ScreenplayID = @ScreenplayID ORDER BY SceneLocationID", _SceneLocations, ErrorMessage) OrElse
+                Not LoadList("SELECT CharacterID FROM Character WHERE ScreenplayID = @ScreenplayID ORDER BY CharacterName", _Characters, ErrorMessage) OrElse
+                Not LoadList("SELECT SceneLocationID FROM SceneLocation WHERE ScreenplayID = @ScreenplayID ORDER BY Location", _SceneLocations, ErrorMessage) OrElse
                 Not LoadList("SELECT StickyNoteID FROM StickyNote WHERE ScreenplayID = @ScreenplayID ORDER BY StickyNoteID", _StickyNotes, ErrorMessage) OrElse
                 Not LoadList("SELECT AttachedObjectID FROM AttachedObject WHERE ScreenplayID = @ScreenplayID ORDER BY AttachedObjectID", _AttachedObjects, ErrorMessage) OrElse
                 Not LoadList("SELECT ColorCodeID FROM ColorCode WHERE ScreenplayID = @ScreenplayID ORDER BY ColorCodeID", _ColorCodes, ErrorMessage) OrElse

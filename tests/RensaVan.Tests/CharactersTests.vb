@@ -18,6 +18,7 @@ Public Class CharactersTests
     ' Work to do once inside a modal dialog of the given type.
     Private _inDialog As Action(Of Form)
     Private _dialogType As Type
+    Private _user As UserClasses.UserInformation
 
     Public Sub New()
         RensaVan.SaveTheCatMain.gbDemo = False
@@ -37,7 +38,8 @@ Public Class CharactersTests
             If _inDialog IsNot Nothing AndAlso f.GetType() Is _dialogType AndAlso f.Visible Then
                 Dim work As Action(Of Form) = _inDialog
                 _inDialog = Nothing
-                work(f)
+                ' Posted, so that the windows it opens are answered by later ticks.
+                f.BeginInvoke(Sub() work(f))
             ElseIf TypeOf f Is frmMessage AndAlso f.Visible Then
                 Dim m As frmMessage = CType(f, frmMessage)
                 If m.cmdYes.Visible Then _questions.Add(m.lblMessage.Text)
@@ -101,8 +103,6 @@ Public Class CharactersTests
         End If
         Return story
     End Function
-
-    Private _user As UserClasses.UserInformation
 
     Private Function Open(story As String) As frmMain
         Dim frm As New frmMain With {.UserInformation = _user}
@@ -213,9 +213,10 @@ Public Class CharactersTests
                                        End Sub)
         Dim frm As frmMain = Open(story)
         frm.optCharacters.Checked = True
+        Assert.True(frm.grdCharacters.AllowDrop)
         frm.grdCharacters.CurrentCell = frm.grdCharacters.Rows(0).Cells(1)
-        Dim rowCentre As Drawing.Rectangle = frm.grdCharacters.GetCellDisplayRectangle(1, 1, False)
-        Dim at As Drawing.Point = frm.grdCharacters.PointToScreen(New Drawing.Point(rowCentre.X + 5, rowCentre.Y + 5))
+        Dim cell As Drawing.Rectangle = frm.grdCharacters.GetCellDisplayRectangle(1, 1, False)
+        Dim at As Drawing.Point = frm.grdCharacters.PointToScreen(New Drawing.Point(cell.X + 5, cell.Y + 5))
         Dim data As New DataObject(frm.Screenplay.AttachedObjects(0))
         Raise(frm.grdCharacters, "OnDragDrop", New DragEventArgs(data, 0, at.X, at.Y, DragDropEffects.Link, DragDropEffects.Link))
 
