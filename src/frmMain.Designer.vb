@@ -1747,6 +1747,7 @@ Partial Class frmMain
     Me.sbrGeneralNotesVertical.Name = "sbrGeneralNotesVertical"
     Me.sbrGeneralNotesVertical.Size = New System.Drawing.Size(17, 153)
     Me.pnlGeneralNotes.Location = New System.Drawing.Point(0, 0)
+    Me.pnlGeneralNotes.AllowDrop = True
     Me.pnlGeneralNotes.Name = "pnlGeneralNotes"
     Me.pnlGeneralNotes.Size = New System.Drawing.Size(983, 136)
     '
