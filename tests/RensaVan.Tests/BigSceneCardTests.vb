@@ -18,6 +18,7 @@ Public Class BigSceneCardTests
 
     Public Sub New()
         RensaVan.SaveTheCatMain.gbDemo = False
+        UseNewMasterFile()
         AddHandler Application.ThreadException, AddressOf NoteException
         _timer.Start()
     End Sub

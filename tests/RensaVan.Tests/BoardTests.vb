@@ -16,6 +16,7 @@ Public Class BoardTests
 
     Public Sub New()
         RensaVan.SaveTheCatMain.gbDemo = False
+        UseNewMasterFile()
         _timer.Start()
     End Sub
 

@@ -22,6 +22,7 @@ Public Class CharactersTests
 
     Public Sub New()
         RensaVan.SaveTheCatMain.gbDemo = False
+        UseNewMasterFile()
         _timer.Start()
     End Sub
 

@@ -18,6 +18,7 @@ Public Class GeneralNotesTests
 
     Public Sub New()
         RensaVan.SaveTheCatMain.gbDemo = False
+        UseNewMasterFile()
         _timer.Start()
     End Sub
 
