@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Data.SQLite
 Imports System.Windows.Forms
 Imports RensaVan.ScreenplayClasses
@@ -7,73 +6,7 @@ Imports RensaVan.ScreenplayClasses
 ' characters and the script page.
 <Collection("Windows")>
 Public Class BigSceneCardTests
-    Implements IDisposable
-
-    Private ReadOnly _dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "rv-bigcard-" & Guid.NewGuid.ToString("N"))).FullName
-    Private ReadOnly _errors As New List(Of String)
-    Private ReadOnly _messages As New List(Of String)
-    Private ReadOnly _clicks As New Queue(Of String)
-    Private WithEvents _timer As New Timer With {.Interval = 100}
-    Private ReadOnly _formsBefore As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
-
-    Public Sub New()
-        RensaVan.SaveTheCatMain.gbDemo = False
-        UseNewMasterFile()
-        AddHandler Application.ThreadException, AddressOf NoteException
-        _timer.Start()
-    End Sub
-
-    ' An exception out of an event handler is noted, as the program has no handler of its own.
-    Private Sub NoteException(sender As Object, e As Threading.ThreadExceptionEventArgs)
-        _errors.Add(e.Exception.ToString())
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _timer.Stop()
-        RemoveHandler Application.ThreadException, AddressOf NoteException
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Except(_formsBefore).ToList()
-            f.Dispose()
-        Next
-    End Sub
-
-    ' Yes or OK to a message, the cat's tip closed, Link in the link picker, the queued button in a script pop-up; an
-    ' error window is noted and closed.
-    Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If TypeOf f Is frmMessage Then
-                _messages.Add(CType(f, frmMessage).lblMessage.Text)
-                f.DialogResult = If(CType(f, frmMessage).cmdYes.Visible, DialogResult.Yes, DialogResult.OK)
-            ElseIf TypeOf f Is frmError Then
-                _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
-                f.DialogResult = DialogResult.Cancel
-            ElseIf TypeOf f Is frmHelp Then
-                f.Close()
-            ElseIf TypeOf f Is frmSetupPayoffSelector Then
-                CType(f, frmSetupPayoffSelector).cmdOK.PerformClick()
-            ElseIf (TypeOf f Is frmScriptPopUpMenu OrElse TypeOf f Is frmScriptPopUpInsertMenu) AndAlso _clicks.Count > 0 Then
-                CType(f.Controls(_clicks.Dequeue()), Button).PerformClick()
-            End If
-        Next
-    End Sub
-
-    ' A story with the 15 beats of a new one; seed adds its cards.
-    Private Function NewStory(seed As Action(Of SQLiteConnection, Screenplay)) As String
-        Dim story As String = Path.Combine(_dir, Guid.NewGuid.ToString("N") & ".stcsf")
-        File.WriteAllBytes(story, RensaVan.My.Resources.Databases.SaveTheCatStory)
-        Using db As New SQLiteConnection("data source=" & story)
-            db.Open()
-            Dim err As String = ""
-            Dim scrn As New Screenplay With {.ScreenplayTitle = "Heist", .PageCount = 110, .WindowState = 2}
-            Assert.True(scrn.InsertNewRecord(db, err), err)
-            Assert.True(scrn.LoadScriptElements(err), err)
-            Assert.True(New Logline With {.ScreenplayID = scrn.ScreenplayID, .CurrentLoglineFlag = 1}.InsertNewRecord(db, err), err)
-            For n As Short = 1 To 15
-                Assert.True(New Beat With {.ScreenplayID = scrn.ScreenplayID, .BeatNumber = n}.InsertNewRecord(db, err), err)
-            Next
-            seed(db, scrn)
-        End Using
-        Return story
-    End Function
+    Inherits WindowTest
 
     Private Shared Function AddCard(db As SQLiteConnection, scrn As Screenplay, heading As String, page As Short) As ScreenplayClasses.SceneCard
         Dim sect As New GeneralClasses.BoardSections With {.PageCount = 110}
@@ -83,30 +16,11 @@ Public Class BigSceneCardTests
         Return card
     End Function
 
-    Private Function Open(story As String) As frmMain
-        Dim frm As New frmMain With {.UserInformation = New UserClasses.UserInformation}
-        frm.Show()
-        frm.FileName = story
-        Return frm
-    End Function
-
     ' Opens the big card on the story's card with that heading, as the board's cards do.
     Private Shared Function OpenBig(frm As frmMain, heading As String) As BigSceneCard
         frm.OpenBigSceneCard(frm.Screenplay.SceneCards.Single(Function(c) c.Heading = heading), True, 1)
         Return frm.pnlBoardContainer.Controls.OfType(Of BigSceneCard)().Single(Function(b) b.Tag = "MainCard")
     End Function
-
-    Private Shared Function Reload(story As String) As Screenplay
-        Dim scrn As New Screenplay
-        Dim db As New SQLiteConnection("data source=" & story)
-        db.Open()
-        Assert.True(scrn.LoadScreenplay(db, ""))
-        Return scrn
-    End Function
-
-    Private Shared Sub Raise(target As Object, method As String, e As EventArgs)
-        target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {e})
-    End Sub
 
     ' Typing into a box and leaving it: Enter, the text, Leave, Validating and, unless refused,
     ' Validated.
@@ -156,7 +70,6 @@ Public Class BigSceneCardTests
         Assert.Equal("55", saved.PageNumber)
         Assert.Equal(beat, saved.CurrentBeatSection)
         Assert.Equal(card.BoardSections.TopForBoardBeatSection(beat) + 2, saved.PositionTop)
-        Assert.Empty(_errors)
     End Sub
 
     <Fact>
@@ -174,7 +87,6 @@ Public Class BigSceneCardTests
         Assert.Equal("1", saved.PageNumber)
         Assert.Equal(CShort(1), saved.CurrentBeatSection)
         Assert.Equal(CDate("12:00:00 am"), saved.StartDateTime)
-        Assert.Empty(_errors)
     End Sub
 
     <Fact>
@@ -197,7 +109,6 @@ Public Class BigSceneCardTests
         Assert.True(card.lblCharacters.Visible)
         Dim saved As SceneCardCharacter = Assert.Single(Reload(story).SceneCards.Single().SceneCardCharacters)
         Assert.Equal("the safecracker", saved.Description)
-        Assert.Empty(_errors)
     End Sub
 
     <Fact>
@@ -220,7 +131,8 @@ Public Class BigSceneCardTests
         ' Typed, linked in the same row, and only then the row is left.
         card.grdSetups.EditingControl.Text = "a gun in the drawer"
         card.grdSetups.EndEdit()
-        Raise(card.grdSetups, "OnCellClick", New DataGridViewCellEventArgs(card.grdSetups.Columns("Unlink").Index, 0))
+        InDialog(Of frmSetupPayoffSelector)(Sub() Raise(card.grdSetups, "OnCellClick", New DataGridViewCellEventArgs(card.grdSetups.Columns("Unlink").Index, 0)),
+                                            Sub(picker) picker.cmdOK.PerformClick())
         Raise(card.grdSetups, "OnRowValidated", New DataGridViewCellEventArgs(1, 0))
 
         Assert.Equal(payoffID, setup.ScenePayoffID)
@@ -229,7 +141,6 @@ Public Class BigSceneCardTests
         Dim saved As SceneSetup = Reload(story).SceneSetups.Single()
         Assert.Equal(payoffID, saved.ScenePayoffID)
         Assert.Equal("a gun in the drawer", saved.SceneSetup)
-        Assert.Empty(_errors)
     End Sub
 
     <Fact>
@@ -251,7 +162,6 @@ Public Class BigSceneCardTests
         Dim saved As Screenplay = Reload(story)
         Assert.Empty(saved.ScenePayoffs)
         Assert.Equal(0, saved.SceneSetups.Single().ScenePayoffID)
-        Assert.Empty(_errors)
     End Sub
 
     <Fact>
@@ -267,7 +177,8 @@ Public Class BigSceneCardTests
                                        End Sub)
         Dim frm As frmMain = Open(story)
 
-        Raise(frm.grdSetups, "OnCellClick", New DataGridViewCellEventArgs(0, 1))
+        InDialog(Of frmSetupPayoffSelector)(Sub() Raise(frm.grdSetups, "OnCellClick", New DataGridViewCellEventArgs(0, 1)),
+                                            Sub(picker) picker.cmdOK.PerformClick())
         Assert.Equal(payoffID, Reload(story).SceneSetups.Single().ScenePayoffID)
         Assert.Equal("INT. OFFICE (p. 80)" & vbCrLf & "the gun fires", frm.grdSetups.Rows(1).Cells(1).Value)
 
@@ -275,7 +186,6 @@ Public Class BigSceneCardTests
         Dim card As BigSceneCard = frm.pnlBoardContainer.Controls.OfType(Of BigSceneCard)().Single()
         Assert.Equal("INT. OFFICE", card.SceneCard.Heading)
         Assert.True(card.optPayoffs.Checked)
-        Assert.Empty(_errors)
     End Sub
 
     <Fact>
@@ -302,7 +212,6 @@ Public Class BigSceneCardTests
         card = OpenBig(Open(story), "INT. VAULT")
         Assert.Equal({"Rain hits the window.", "ANN", "Who's there?"}, ScriptBoxes(card).Select(Function(b) b.Text).ToArray())
         Assert.Equal({"Action", "Character", "Dialogue"}, ScriptBoxes(card).Select(Function(b) CStr(b.Tag)).ToArray())
-        Assert.Empty(_errors)
     End Sub
 
     <Fact>
@@ -321,21 +230,20 @@ Public Class BigSceneCardTests
         Dim first As TextBox = ScriptBoxes(card)(0)
 
         ' A drag down the margin over the first line, then Cut.
-        _clicks.Enqueue("cmdCut")
         Raise(card.pnlScriptPage, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, first.Top + 2, 0))
         Raise(card.pnlScriptPage, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, first.Left + 5, first.Top + 5, 0))
-        Raise(card.pnlScriptPage, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, first.Left + 5, first.Top + 5, 0))
+        InDialog(Of frmScriptPopUpMenu)(Sub() Raise(card.pnlScriptPage, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, first.Left + 5, first.Top + 5, 0)),
+                                        Sub(popUp) popUp.cmdCut.PerformClick())
         Assert.Equal({"Two.", "Three."}, ScriptBoxes(card).Select(Function(b) b.Text).ToArray())
 
         ' A click beside the last line, then Insert After.
-        _clicks.Enqueue("cmdInsertAfter")
         Dim last As TextBox = ScriptBoxes(card)(1)
         Raise(card.pnlScriptPage, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, last.Top + 2, 0))
-        Raise(card.pnlScriptPage, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, last.Top + 2, 0))
+        InDialog(Of frmScriptPopUpInsertMenu)(Sub() Raise(card.pnlScriptPage, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, last.Top + 2, 0)),
+                                              Sub(popUp) popUp.cmdInsertAfter.PerformClick())
 
         Assert.Equal({"Two.", "Three.", "One."}, ScriptBoxes(card).Select(Function(b) b.Text).ToArray())
         Assert.Equal({"Action:Two.", "Action:Three.", "Action:One."}, Script(story, frm.Screenplay))
-        Assert.Empty(_errors)
     End Sub
 
 End Class

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Data.SQLite
 Imports System.Drawing
 Imports System.Windows.Forms
@@ -7,58 +6,7 @@ Imports RensaVan.ScreenplayClasses
 ' The board through frmMain with a story open: cards, list view, zoom and the litter box.
 <Collection("Windows")>
 Public Class BoardTests
-    Implements IDisposable
-
-    Private ReadOnly _dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "rv-board-" & Guid.NewGuid.ToString("N"))).FullName
-    Private ReadOnly _errors As New List(Of String)
-    Private WithEvents _timer As New Timer With {.Interval = 100}
-    Private ReadOnly _formsBefore As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
-
-    Public Sub New()
-        RensaVan.SaveTheCatMain.gbDemo = False
-        UseNewMasterFile()
-        _timer.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _timer.Stop()
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Except(_formsBefore).ToList()
-            f.Dispose()
-        Next
-    End Sub
-
-    ' Yes to a question, OK to a message; an error window is noted and closed, a tip closed.
-    Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If TypeOf f Is frmMessage Then
-                f.DialogResult = If(CType(f, frmMessage).cmdYes.Visible, DialogResult.Yes, DialogResult.OK)
-            ElseIf TypeOf f Is frmError Then
-                _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
-                f.DialogResult = DialogResult.Cancel
-            ElseIf TypeOf f Is frmHelp AndAlso f.Modal Then
-                f.Close()
-            End If
-        Next
-    End Sub
-
-    ' A story with title, logline, genre and the 15 beats; seed adds its cards.
-    Private Function NewStory(seed As Action(Of SQLiteConnection, Screenplay)) As String
-        Dim story As String = Path.Combine(_dir, Guid.NewGuid.ToString("N") & ".stcsf")
-        File.WriteAllBytes(story, RensaVan.My.Resources.Databases.SaveTheCatStory)
-        Using db As New SQLiteConnection("data source=" & story)
-            db.Open()
-            Dim err As String = ""
-            Dim scrn As New Screenplay With {.ScreenplayTitle = "Heist", .PageCount = 110, .WindowState = 2, .Genre = "Golden Fleece"}
-            Assert.True(scrn.InsertNewRecord(db, err), err)
-            Assert.True(scrn.LoadScriptElements(err), err)
-            Assert.True(New Logline With {.ScreenplayID = scrn.ScreenplayID, .Logline = "A crew robs a vault.", .CurrentLoglineFlag = 1}.InsertNewRecord(db, err), err)
-            For n As Short = 1 To 15
-                Assert.True(New Beat With {.ScreenplayID = scrn.ScreenplayID, .BeatNumber = n, .Description = "Beat " & n}.InsertNewRecord(db, err), err)
-            Next
-            seed(db, scrn)
-        End Using
-        Return story
-    End Function
+    Inherits WindowTest
 
     ' A card on the given page, placed as the board places it.
     Private Shared Function AddCard(db As SQLiteConnection, scrn As Screenplay, heading As String, page As Short, Optional start As Integer = 2000) As ScreenplayClasses.SceneCard
@@ -73,25 +21,10 @@ Public Class BoardTests
         Return card
     End Function
 
-    Private Function Open(story As String) As frmMain
-        Dim frm As New frmMain With {.UserInformation = New UserClasses.UserInformation}
-        frm.Show()
-        frm.FileName = story
-        Return frm
-    End Function
-
-    Private Shared Function Scalar(story As String, sql As String) As Long
-        Using db As New SQLiteConnection("data source=" & story)
-            db.Open()
-            Return CLng(New SQLiteCommand(sql, db).ExecuteScalar())
-        End Using
-    End Function
-
     ' Raises a control's DragDrop as a drop of the card at a point on it.
     Private Shared Sub Drop(target As Control, card As ScreenplayClasses.SceneCard, at As Point)
         Dim screen As Point = target.PointToScreen(at)
-        Dim e As New DragEventArgs(New DataObject("RensaVan.ScreenplayClasses.SceneCard", card), 0, screen.X, screen.Y, DragDropEffects.Move, DragDropEffects.Move)
-        GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {e})
+        Raise(target, "OnDragDrop", New DragEventArgs(New DataObject("RensaVan.ScreenplayClasses.SceneCard", card), 0, screen.X, screen.Y, DragDropEffects.Move, DragDropEffects.Move))
     End Sub
 
     <Fact>
@@ -112,7 +45,7 @@ Public Class BoardTests
 
         ' The X on the card, answered Yes; then Undo.
         Dim onBoard As SceneCard = frm._SceneCardControls(vaultCard.SceneCardID)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(onBoard.lblDeleteCard, {EventArgs.Empty})
+        Raise(onBoard.lblDeleteCard, "OnClick", EventArgs.Empty)
         Assert.DoesNotContain(vaultCard, frm.Screenplay.SceneCards)
         Assert.DoesNotContain(onBoard, frm.pnlBoard.Controls.Cast(Of Control))
         Assert.Equal(1L, Scalar(story, "SELECT COUNT(*) FROM SceneCard"))
@@ -127,7 +60,6 @@ Public Class BoardTests
         Assert.Equal(restored.SceneCardID, setup.SceneCardID)
         Assert.Same(setup, Assert.Single(restored.Setups))
         Assert.Equal(1L, Scalar(story, "SELECT COUNT(*) FROM SceneSetup WHERE SceneCardID = " & restored.SceneCardID))
-        Assert.True(_errors.Count = 0, String.Join(vbLf, _errors))
     End Sub
 
     <Fact>
@@ -147,7 +79,6 @@ Public Class BoardTests
         Assert.Empty(frm.Screenplay.LitterBoxCards)
         Assert.Same(frm.pnlBoard, frm._SceneCardControls(card.SceneCardID).Parent)
         Assert.Equal(1L, Scalar(story, "SELECT OnBoard FROM SceneCard"))
-        Assert.True(_errors.Count = 0, String.Join(vbLf, _errors))
     End Sub
 
     <Fact>
@@ -197,7 +128,6 @@ Public Class BoardTests
         frm.cmbBoardFilterCharacter.SelectedIndex = 0
         frm.cmbBoardFilterLocation.SelectedItem = frm.Screenplay.GetLocationForLocationID(locationID)
         Assert.Equal("B", shown())
-        Assert.True(_errors.Count = 0, String.Join(vbLf, _errors))
     End Sub
 
     <Fact>
@@ -219,7 +149,6 @@ Public Class BoardTests
         Assert.Equal(2S, frm.Screenplay.BoardZoomFactor)
         Assert.Equal(CInt(width / 0.9166), frm.Screenplay.BoardWidth)
         Assert.Equal(CInt(height / 0.9166), frm.pnlBoard.Height)
-        Assert.True(_errors.Count = 0, String.Join(vbLf, _errors))
     End Sub
 
 End Class

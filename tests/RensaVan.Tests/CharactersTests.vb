@@ -1,126 +1,22 @@
-Imports System.Data.SQLite
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports RensaVan.ScreenplayClasses
 
 ' Characters, locations, beats, loglines and colour coding, through frmMain with a story open.
-' A timer answers the windows the handlers open: a question gets Yes, a message its OK, the
-' major-turn dialog Proceed, and an error window is noted and closed.
+' The major-turn dialog gets Proceed.
 <Collection("Windows")>
 Public Class CharactersTests
-    Implements IDisposable
+    Inherits WindowTest
 
-    Private ReadOnly _dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "rv-chars-" & Guid.NewGuid.ToString("N"))).FullName
-    Private ReadOnly _errors As New List(Of String)
-    Private ReadOnly _questions As New List(Of String)
-    Private WithEvents _timer As New Timer With {.Interval = 100}
-    Private ReadOnly _formsBefore As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
-    ' Work to do once inside a modal dialog of the given type.
-    Private _inDialog As Action(Of Form)
-    Private _dialogType As Type
-    Private _user As UserClasses.UserInformation
-
-    Public Sub New()
-        RensaVan.SaveTheCatMain.gbDemo = False
-        UseNewMasterFile()
-        _timer.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _timer.Stop()
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Except(_formsBefore).ToList()
-            f.Dispose()
-        Next
-        Assert.True(_errors.Count = 0, String.Join(vbLf, _errors))
-    End Sub
-
-    Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If _inDialog IsNot Nothing AndAlso f.GetType() Is _dialogType AndAlso f.Visible Then
-                Dim work As Action(Of Form) = _inDialog
-                _inDialog = Nothing
-                ' Posted, so that the windows it opens are answered by later ticks.
-                f.BeginInvoke(Sub() work(f))
-            ElseIf TypeOf f Is frmMessage AndAlso f.Visible Then
-                Dim m As frmMessage = CType(f, frmMessage)
-                If m.cmdYes.Visible Then _questions.Add(m.lblMessage.Text)
-                m.DialogResult = If(m.cmdYes.Visible, DialogResult.Yes, DialogResult.OK)
-            ElseIf TypeOf f Is frmError AndAlso f.Visible Then
-                _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
-                f.DialogResult = DialogResult.Cancel
-            ElseIf TypeOf f Is frmInitialBeatCards AndAlso f.Visible Then
-                CType(f, frmInitialBeatCards).cmdProceed.PerformClick()
-            ElseIf TypeOf f Is frmHelp AndAlso f.Visible Then
-                f.Close()
-            End If
-        Next
-    End Sub
-
-    ' Raises a control's event as the user's action would (OnClick, OnValidated, ...).
-    Private Shared Sub Raise(target As Control, method As String, e As EventArgs)
-        target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public,
-                                   Nothing, New Type() {e.GetType()}, Nothing).Invoke(target, New Object() {e})
-    End Sub
+    Protected Overrides Function AnswerFor(f As Form) As Action
+        If TypeOf f Is frmInitialBeatCards Then Return AddressOf CType(f, frmInitialBeatCards).cmdProceed.PerformClick
+        Return MyBase.AnswerFor(f)
+    End Function
 
     ' Types text into a field and leaves it.
     Private Shared Sub TypeInto(box As TextBox, text As String)
         box.Text = text
         Raise(box, "OnValidated", EventArgs.Empty)
     End Sub
-
-    ' Runs work inside the next modal dialog of type T while action opens it.
-    Private Sub InDialog(Of T As Form)(action As Action, work As Action(Of T))
-        _dialogType = GetType(T)
-        _inDialog = Sub(f) work(CType(f, T))
-        action()
-        Assert.Null(_inDialog)
-    End Sub
-
-    ' A master file with the default colour codes, and a new story made as File > New makes it.
-    Private Function NewStory(Optional prepare As Action(Of Screenplay) = Nothing) As String
-        Dim master As String = Path.Combine(_dir, Guid.NewGuid.ToString("N") & ".stcmf")
-        File.WriteAllBytes(master, RensaVan.My.Resources.Databases.SaveTheCatUserData)
-        Dim mdb As New SQLiteConnection("data source=" & master)
-        mdb.Open()
-        Dim err As String = ""
-        Dim user As New UserClasses.UserInformation With {.FirstName = "Ann", .LastName = "Lee", .SerialNumber = "S1"}
-        Assert.True(user.InsertNewRecord(mdb, err), err)
-        Assert.True(user.CreateDefaultColorCodes(err), err)
-        _user = user
-
-        Dim story As String = Path.Combine(_dir, Guid.NewGuid.ToString("N") & ".stcsf")
-        File.WriteAllBytes(story, RensaVan.My.Resources.Databases.SaveTheCatStory)
-        Dim frm As New frmMain With {.UserInformation = user}
-        Assert.True(CBool(GetType(frmMain).GetMethod("PopulateDefaultsInFile", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {story})))
-        frm.Dispose()
-        If prepare IsNot Nothing Then
-            Using db As New SQLiteConnection("data source=" & story)
-                db.Open()
-                Dim scrn As New Screenplay
-                Assert.True(scrn.LoadScreenplay(db, err), err)
-                prepare(scrn)
-                Assert.True(scrn.Save(err), err)
-            End Using
-        End If
-        Return story
-    End Function
-
-    Private Function Open(story As String) As frmMain
-        Dim frm As New frmMain With {.UserInformation = _user}
-        frm.Show()
-        frm.FileName = story
-        Application.DoEvents()
-        Return frm
-    End Function
-
-    Private Shared Function Reload(story As String) As Screenplay
-        Dim db As New SQLiteConnection("data source=" & story)
-        db.Open()
-        Dim scrn As New Screenplay
-        Dim err As String = ""
-        Assert.True(scrn.LoadScreenplay(db, err), err)
-        Return scrn
-    End Function
 
     ' Clicks the name row of the item with this name.
     Private Shared Sub ClickRow(grid As DataGridView, name As String)
@@ -204,7 +100,7 @@ Public Class CharactersTests
             bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
         End Using
         Dim attachment As ScreenplayClasses.AttachedObject = Nothing
-        Dim story As String = NewStory(Sub(s)
+        Dim story As String = NewStory(Sub(db, s)
                                            Dim err As String = ""
                                            Assert.True(New Character With {.ScreenplayID = s.ScreenplayID, .CharacterName = "AMY"}.InsertNewRecord(s.Database, err))
                                            attachment = New ScreenplayClasses.AttachedObject With {.ScreenplayID = s.ScreenplayID, .Title = "Face", .ObjectType = 1, .FileName = png}
@@ -229,14 +125,8 @@ Public Class CharactersTests
 
     <Fact>
     Public Sub LastBeatTypedIsSavedAndOffersTheMajorTurnCards()
-        Dim story As String = NewStory(Sub(s)
-                                           s.ScreenplayTitle = "Heist"
-                                           s.Genre = "Golden Fleece"
-                                           s.CurrentLogline.Logline = "A thief steals a vault."
-                                           For Each b As Beat In s.Beats.Skip(1)
-                                               b.Description = "Beat " & b.BeatNumber
-                                           Next
-                                       End Sub)
+        ' Every beat but the first is written.
+        Dim story As String = NewStory(Sub(db, s) s.Beats(0).Description = "")
         Dim frm As frmMain = Open(story)
         ' Row 1 is the first beat's description.
         frm.grdBeats.Rows(1).Cells(1).Value = "Dawn over the city"
@@ -271,7 +161,7 @@ Public Class CharactersTests
 
     <Fact>
     Public Sub RenamedStoryColourIsPickedForACardStripe()
-        Dim story As String = NewStory(Sub(s)
+        Dim story As String = NewStory(Sub(db, s)
                                            Dim err As String = ""
                                            Assert.True(New ScreenplayClasses.SceneCard With {.ScreenplayID = s.ScreenplayID, .OnBoard = 1, .CurrentBeatSection = 1, .PageNumber = "1", .Heading = "VAULT"}.InsertNewRecord(s.Database, err))
                                        End Sub)

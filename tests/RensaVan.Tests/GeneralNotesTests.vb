@@ -1,5 +1,3 @@
-Imports System.Reflection
-Imports System.Data.SQLite
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports RensaVan.ScreenplayClasses
@@ -8,89 +6,14 @@ Imports RensaVan.ScreenplayClasses
 ' the notes area size and the greenlight checklist.
 <Collection("Windows")>
 Public Class GeneralNotesTests
-    Implements IDisposable
-
-    Private ReadOnly _dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "rv-notes-" & Guid.NewGuid.ToString("N"))).FullName
-    Private ReadOnly _errors As New List(Of String)
-    Private _pickColor As Short = 4
-    Private WithEvents _timer As New Timer With {.Interval = 100}
-    Private ReadOnly _formsBefore As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
-
-    Public Sub New()
-        RensaVan.SaveTheCatMain.gbDemo = False
-        UseNewMasterFile()
-        _timer.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _timer.Stop()
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Except(_formsBefore).ToList()
-            f.Dispose()
-        Next
-    End Sub
-
-    ' Yes to a question, OK to a message, the chosen colour in the colour picker, a tip closed; an
-    ' error window is noted and closed.
-    Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If TypeOf f Is frmMessage Then
-                f.DialogResult = If(CType(f, frmMessage).cmdYes.Visible, DialogResult.Yes, DialogResult.OK)
-            ElseIf TypeOf f Is frmError Then
-                _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
-                f.DialogResult = DialogResult.Cancel
-            ElseIf TypeOf f Is frmHelp AndAlso f.Visible Then
-                f.Close()
-            ElseIf TypeOf f Is frmPickCardColor AndAlso f.Visible Then
-                f.Controls.OfType(Of Button)().First(Function(b) CShort(b.Tag) = _pickColor).PerformClick()
-            End If
-        Next
-    End Sub
-
-    ' A story as File > New makes it, with its 15 beats and 55 greenlight questions.
-    Private Function NewStory() As String
-        Dim story As String = Path.Combine(_dir, Guid.NewGuid.ToString("N") & ".stcsf")
-        File.WriteAllBytes(story, RensaVan.My.Resources.Databases.SaveTheCatStory)
-        Using db As New SQLiteConnection("data source=" & story)
-            db.Open()
-            Dim err As String = ""
-            Dim scrn As New Screenplay With {.ScreenplayTitle = "Heist", .PageCount = 110, .WindowState = 2}
-            Assert.True(scrn.InsertNewRecord(db, err), err)
-            Assert.True(scrn.LoadScriptElements(err), err)
-            For n As Short = 1 To 15
-                Assert.True(New Beat With {.ScreenplayID = scrn.ScreenplayID, .BeatNumber = n}.InsertNewRecord(db, err), err)
-            Next
-            For n As Short = 1 To 55
-                Assert.True(New GreenlightChecklistQuestion With {.ScreenplayID = scrn.ScreenplayID, .QuestionNumber = n, .Answer = "N"}.InsertNewRecord(db, err), err)
-            Next
-        End Using
-        Return story
-    End Function
-
-    Private Function Open(story As String) As frmMain
-        Dim frm As New frmMain With {.UserInformation = New UserClasses.UserInformation}
-        frm.Show()
-        frm.FileName = story
-        Return frm
-    End Function
-
-    Private Shared Function Scalar(story As String, sql As String) As Object
-        Using db As New SQLiteConnection("data source=" & story)
-            db.Open()
-            Return New SQLiteCommand(sql, db).ExecuteScalar()
-        End Using
-    End Function
-
-    ' Raises a control's event as the window system would, through its protected On<Event>.
-    Private Shared Sub Raise(target As Control, name As String, e As EventArgs)
-        GetType(Control).GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {e})
-    End Sub
+    Inherits WindowTest
 
     <Fact>
     Public Sub DoubleClickMakesANoteKeptWithItsTextColourAndPlace()
         Dim story As String = NewStory()
         Dim frm As frmMain = Open(story)
-        Raise(frm.pnlGeneralNotes, "DoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 300, 200, 0))
-        Raise(frm.pnlGeneralNotes, "MouseUp", New MouseEventArgs(MouseButtons.Left, 1, 300, 200, 0))
+        Raise(frm.pnlGeneralNotes, "OnDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 300, 200, 0))
+        Raise(frm.pnlGeneralNotes, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 300, 200, 0))
         Dim note As StickyNote = frm.pnlGeneralNotes.Controls.OfType(Of StickyNote)().Single()
         Assert.Equal(New Point(300, 200), note.Location)
         Assert.Equal(1L, Scalar(story, "SELECT COUNT(*) FROM StickyNote"))
@@ -100,8 +23,9 @@ Public Class GeneralNotesTests
         note.txtTitle.Text = "Motive"
         note.rtfNotes.Focus()
         note.rtfNotes.Text = "They need the money."
-        Raise(frm.pnlGeneralNotes, "Click", EventArgs.Empty)
-        Raise(note.lblChangeColor, "Click", EventArgs.Empty)
+        Raise(frm.pnlGeneralNotes, "OnClick", EventArgs.Empty)
+        InDialog(Of frmPickCardColor)(Sub() Raise(note.lblChangeColor, "OnClick", EventArgs.Empty),
+                                      Sub(picker) picker.Controls.OfType(Of Button)().First(Function(b) CShort(b.Tag) = 4).PerformClick())
         Assert.Equal(Color.Pink, note.BackColor)
         Assert.Equal("Motive", Scalar(story, "SELECT Title FROM StickyNote"))
         Assert.Equal("They need the money.", Scalar(story, "SELECT TextNote FROM StickyNote"))
@@ -121,11 +45,10 @@ Public Class GeneralNotesTests
         Assert.Equal(CInt(note.bd.PercentageHorizontal * frm.pnlGeneralNotes.Width), note.Left)
         Assert.Equal(CLng(frm.pnlGeneralNotes.Width), Scalar(story, "SELECT GeneralNotesWidth FROM Screenplay"))
 
-        Raise(note.lblDeleteNote, "Click", EventArgs.Empty)
+        Raise(note.lblDeleteNote, "OnClick", EventArgs.Empty)
         Assert.Empty(frm.pnlGeneralNotes.Controls.OfType(Of StickyNote)())
         Assert.Empty(frm.Screenplay.StickyNotes)
         Assert.Equal(0L, Scalar(story, "SELECT COUNT(*) FROM StickyNote"))
-        Assert.Empty(_errors)
     End Sub
 
     <Fact>
@@ -140,7 +63,7 @@ Public Class GeneralNotesTests
         Dim frm As frmMain = Open(story)
 
         Dim at As Point = frm.pnlGeneralNotes.PointToScreen(New Point(50, 60))
-        Raise(frm.pnlGeneralNotes, "DragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {picture, plan}), 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy))
+        Raise(frm.pnlGeneralNotes, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {picture, plan}), 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy))
         Dim controls As AttachedObject() = frm.pnlGeneralNotes.Controls.OfType(Of AttachedObject)().OrderBy(Function(c) c.Top).ToArray()
         Assert.Equal({New Point(50, 60), New Point(70, 80)}, controls.Select(Function(c) c.Location).ToArray())
         Assert.Equal(2L, Scalar(story, "SELECT COUNT(*) FROM AttachedObject"))
@@ -153,14 +76,13 @@ Public Class GeneralNotesTests
 
         ' Opening the file attachment writes it out to the temporary folder.
         Dim written As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, Path.GetFileName(plan))
-        Raise(controls(1), "DoubleClick", EventArgs.Empty)
+        Raise(controls(1), "OnDoubleClick", EventArgs.Empty)
         Assert.Equal("In through the roof.", File.ReadAllText(written))
         File.Delete(written)
 
-        Raise(controls(1).lblDeleteNote, "Click", EventArgs.Empty)
+        Raise(controls(1).lblDeleteNote, "OnClick", EventArgs.Empty)
         Assert.Equal(1L, Scalar(story, "SELECT COUNT(*) FROM AttachedObject"))
         Assert.Same(controls(0), frm.pnlGeneralNotes.Controls.OfType(Of AttachedObject)().Single())
-        Assert.Empty(_errors)
     End Sub
 
     <Fact>
@@ -178,7 +100,6 @@ Public Class GeneralNotesTests
         frm.FileName = story
         checklist = frm.pnlGeneralNotes.Controls.OfType(Of ctrGreenlightChecklist)().Single()
         Assert.Equal({4}, checklist.lstQuestions.CheckedIndices.Cast(Of Integer)().ToArray())
-        Assert.Empty(_errors)
     End Sub
 
 End Class

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Data.SQLite
 Imports System.Windows.Forms
 Imports System.Xml.Serialization
@@ -8,67 +7,11 @@ Imports RensaVan.ScreenplayClasses
 ' program joins them. The trial refuses these; the tests run as a registered user (gbDemo off).
 <Collection("Windows")>
 Public Class ImportExportTests
-    Implements IDisposable
+    Inherits WindowTest
 
-    Private ReadOnly _dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "rv-io-" & Guid.NewGuid.ToString("N"))).FullName
-    Private ReadOnly _answers As New Queue(Of String)
-    Private ReadOnly _errors As New List(Of String)
-    Private ReadOnly _messages As New List(Of String)
-    Private WithEvents _timer As New Timer With {.Interval = 100}
-    Private ReadOnly _formsBefore As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
-    Private ReadOnly Settings As RensaVan.My.MySettings = RensaVan.My.MySettings.Default
-
-    Public Sub New()
-        SaveTheCatMain.gbDemo = False
-        _timer.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _timer.Stop()
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Except(_formsBefore).ToList()
-            f.Dispose()
-        Next
-    End Sub
-
-    ' Answers the windows the handlers open: a message with OK or Yes, the activation with Demo, a
-    ' file dialog with the next queued path; the story's tip is closed, an error noted and closed.
-    Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If Not f.Visible Then Continue For
-            If TypeOf f Is frmMessage Then
-                _messages.Add(CType(f, frmMessage).lblMessage.Text)
-                f.DialogResult = If(CType(f, frmMessage).cmdYes.Visible, DialogResult.Yes, DialogResult.OK)
-            ElseIf TypeOf f Is frmError Then
-                _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
-                f.DialogResult = DialogResult.Cancel
-            ElseIf TypeOf f Is frmHelp AndAlso f.Modal Then
-                f.Close()
-            ElseIf TypeOf f Is frmActivation Then
-                CType(f, frmActivation).cmdDemo.PerformClick()
-            ElseIf f.GetType().Name = "DialogForm" AndAlso _answers.Count > 0 Then
-                Dim dialog As FileDialog = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
-                Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
-                CType(field("fileNameComboBox"), ComboBox).Text = _answers.Dequeue()
-                CType(field("openSaveButton"), Button).PerformClick()
-            End If
-        Next
-    End Sub
-
-    ' A window of a user with a master file, as the start leaves it.
-    Private Function NewMain() As frmMain
-        Dim master As String = Path.Combine(_dir, Guid.NewGuid.ToString("N") & ".stcmf")
-        File.WriteAllBytes(master, RensaVan.My.Resources.Databases.SaveTheCatUserData)
-        Dim db As New SQLiteConnection("data source=" & master)
-        db.Open()
-        Dim user As New UserClasses.UserInformation With {.Database = db, .FirstName = "Ann"}
-        Dim err As String = ""
-        Assert.True(user.InsertNewRecord(db, err), err)
-        Assert.True(user.CreateDefaultColorCodes(err), err)
-        Settings.MasterFileLocation = master
-        Settings.Save()
-        Dim frm As New frmMain With {.UserInformation = user}
-        frm.Show()
-        Return frm
+    Protected Overrides Function AnswerFor(f As Form) As Action
+        If TypeOf f Is frmActivation Then Return AddressOf CType(f, frmActivation).cmdDemo.PerformClick
+        Return MyBase.AnswerFor(f)
     End Function
 
     Private Shared Function WindowOf(fileName As String) As frmMain
@@ -108,7 +51,7 @@ Public Class ImportExportTests
     End Function
 
     Private Function ImportFdx(fdx As String, story As String) As Screenplay
-        Dim frm As frmMain = NewMain()
+        Dim frm As frmMain = Open()
         _answers.Enqueue(fdx)
         _answers.Enqueue(story)
         frm.mnuFIFinalDraft.PerformClick()
@@ -144,7 +87,7 @@ Public Class ImportExportTests
         Dim fdx As String = WriteFdx()
         File.WriteAllText(fdx, File.ReadAllText(fdx).Replace("LockedPages>", "Unlocked>"))
         Dim story As String = Path.Combine(_dir, "refused.stcsf")
-        Dim frm As frmMain = NewMain()
+        Dim frm As frmMain = Open()
         _answers.Enqueue(fdx)
         _answers.Enqueue(story)
         frm.mnuFIFinalDraft.PerformClick()
@@ -154,29 +97,18 @@ Public Class ImportExportTests
 
     <Fact>
     Public Sub TmgExportAndImportKeepTheStory()
-        Dim story As String = Path.Combine(_dir, "Heist.stcsf")
-        File.WriteAllBytes(story, RensaVan.My.Resources.Databases.SaveTheCatStory)
-        Using db As New SQLiteConnection("data source=" & story)
-            db.Open()
-            Dim err As String = ""
-            Dim scrn As New Screenplay With {.ScreenplayTitle = "Heist", .PageCount = 110, .WindowState = 2}
-            Assert.True(scrn.InsertNewRecord(db, err), err)
-            Assert.True(scrn.LoadScriptElements(err), err)
-            Assert.True(New Logline With {.ScreenplayID = scrn.ScreenplayID, .Logline = "A crew robs a vault.", .CurrentLoglineFlag = 1}.InsertNewRecord(db, err), err)
-            For n As Short = 1 To 15
-                Assert.True(New Beat With {.ScreenplayID = scrn.ScreenplayID, .BeatNumber = n, .Description = "Beat " & n}.InsertNewRecord(db, err), err)
-            Next
-            Dim vault As New ScreenplayClasses.SceneCard With {.ScreenplayID = scrn.ScreenplayID, .Heading = "INT. VAULT - NIGHT", .PageNumber = "55", .OnBoard = 1}
-            Assert.True(vault.InsertNewRecord(db, err), err)
-            Assert.True(New ScriptPart With {.SceneCardID = vault.SceneCardID, .SortOrder = 1, .ElementTypeID = scrn.ElementForType("Character").ScriptElementID, .ScriptText = "ANN"}.InsertNewRecord(db, err), err)
-            Assert.True(New ScriptPart With {.SceneCardID = vault.SceneCardID, .SortOrder = 2, .ElementTypeID = scrn.ElementForType("Dialogue").ScriptElementID, .ScriptText = "Open it."}.InsertNewRecord(db, err), err)
-            Assert.True(New ScreenplayClasses.SceneCard With {.ScreenplayID = scrn.ScreenplayID, .Heading = "EXT. DOCKS - DAY", .PageNumber = "5", .OnBoard = 2}.InsertNewRecord(db, err), err)
-            Dim payoff As New ScenePayoff With {.SceneCardID = vault.SceneCardID, .ScenePayoff = "the gun fires"}
-            Assert.True(payoff.InsertNewRecord(db, err), err)
-            Assert.True(New SceneSetup With {.SceneCardID = vault.SceneCardID, .SceneSetup = "a gun", .ScenePayoffID = payoff.ScenePayoffID}.InsertNewRecord(db, err), err)
-        End Using
-        Dim frm As frmMain = NewMain()
-        frm.FileName = story
+        Dim story As String = NewStory(Sub(db, scrn)
+                                           Dim err As String = ""
+                                           Dim vault As New ScreenplayClasses.SceneCard With {.ScreenplayID = scrn.ScreenplayID, .Heading = "INT. VAULT - NIGHT", .PageNumber = "55", .OnBoard = 1}
+                                           Assert.True(vault.InsertNewRecord(db, err), err)
+                                           Assert.True(New ScriptPart With {.SceneCardID = vault.SceneCardID, .SortOrder = 1, .ElementTypeID = scrn.ElementForType("Character").ScriptElementID, .ScriptText = "ANN"}.InsertNewRecord(db, err), err)
+                                           Assert.True(New ScriptPart With {.SceneCardID = vault.SceneCardID, .SortOrder = 2, .ElementTypeID = scrn.ElementForType("Dialogue").ScriptElementID, .ScriptText = "Open it."}.InsertNewRecord(db, err), err)
+                                           Assert.True(New ScreenplayClasses.SceneCard With {.ScreenplayID = scrn.ScreenplayID, .Heading = "EXT. DOCKS - DAY", .PageNumber = "5", .OnBoard = 2}.InsertNewRecord(db, err), err)
+                                           Dim payoff As New ScenePayoff With {.SceneCardID = vault.SceneCardID, .ScenePayoff = "the gun fires"}
+                                           Assert.True(payoff.InsertNewRecord(db, err), err)
+                                           Assert.True(New SceneSetup With {.SceneCardID = vault.SceneCardID, .SceneSetup = "a gun", .ScenePayoffID = payoff.ScenePayoffID}.InsertNewRecord(db, err), err)
+                                       End Sub)
+        Dim frm As frmMain = Open(story)
 
         Dim tmg As String = Path.Combine(_dir, "Heist.tmg")
         _answers.Enqueue(tmg)
@@ -241,17 +173,10 @@ Public Class ImportExportTests
         Dim converted As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, title & ".stcsf")
         If File.Exists(master) Then File.Move(master, master & ".kept")
         Interaction.SaveSetting("SaveTheCat", "Settings", "DataPath", data)
-        Settings.CallUpgrade = False : Settings.Version4UpgradeShown = True : Settings.ShowedHowToVideo = True
-        Settings.SampleFilesShown = True : Settings.SerialNumber = "" : Settings.ActivationCode = ""
-        Settings.AgreedToLicense = "YES" : Settings.MasterFileLocation = ""
-        Settings.Save()
-        Dim startup As New frmStartup
+        Settings.MasterFileLocation = ""
+        Dim startup As frmStartup = Nothing
         Try
-            startup.Show()
-            Dim deadline As Date = Date.Now.AddSeconds(30)
-            Do Until Application.OpenForms.OfType(Of frmMain)().Any() OrElse Date.Now > deadline
-                Application.DoEvents()
-            Loop
+            startup = RunStartup()
             Assert.Empty(_errors)
             Assert.True(File.Exists(converted))
             Using db As New SQLiteConnection("data source=" & converted)
@@ -267,7 +192,7 @@ Public Class ImportExportTests
             End Using
         Finally
             Interaction.DeleteSetting("SaveTheCat", "Settings", "DataPath")
-            startup.UserInformation.Database?.Close()
+            startup?.UserInformation.Database?.Close()
             File.Delete(converted)
             If File.Exists(master) Then File.Delete(master)
             If File.Exists(master & ".kept") Then File.Move(master & ".kept", master)

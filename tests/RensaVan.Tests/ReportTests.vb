@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Data.SQLite
 Imports System.Windows.Forms
 Imports RensaVan.ScreenplayClasses
@@ -6,121 +5,80 @@ Imports RensaVan.ScreenplayClasses
 ' The reports from the Reports menu of frmMain with a story open, their preview and its exports.
 <Collection("Windows")>
 Public Class ReportTests
-    Implements IDisposable
+    Inherits WindowTest
 
-    Private ReadOnly _dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "rv-rpt-" & Guid.NewGuid.ToString("N"))).FullName
-    Private ReadOnly _errors As New List(Of String)
-    Private ReadOnly _answers As New Queue(Of String)
-    Private WithEvents _timer As New Timer With {.Interval = 100}
-    Private ReadOnly _formsBefore As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
-
-    Public Sub New()
-        RensaVan.SaveTheCatMain.gbDemo = False
-        _timer.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _timer.Stop()
-        RensaVan.SaveTheCatMain.gbDemo = False
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Except(_formsBefore).ToList()
-            f.Dispose()
-        Next
-    End Sub
-
-    ' Answers the windows a report opens: the whole story's choice proceeds, the note colour picker
-    ' takes colour 2, a file dialog the next queued path, a message its OK, a tip is closed; an error is noted.
-    Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If TypeOf f Is frmTheWholeStory AndAlso f.Visible Then
-                CType(f, frmTheWholeStory).cmdProceed.PerformClick()
-            ElseIf TypeOf f Is frmPickCardColor AndAlso f.Visible Then
-                f.Controls.OfType(Of Button)().Single(Function(b) CShort(b.Tag) = 2).PerformClick()
-            ElseIf TypeOf f Is frmMessage Then
-                f.DialogResult = DialogResult.OK
-            ElseIf TypeOf f Is frmHelp Then
-                f.DialogResult = DialogResult.Cancel
-            ElseIf TypeOf f Is frmError Then
-                _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
-                f.DialogResult = DialogResult.Cancel
-            ElseIf f.GetType().Name = "DialogForm" AndAlso _answers.Count > 0 Then
-                Dim dialog As FileDialog = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
-                Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
-                CType(field("fileNameComboBox"), ComboBox).Text = _answers.Dequeue()
-                CType(field("openSaveButton"), Button).PerformClick()
-            End If
-        Next
-    End Sub
+    ' The whole story's choice proceeds, the note colour picker takes colour 2.
+    Protected Overrides Function AnswerFor(f As Form) As Action
+        If TypeOf f Is frmTheWholeStory Then
+            Return AddressOf CType(f, frmTheWholeStory).cmdProceed.PerformClick
+        ElseIf TypeOf f Is frmPickCardColor Then
+            Return AddressOf f.Controls.OfType(Of Button)().Single(Function(b) CShort(b.Tag) = 2).PerformClick
+        End If
+        Return MyBase.AnswerFor(f)
+    End Function
 
     ' A story with two or more of each kind: loglines, beats, characters (ANN with a picture),
     ' locations, cards with notes, characters, colour, script, set-ups and pay-offs, litter box
     ' cards, and general notes in colours 1 and 2.
-    Private Function Open(Optional description As String = Nothing) As frmMain
-        Dim story As String = Path.Combine(_dir, Guid.NewGuid.ToString("N") & ".stcsf")
-        File.WriteAllBytes(story, RensaVan.My.Resources.Databases.SaveTheCatStory)
+    Private Function OpenStory(Optional description As String = Nothing) As frmMain
         Dim png As String = Path.Combine(_dir, "face.png")
         Using bmp As New Drawing.Bitmap(8, 8)
             bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
         End Using
-        Using db As New SQLiteConnection("data source=" & story)
-            db.Open()
-            Dim err As String = ""
-            Dim Add = Sub(ok As Boolean) Assert.True(ok, err)
-            Dim scrn As New Screenplay With {.ScreenplayTitle = "Heist", .PageCount = 110, .WindowState = 2, .Genre = "Golden Fleece", .BoardView = 1}
-            Add(scrn.InsertNewRecord(db, err))
-            Add(scrn.LoadScriptElements(err))
-            Add(New Logline With {.ScreenplayID = scrn.ScreenplayID, .Logline = "A crew robs a vault.", .CurrentLoglineFlag = 1}.InsertNewRecord(db, err))
-            Add(New Logline With {.ScreenplayID = scrn.ScreenplayID, .Logline = "A thief turns honest."}.InsertNewRecord(db, err))
-            Add(New Logline With {.ScreenplayID = scrn.ScreenplayID, .Logline = "A vault opens itself."}.InsertNewRecord(db, err))
-            For n As Short = 1 To 15
-                Add(New Beat With {.ScreenplayID = scrn.ScreenplayID, .BeatNumber = n, .Description = "Beat text " & n}.InsertNewRecord(db, err))
-            Next
-            Dim ann As New Character With {.ScreenplayID = scrn.ScreenplayID, .CharacterName = "ANN", .Description = "The safecracker.", .Wants = "One last job."}
-            Add(ann.InsertNewRecord(db, err))
-            Dim bob As New Character With {.ScreenplayID = scrn.ScreenplayID, .CharacterName = "BOB", .Description = "The driver."}
-            Add(bob.InsertNewRecord(db, err))
-            Dim face As New ScreenplayClasses.AttachedObject With {.ScreenplayID = scrn.ScreenplayID, .Title = "Mugshot", .Description = "Ann at the station.", .ObjectType = 1, .FileName = png, .Color = 2}
-            Add(face.InsertNewRecord(db, err))
-            Add(face.SaveObject(New MemoryStream(File.ReadAllBytes(png)), err))
-            Add(face.SaveThumbnail(New MemoryStream(File.ReadAllBytes(png)), err))
-            Add(New CharacterObject With {.CharacterID = ann.CharacterID, .AttachedObjectID = face.AttachedObjectID, .Description = "Front view", .PrimaryDisplayFlag = 1}.InsertNewRecord(db, err))
-            Dim bank As New SceneLocation With {.ScreenplayID = scrn.ScreenplayID, .Location = "BANK", .Description = "Marble and brass.", .Notes = "Closed on Sundays."}
-            Add(bank.InsertNewRecord(db, err))
-            Add(New SceneLocation With {.ScreenplayID = scrn.ScreenplayID, .Location = "DOCKS", .Description = "Fog and cranes."}.InsertNewRecord(db, err))
-            Dim red As New ColorCode With {.ScreenplayID = scrn.ScreenplayID, .Description = "Danger", .RedValue = 255, .AlphaValue = 255}
-            Add(red.InsertNewRecord(db, err))
-            Dim cards As New List(Of ScreenplayClasses.SceneCard)
-            For Each c In {({"INT. VAULT - NIGHT", "They drill the door.", "Alarm is off.", "55", "1"}),
-                           ({"EXT. DOCKS - DAY", "The van waits.", "Fog rolls in.", "70", "1"}),
-                           ({"INT. CAFE - DAY", "Ann meets Bob.", "", "5", "2"}),
-                           ({"EXT. ROOF - NIGHT", "A chase over tiles.", "", "90", "2"})}
-                Dim card As New ScreenplayClasses.SceneCard With {.ScreenplayID = scrn.ScreenplayID, .Heading = c(0), .Description = If(c(0) = "INT. VAULT - NIGHT" AndAlso description IsNot Nothing, description, c(1)),
-                    .Notes = c(2), .PageNumber = c(3), .OnBoard = CShort(c(4)), .SortOrder = CShort(cards.Count), .CurrentBeatSection = CShort(cards.Count + 1),
-                    .ColorLegend1ID = red.ColorCodeID, .SceneLocationID = bank.SceneLocationID, .EmotionalChange = "Hope to fear", .Conflict = "Guards"}
-                Add(card.InsertNewRecord(db, err))
-                cards.Add(card)
-            Next
-            Add(New SceneCardCharacter With {.SceneCardID = cards(0).SceneCardID, .CharacterID = ann.CharacterID, .Description = "cracks the safe"}.InsertNewRecord(db, err))
-            Add(New SceneCardCharacter With {.SceneCardID = cards(0).SceneCardID, .CharacterID = bob.CharacterID, .Description = ""}.InsertNewRecord(db, err))
-            Add(New SceneCardObject With {.SceneCardID = cards(0).SceneCardID, .AttachedObjectID = face.AttachedObjectID, .Description = "Her photo", .PrimaryDisplayFlag = 1}.InsertNewRecord(db, err))
-            Dim sortOrder As Short = 1
-            For Each p In {({"Action", "Rain hits the window."}), ({"Character", "ANN"}), ({"Dialogue", "Who's there?"})}
-                Add(New ScriptPart With {.SceneCardID = cards(0).SceneCardID, .SortOrder = sortOrder, .ElementTypeID = scrn.ElementForType(p(0)).ScriptElementID, .ScriptText = p(1)}.InsertNewRecord(db, err))
-                sortOrder += 1S
-            Next
-            For Each s In {({"a gun in the drawer", "the gun fires"}), ({"a broken lock", "the lock gives"})}
-                Dim payoff As New ScenePayoff With {.SceneCardID = cards(1).SceneCardID, .ScenePayoff = s(1)}
-                Add(payoff.InsertNewRecord(db, err))
-                Add(New SceneSetup With {.SceneCardID = cards(0).SceneCardID, .SceneSetup = s(0), .ScenePayoffID = payoff.ScenePayoffID}.InsertNewRecord(db, err))
-            Next
-            For Each n In {({"Call the lawyer", "Before Friday.", "2"}), ({"Research", "Vault models.", "2"}), ({"Old idea", "A train job.", "1"})}
-                Add(New ScreenplayClasses.StickyNote With {.ScreenplayID = scrn.ScreenplayID, .Title = n(0), .Note = n(1), .Color = CShort(n(2))}.InsertNewRecord(db, err))
-            Next
-        End Using
-        Dim frm As New frmMain With {.UserInformation = New UserClasses.UserInformation}
-        frm.Show()
-        frm.FileName = story
-        Return frm
+        Return Open(NewStory(Sub(db, scrn) AddEveryKind(db, scrn, png, description)))
     End Function
+
+    Private Shared Sub AddEveryKind(db As SQLiteConnection, scrn As Screenplay, png As String, description As String)
+        Dim err As String = ""
+        Dim Add = Sub(ok As Boolean) Assert.True(ok, err)
+        scrn.BoardView = 1
+        Add(New Logline With {.ScreenplayID = scrn.ScreenplayID, .Logline = "A thief turns honest."}.InsertNewRecord(db, err))
+        Add(New Logline With {.ScreenplayID = scrn.ScreenplayID, .Logline = "A vault opens itself."}.InsertNewRecord(db, err))
+        For Each b As Beat In scrn.Beats
+            b.Description = "Beat text " & b.BeatNumber
+        Next
+        Dim ann As New Character With {.ScreenplayID = scrn.ScreenplayID, .CharacterName = "ANN", .Description = "The safecracker.", .Wants = "One last job."}
+        Add(ann.InsertNewRecord(db, err))
+        Dim bob As New Character With {.ScreenplayID = scrn.ScreenplayID, .CharacterName = "BOB", .Description = "The driver."}
+        Add(bob.InsertNewRecord(db, err))
+        Dim face As New ScreenplayClasses.AttachedObject With {.ScreenplayID = scrn.ScreenplayID, .Title = "Mugshot", .Description = "Ann at the station.", .ObjectType = 1, .FileName = png, .Color = 2}
+        Add(face.InsertNewRecord(db, err))
+        Add(face.SaveObject(New MemoryStream(File.ReadAllBytes(png)), err))
+        Add(face.SaveThumbnail(New MemoryStream(File.ReadAllBytes(png)), err))
+        Add(New CharacterObject With {.CharacterID = ann.CharacterID, .AttachedObjectID = face.AttachedObjectID, .Description = "Front view", .PrimaryDisplayFlag = 1}.InsertNewRecord(db, err))
+        Dim bank As New SceneLocation With {.ScreenplayID = scrn.ScreenplayID, .Location = "BANK", .Description = "Marble and brass.", .Notes = "Closed on Sundays."}
+        Add(bank.InsertNewRecord(db, err))
+        Add(New SceneLocation With {.ScreenplayID = scrn.ScreenplayID, .Location = "DOCKS", .Description = "Fog and cranes."}.InsertNewRecord(db, err))
+        Dim red As New ColorCode With {.ScreenplayID = scrn.ScreenplayID, .Description = "Danger", .RedValue = 255, .AlphaValue = 255}
+        Add(red.InsertNewRecord(db, err))
+        Dim cards As New List(Of ScreenplayClasses.SceneCard)
+        For Each c In {({"INT. VAULT - NIGHT", "They drill the door.", "Alarm is off.", "55", "1"}),
+                       ({"EXT. DOCKS - DAY", "The van waits.", "Fog rolls in.", "70", "1"}),
+                       ({"INT. CAFE - DAY", "Ann meets Bob.", "", "5", "2"}),
+                       ({"EXT. ROOF - NIGHT", "A chase over tiles.", "", "90", "2"})}
+            Dim card As New ScreenplayClasses.SceneCard With {.ScreenplayID = scrn.ScreenplayID, .Heading = c(0), .Description = If(c(0) = "INT. VAULT - NIGHT" AndAlso description IsNot Nothing, description, c(1)),
+                .Notes = c(2), .PageNumber = c(3), .OnBoard = CShort(c(4)), .SortOrder = CShort(cards.Count), .CurrentBeatSection = CShort(cards.Count + 1),
+                .ColorLegend1ID = red.ColorCodeID, .SceneLocationID = bank.SceneLocationID, .EmotionalChange = "Hope to fear", .Conflict = "Guards"}
+            Add(card.InsertNewRecord(db, err))
+            cards.Add(card)
+        Next
+        Add(New SceneCardCharacter With {.SceneCardID = cards(0).SceneCardID, .CharacterID = ann.CharacterID, .Description = "cracks the safe"}.InsertNewRecord(db, err))
+        Add(New SceneCardCharacter With {.SceneCardID = cards(0).SceneCardID, .CharacterID = bob.CharacterID, .Description = ""}.InsertNewRecord(db, err))
+        Add(New SceneCardObject With {.SceneCardID = cards(0).SceneCardID, .AttachedObjectID = face.AttachedObjectID, .Description = "Her photo", .PrimaryDisplayFlag = 1}.InsertNewRecord(db, err))
+        Dim sortOrder As Short = 1
+        For Each p In {({"Action", "Rain hits the window."}), ({"Character", "ANN"}), ({"Dialogue", "Who's there?"})}
+            Add(New ScriptPart With {.SceneCardID = cards(0).SceneCardID, .SortOrder = sortOrder, .ElementTypeID = scrn.ElementForType(p(0)).ScriptElementID, .ScriptText = p(1)}.InsertNewRecord(db, err))
+            sortOrder += 1S
+        Next
+        For Each s In {({"a gun in the drawer", "the gun fires"}), ({"a broken lock", "the lock gives"})}
+            Dim payoff As New ScenePayoff With {.SceneCardID = cards(1).SceneCardID, .ScenePayoff = s(1)}
+            Add(payoff.InsertNewRecord(db, err))
+            Add(New SceneSetup With {.SceneCardID = cards(0).SceneCardID, .SceneSetup = s(0), .ScenePayoffID = payoff.ScenePayoffID}.InsertNewRecord(db, err))
+        Next
+        For Each n In {({"Call the lawyer", "Before Friday.", "2"}), ({"Research", "Vault models.", "2"}), ({"Old idea", "A train job.", "1"})}
+            Add(New ScreenplayClasses.StickyNote With {.ScreenplayID = scrn.ScreenplayID, .Title = n(0), .Note = n(1), .Color = CShort(n(2))}.InsertNewRecord(db, err))
+        Next
+    End Sub
 
     ' Clicks a Reports menu item and returns the preview it opened.
     Private Function Report(frm As frmMain, item As ToolStripMenuItem) As frmReportPreview
@@ -145,7 +103,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub EveryReportFromItsMenuHoldsTheStorysItems()
-        Dim frm As frmMain = Open()
+        Dim frm As frmMain = OpenStory()
         Dim check = Sub(item As ToolStripMenuItem, items As String()) AssertHolds(PagesText(Report(frm, item)), items)
         check(frm.mnuRBeatSheet, {"Heist", "A crew robs a vault.", "Beat text 1", "Beat text 15"})
         check(frm.mnuRLoglines, {"A crew robs a vault.", "A thief turns honest.", "A vault opens itself."})
@@ -171,7 +129,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub CardOptionsLeaveOutNotesAndCharacters()
-        Dim frm As frmMain = Open()
+        Dim frm As frmMain = OpenStory()
         frm.mnuRCSI3IncludeNotes.PerformClick()
         Dim text As String = PagesText(Report(frm, frm.mnuRCSIndividual3x5))
         Assert.DoesNotContain("Alarm is off.", text)
@@ -184,7 +142,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub WholeStoryPutsTheChosenReportsInOneDocumentWithoutPageNumbers()
-        Dim frm As frmMain = Open()
+        Dim frm As frmMain = OpenStory()
         Dim text As String = PagesText(Report(frm, frm.mnuRWholeStory))
         AssertHolds(text, "Beat text 1", "The safecracker.", "Closed on Sundays.", "a gun in the drawer", "the lock gives")
         Assert.DoesNotContain("Page 1 of", text)
@@ -193,7 +151,7 @@ Public Class ReportTests
     <Fact>
     Public Sub BusinessCardsSplitALongSceneAtSentencesOntoMoreCards()
         Dim sentences As String() = Enumerable.Range(1, 40).Select(Function(n) "Sentence number " & n & " of the vault scene.").ToArray()
-        Dim frm As frmMain = Open(String.Join(" ", sentences))
+        Dim frm As frmMain = OpenStory(String.Join(" ", sentences))
         Dim pre As frmReportPreview = Report(frm, frm.mnuRCSAveryBusinessCards)
         Dim text As String = PagesText(pre)
         Assert.True(text.Split({"INT. VAULT - NIGHT"}, StringSplitOptions.None).Length > 3, text)
@@ -209,7 +167,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub PreviewExportsToPdfExcelAndText()
-        Dim frm As frmMain = Open()
+        Dim frm As frmMain = OpenStory()
         Dim pre As frmReportPreview = Report(frm, frm.mnuRCList)
         For Each export In {({"Export to pdf", "report.pdf"}), ({"Export to Excel", "report.xls"}), ({"Export to Text", "report.txt"})}
             Dim file As String = Path.Combine(_dir, export(1))
@@ -223,16 +181,17 @@ Public Class ReportTests
 
     <Fact>
     Public Sub ExportThatCannotWriteItsFileIsReported()
-        Dim frm As frmMain = Open()
+        Dim frm As frmMain = OpenStory()
         Dim pre As frmReportPreview = Report(frm, frm.mnuRCList)
         _answers.Enqueue("/proc/report.txt")
         ClickTool(pre, "Export to Text")
         Assert.StartsWith("Error exporting report.", Assert.Single(_errors))
+        _errors.Clear()
     End Sub
 
     <Fact>
     Public Sub TrialStampsTheWatermarkOnReports()
-        Dim frm As frmMain = Open()
+        Dim frm As frmMain = OpenStory()
         Assert.Null(Report(frm, frm.mnuRLoglines).Report.Watermark)
         RensaVan.SaveTheCatMain.gbDemo = True
         Assert.NotNull(Report(frm, frm.mnuRLoglines).Report.Watermark)

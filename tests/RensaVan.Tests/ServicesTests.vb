@@ -14,7 +14,7 @@ Public Class ServicesTests
     Private ReadOnly _Server As StandInFixture
     Private ReadOnly _Settings As RensaVan.My.MySettings = RensaVan.My.MySettings.Default
     Private ReadOnly _Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "Services" & Guid.NewGuid().ToString("N"))).FullName
-    Private ReadOnly _User As New RensaVan.UserClasses.UserInformation With {.FirstName = "Ann", .LastName = "Lee"}
+    Private ReadOnly _User As RensaVan.UserClasses.UserInformation = WindowTest.NewUser(_Folder)
 
     Public Sub New(server As StandInFixture)
         _Server = server
@@ -25,17 +25,7 @@ Public Class ServicesTests
         _Settings("CurrentWindowsVersionUrl") = "http://127.0.0.1:" & server.Port & "/CurrentWindowsVersion.htm"
         RensaVan.SaveTheCatMain.gbDemo = False
         _Settings.SerialNumber = "RV" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper
-        _Settings.Version4UpgradeShown = True
-        _Settings.ShowedHowToVideo = True
         _Settings.LastSavePath = _Folder
-        _Settings.MasterFileLocation = Path.Combine(_Folder, "Master.stcmf")
-        File.WriteAllBytes(_Settings.MasterFileLocation, RensaVan.My.Resources.Databases.SaveTheCatUserData)
-        Dim err As String = ""
-        Using db As New SQLiteConnection("data source=" & _Settings.MasterFileLocation)
-            db.Open()
-            _User.InsertNewRecord(db, err)
-            _User.CreateDefaultColorCodes(err)
-        End Using
     End Sub
 
     ''' <summary>

@@ -4,116 +4,39 @@ Imports System.Windows.Forms
 Imports RensaVan
 
 ' The start (frmStartup, frmActivation, the master file) and the story windows (frmMain: new, open,
-' recent files, edit, layout, close), through the program's own handlers. Timer ticks answer the
-' windows the handlers open, as a user would.
+' recent files, edit, layout, close), through the program's own handlers.
 <Collection("Windows")>
 Public Class StartTests
-    Implements IDisposable
+    Inherits WindowTest
 
-    Private ReadOnly _dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "rv-start-" & Guid.NewGuid.ToString("N"))).FullName
-    Private ReadOnly _answers As New Queue(Of String)
-    Private ReadOnly _messages As New List(Of String)
-    Private ReadOnly _errors As New List(Of String)
-    Private ReadOnly _seen As New List(Of Form)
     ' What the user does in the activation dialog, each time it shows.
     Private ReadOnly _activation As New Queue(Of Action(Of frmActivation))
-    Private WithEvents _timer As New Timer With {.Interval = 100}
-    Private ReadOnly _formsBefore As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
-    Private ReadOnly Settings As RensaVan.My.MySettings = RensaVan.My.MySettings.Default
 
-    Public Sub New()
-        SaveTheCatMain.gbDemo = False
-        Settings.CallUpgrade = False
-        Settings.Version4UpgradeShown = True
-        Settings.ShowedHowToVideo = True
-        Settings.SampleFilesShown = True
-        Settings.NextCheckForUpdates = Nothing
-        Settings.SerialNumber = ""
-        Settings.ActivationCode = ""
-        Settings.AgreedToLicense = "YES"
-        _timer.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _timer.Stop()
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Except(_formsBefore).ToList()
-            f.Dispose()
-        Next
-    End Sub
-
-    ' Messages are read and answered with OK or Yes, an auto tip is closed, the licence is accepted,
-    ' the activation dialog does what the test queued, a file dialog or message box takes the next
-    ' queued answer and an error is noted.
-    Private Sub AnswerDialogs(sender As Object, e As EventArgs) Handles _timer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If _seen.Contains(f) OrElse Not f.Visible Then Continue For
-            If TypeOf f Is frmMessage Then
-                _messages.Add(CType(f, frmMessage).lblMessage.Text)
-                f.DialogResult = If(CType(f, frmMessage).cmdYes.Visible, DialogResult.Yes, DialogResult.OK)
-            ElseIf TypeOf f Is frmError Then
-                _errors.Add(CType(f, frmError).ErrorMessage & " " & CType(f, frmError).rtfError.Text)
-                f.DialogResult = DialogResult.Cancel
-            ElseIf TypeOf f Is frmHelp AndAlso f.Modal Then
-                f.Close()
-            ElseIf TypeOf f Is frmBrowser AndAlso f.Modal Then
-                CType(f, frmBrowser).cmdAccept.PerformClick()
-            ElseIf TypeOf f Is frmActivation AndAlso _activation.Count > 0 Then
-                _seen.Add(f)
-                _activation.Dequeue()(CType(f, frmActivation))
-            ElseIf f.GetType().Name = "MessageBoxForm" Then
-                _seen.Add(f)
-                _messages.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-                Dim answer As String = _answers.Dequeue()
-                f.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = answer).PerformClick()
-            ElseIf f.GetType().Name = "DialogForm" AndAlso _answers.Count > 0 Then
-                Dim dialog As FileDialog = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
-                Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
-                CType(field("fileNameComboBox"), ComboBox).Text = _answers.Dequeue()
-                CType(field("openSaveButton"), Button).PerformClick()
-            End If
-        Next
-    End Sub
-
-    ' A master file and user as frmStartup makes them after Demo.
-    Private Function NewUser(name As String) As UserClasses.UserInformation
-        Dim master As String = Path.Combine(_dir, name & ".stcmf")
-        File.WriteAllBytes(master, RensaVan.My.Resources.Databases.SaveTheCatUserData)
-        Dim db As New SQLiteConnection("data source=" & master)
-        db.Open()
-        Dim user As New UserClasses.UserInformation With {.Database = db, .FirstName = "Ann"}
-        Dim err As String = ""
-        Assert.True(user.InsertNewRecord(db, err), err)
-        Assert.True(user.CreateDefaultColorCodes(err), err)
-        Settings.MasterFileLocation = master
-        Settings.Save()
-        Return user
-    End Function
-
-    Private Function NewMain() As frmMain
-        Dim frm As New frmMain With {.UserInformation = NewUser("Master" & _formsBefore.Count)}
-        frm.Show()
-        Return frm
+    ' The licence is accepted, the activation dialog does what the test queued, a message box takes
+    ' the next queued answer.
+    Protected Overrides Function AnswerFor(f As Form) As Action
+        If TypeOf f Is frmBrowser AndAlso f.Modal Then
+            Return AddressOf CType(f, frmBrowser).cmdAccept.PerformClick
+        ElseIf TypeOf f Is frmActivation AndAlso _activation.Count > 0 Then
+            Dim work As Action(Of frmActivation) = _activation.Dequeue()
+            Return Sub() work(CType(f, frmActivation))
+        ElseIf f.GetType().Name = "MessageBoxForm" AndAlso _answers.Count > 0 Then
+            Dim answer As String = _answers.Dequeue()
+            Return Sub()
+                       _messages.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                       f.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = answer).PerformClick()
+                   End Sub
+        End If
+        Return MyBase.AnswerFor(f)
     End Function
 
     ' A new story through File > New.
-    Private Function NewStory(frm As frmMain, name As String) As String
+    Private Overloads Function NewStory(frm As frmMain, name As String) As String
         Dim story As String = Path.Combine(_dir, name & ".stcsf")
         _answers.Enqueue(story)
         frm.menuFNew.PerformClick()
         Assert.Empty(_errors)
         Return story
-    End Function
-
-    ' The start as the program runs it, up to the main window it opens last.
-    Private Function RunStartup() As frmStartup
-        Settings.Save()
-        Dim frm As New frmStartup
-        frm.Show()
-        Dim deadline As Date = Date.Now.AddSeconds(20)
-        Do Until Application.OpenForms.OfType(Of frmMain)().Any() OrElse Date.Now > deadline
-            Application.DoEvents()
-        Loop
-        Return frm
     End Function
 
     Private Shared Function StoredWindowState(story As String) As String
@@ -140,10 +63,7 @@ Public Class StartTests
         Dim startup As frmStartup = Nothing
         Try
             startup = RunStartup()
-            Dim deadline As Date = Date.Now.AddSeconds(20)
-            Do While Application.OpenForms.OfType(Of frmMain)().Count < 2 AndAlso Date.Now < deadline
-                Application.DoEvents()
-            Loop
+            WaitFor(Function() Application.OpenForms.OfType(Of frmMain)().Count = 2)
             Assert.Empty(_errors)
             Assert.True(SaveTheCatMain.gbDemo)
             Assert.Equal("YES", Settings.AgreedToLicense)
@@ -168,13 +88,13 @@ Public Class StartTests
 
     <Fact>
     Public Sub OnlineActivationIsRefusedAndTheDialogComesBack()
+        ' The start reloads the settings, so the stand-in listens where they point by default.
         Try
             Dim server As New StandInServer.StandIn(8731, _dir)
             server.Start()
         Catch ex As Exception
             ' The stand-in of the start command already listens there.
         End Try
-        NewUser("Master")
         ' A several-user serial whose subscription date has passed is checked again first.
         Settings.SerialNumber = "STC30AAAAABBBBBCCCCCDDDDD"
         Settings.ActivationCode = "1"
@@ -198,7 +118,6 @@ Public Class StartTests
 
     <Fact>
     Public Sub EmailActivationRefusesAWrongCode()
-        NewUser("Master")
         _activation.Enqueue(Sub(a)
                                 a.optEmail.PerformClick()
                                 a.txtEmailSerialNumber.Text = "STC30" : a.txtEmailSerial2.Text = "AAAAA" : a.txtEmailSerial3.Text = "BBBBB"
@@ -218,7 +137,6 @@ Public Class StartTests
 
     <Fact>
     Public Sub ExpiredTrialGreysOutDemo()
-        NewUser("Master")
         Settings.NextCheckForUpdates = Date.Today.AddDays(-1)
         Dim demo As String = Nothing
         _activation.Enqueue(Sub(a)
@@ -233,7 +151,6 @@ Public Class StartTests
 
     <Fact>
     Public Sub MovedMasterFileIsPickedWhenTheStartMissesIt()
-        NewUser("Moved")
         Dim moved As String = Settings.MasterFileLocation
         Settings.MasterFileLocation = Path.Combine(_dir, "gone", "Master.stcmf")
         _activation.Enqueue(Sub(a) a.cmdDemo.PerformClick())
@@ -247,7 +164,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub SecondLaunchHandsItsFileToTheEmptyWindow()
-        Dim frm As frmMain = NewMain()
+        Dim frm As frmMain = Open()
         Dim story As String = NewStory(frm, "Handed")
         frm.mnuFClose.PerformClick()
         Dim args As New ObjectModel.ReadOnlyCollection(Of String)({story})
@@ -259,7 +176,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub NewStoryOpensAndItsWindowStateIsWrittenAtClose()
-        Dim frm As frmMain = NewMain()
+        Dim frm As frmMain = Open()
         Dim story As String = NewStory(frm, "Heist")
         Assert.Equal(story, frm.FileName)
         Assert.Equal(15, frm.Screenplay.Beats.Count)
@@ -271,7 +188,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub RecentFilesKeepTheNewestFirst()
-        Dim frm As frmMain = NewMain()
+        Dim frm As frmMain = Open()
         Dim stories As String() = {NewStory(frm, "A"), NewStory(frm, "B"), NewStory(frm, "C"), NewStory(frm, "D"), NewStory(frm, "E")}
         For Each f As frmMain In Application.OpenForms.OfType(Of frmMain)().Where(Function(m) m IsNot frm).ToList()
             f.Dispose()
@@ -292,7 +209,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub ClosingTheStoryEmptiesTheWindow()
-        Dim frm As frmMain = NewMain()
+        Dim frm As frmMain = Open()
         NewStory(frm, "Closed")
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.lblCloseScreenplay, {EventArgs.Empty})
         Assert.Equal("", frm.FileName)
@@ -303,7 +220,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub TitleLoglineGenreAndPageCountEditsAreSaved()
-        Dim frm As frmMain = NewMain()
+        Dim frm As frmMain = Open()
         Dim story As String = NewStory(frm, "Edited")
         frm.txtTitle.Text = "The Heist"
         frm.txtLogline.Text = "A crew robs a vault."
@@ -324,7 +241,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub HiddenSectionStaysHiddenAfterReopening()
-        Dim frm As frmMain = NewMain()
+        Dim frm As frmMain = Open()
         Dim story As String = NewStory(frm, "Hidden")
         frm.mnuVHideBeats.PerformClick()
         Assert.True(frm.splBeats.Panel1Collapsed)
