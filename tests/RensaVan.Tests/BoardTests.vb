@@ -59,7 +59,7 @@ Public Class BoardTests
         Dim setup As SceneSetup = Assert.Single(frm.Screenplay.SceneSetups)
         Assert.Equal(restored.SceneCardID, setup.SceneCardID)
         Assert.Same(setup, Assert.Single(restored.Setups))
-        Assert.Equal(1L, Scalar(story, "SELECT COUNT(*) FROM SceneSetup WHERE SceneCardID = " & restored.SceneCardID))
+        Assert.Equal(1L, Scalar(story, "SELECT COUNT(*) FROM SceneSetup WHERE SceneCardID = @ID", restored.SceneCardID))
     End Sub
 
     <Fact>

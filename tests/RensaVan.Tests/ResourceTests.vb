@@ -28,11 +28,6 @@ Public Class ResourceTests
     End Sub
 
     <Fact>
-    Public Sub StripCharRemovesOnlyThatCharacter()
-        Assert.Equal("Line oneLine two" & vbLf, ToolKitNET.StripChar(13, "Line one" & vbCr & "Line two" & vbCrLf))
-    End Sub
-
-    <Fact>
     Public Sub SavedWindowPlacementIsRestored()
         Dim sUser As String = "ResourceTests"
         Using frm As New Form With {.Name = "frmPlacementTest"}

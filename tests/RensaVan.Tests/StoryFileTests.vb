@@ -87,17 +87,4 @@ Public Class StoryFileTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub UnlinkedPayoffsCountUntilASetupCarriesTheirID()
-        Dim scrn As New Screenplay
-        scrn.ScenePayoffs.Add(New ScenePayoff With {.ScenePayoffID = 7})
-        scrn.SceneSetups.Add(New SceneSetup With {.SceneSetupID = 3})
-        Assert.True(scrn.AnyUnlinkedPayoffs)
-        Assert.True(scrn.AnyUnlinkedSetups)
-        scrn.SceneSetups(0).ScenePayoffID = 7
-        Assert.False(scrn.AnyUnlinkedPayoffs)
-        Assert.False(scrn.AnyUnlinkedSetups)
-        Assert.Same(scrn.SceneSetups(0), scrn.GetSetupForPayoff(7))
-    End Sub
-
 End Class

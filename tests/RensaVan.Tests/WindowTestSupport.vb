@@ -197,10 +197,13 @@ Public MustInherit Class WindowTest
         Return scrn
     End Function
 
-    Protected Shared Function Scalar(story As String, sql As String) As Object
+    ' Runs sql on the story file; a value, if given, stands for @ID.
+    Protected Shared Function Scalar(story As String, sql As String, Optional id As Object = Nothing) As Object
         Using db As New SQLiteConnection("data source=" & story)
             db.Open()
-            Return New SQLiteCommand(sql, db).ExecuteScalar()
+            Dim cmd As New SQLiteCommand(sql, db)
+            If id IsNot Nothing Then cmd.Parameters.AddWithValue("@ID", id)
+            Return cmd.ExecuteScalar()
         End Using
     End Function
 
