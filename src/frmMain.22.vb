@@ -95,10 +95,10 @@ Partial Public Class frmMain
 
             timesofday = doc.CreateElement("TimesOfDay")
             smarttype.AppendChild(timesofday)
-            ' The time of day is split off each heading at its last dash below; the import finds
-            ' it again by this separator with its spaces, as in "HOUSE - NIGHT".
+            ' The "-" separator matches the split at the last dash used to pull the time of day
+            ' out of each heading.
             attribute = doc.CreateAttribute("Separator")
-            attribute.Value = " - "
+            attribute.Value = "-"
             timesofday.Attributes.Append(attribute)
             attribute = Nothing
 
@@ -567,34 +567,6 @@ Partial Public Class frmMain
                 Next
             Next
 
-            ' The import takes page numbers from LockedPages, so every page of the story is written,
-            ' each at the character Position of the first scene heading on or after it (a
-            ' paragraph counts its text plus one, a dual-dialogue holder 3); later pages at the end.
-            Dim lockedpages As XmlElement = doc.CreateElement("LockedPages")
-            Dim position As Long = 0
-            Dim page As Integer = 0
-            Dim lockPagesTo As Action(Of Double) = Sub(lastPage As Double)
-                                                       Do While page < lastPage And page < _Screenplay.PageCount
-                                                           page += 1
-                                                           Dim locked As XmlElement = doc.CreateElement("LockedPage")
-                                                           locked.SetAttribute("PageNumber", page.ToString)
-                                                           locked.SetAttribute("Position", position.ToString)
-                                                           lockedpages.AppendChild(locked)
-                                                       Loop
-                                                   End Sub
-            For Each p As XmlElement In content.ChildNodes
-                If p.GetAttribute("Type") = "Scene Heading" Then
-                    lockPagesTo(Val(CType(p.SelectSingleNode("SceneProperties"), XmlElement).GetAttribute("Page")))
-                End If
-                If p.SelectSingleNode("DualDialogue") Is Nothing Then
-                    position += p.SelectSingleNode("Text").InnerText.Length + 1
-                Else
-                    position += 3
-                End If
-            Next
-            lockPagesTo(_Screenplay.PageCount)
-            root.AppendChild(lockedpages)
-
             ' SmartType is appended only after every card has run, so it follows Content in the
             ' file. It also holds every extension, transition and time of day gathered in the
             ' loop.
@@ -665,8 +637,8 @@ Partial Public Class frmMain
             Handles mnuHRensaVanWebsite.Click, mnuHTechSupport.Click
         '---------------------------------------------------------------------------
         Try
-            ' Open the website, or its support page, in the user's default web browser
-            System.Diagnostics.Process.Start(If(sender Is mnuHTechSupport, "http://www.screenwriting-author.example/support", "http://www.screenwriting-author.example"))
+            ' Open the website in the user's default web browser
+            System.Diagnostics.Process.Start("http://www.screenwriting-author.example")
         Catch ex As Exception
             ' Do not display a message, because the user's system may
             ' have security settings that throw errors for Shell

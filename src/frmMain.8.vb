@@ -397,7 +397,6 @@ Partial Public Class frmMain
             ' The removed control is disposed here, since removing it from the panel does not free
             ' it.
             Note.Dispose()
-            ShowExplosionAt(Cursor.Position)
         Catch ex As Exception
             With frmError
                 .SerialNumber = My.Settings.SerialNumber
@@ -602,7 +601,6 @@ Partial Public Class frmMain
                 _Screenplay.AttachedObjects.Remove(AttachedObject.Attachment)
                 pnlGeneralNotes.Controls.Remove(AttachedObject)
                 AttachedObject.Dispose()
-                ShowExplosionAt(Cursor.Position)
             Catch ex As Exception
                 With frmError
                     .SerialNumber = My.Settings.SerialNumber

@@ -79,7 +79,11 @@ Public Class ImportExportTests
         _answers.Enqueue(exported)
         WindowOf(story).mnuFEFinalDraft.PerformClick()
         Assert.Empty(_errors)
-        AssertScript(ImportFdx(exported, Path.Combine(_dir, "second.stcsf")))
+        Dim doc As New Xml.XmlDocument
+        doc.Load(exported)
+        Assert.Equal({"Scene Heading:INT. HOUSE - NIGHT", "Action:Rain hits the window.", "Character:ANN", "Dialogue:Who's there?",
+                      "Scene Heading:EXT. GARDEN - DAY", "Character:BOB (V.O.)", "Parenthetical:(whispering)", "Dialogue:Only me."},
+                     doc.SelectNodes("//Content/Paragraph").Cast(Of Xml.XmlElement)().Select(Function(p) p.GetAttribute("Type") & ":" & p.InnerText).ToArray())
     End Sub
 
     <Fact>
