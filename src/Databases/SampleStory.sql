@@ -1,6 +1,7 @@
 -- A sample story, read after SaveTheCatStory.sql: the screenplay row with the values a new story
 -- gets (frmMain.PopulateDefaultsInFile), its empty current logline, the default colour codes, the
--- 15 beats and the 55 greenlight answers. The title is the parameter @Title.
+-- 15 beats, the 55 greenlight answers and the 15 script element types. The title is the parameter
+-- @Title.
 INSERT INTO Screenplay (ScreenplayID, ScreenplayTitle, CreateDate, PageCount, ScreenplayGUID, WindowState,
     ParentWindowWidth, ParentWindowHeight, LogLineSplitterDistance, GeneralNotesSplitterDistance,
     BeatsSplitterDistance, BoardSplitterDistance, BoardWidth, BoardHeight, BoardZoomFactor,
@@ -14,3 +15,9 @@ WITH RECURSIVE n(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM n WHERE i < 15)
 INSERT INTO Beat (ScreenplayID, BeatNumber) SELECT 1, i FROM n;
 WITH RECURSIVE n(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM n WHERE i < 55)
 INSERT INTO GreenlightChecklistQuestion (ScreenplayID, QuestionNumber, Answer) SELECT 1, i, 'N' FROM n;
+INSERT INTO ScriptElement (ElementType, LeftIndent, RightIndent, Alignment)
+VALUES ('Scene Heading', 1.5, 7.5, 'Left'), ('Action', 1.5, 7.5, 'Left'), ('Character', 3.5, 7.25, 'Left'),
+       ('Dialogue', 2.5, 6, 'Left'), ('Transition', 5.5, 7.0, 'Right'), ('Parenthetical', 3.0, 5.5, 'Left'),
+       ('DDL-Character', 2.5, 4.5, 'Left'), ('DDL-Parenthetical', 3.0, 4.5, 'Left'), ('DDL-Dialogue', 1.5, 4.5, 'Left'),
+       ('DDR-Character', 5.5, 7.5, 'Left'), ('DDR-Parenthetical', 6.0, 7.5, 'Left'), ('DDR-Dialogue', 4.5, 7.5, 'Left'),
+       ('New Act', 1, 7.5, 'Center'), ('End Of Act', 1, 7.5, 'Center'), ('Teaser', 1, 7.5, 'Center');

@@ -137,6 +137,29 @@ Public Class CharactersTests
     End Sub
 
     <Fact>
+    Public Sub SampleStoryTakesTheMajorTurnCardsAndShowsItsScript()
+        ' The sample story as the first start writes it, its logline, genre and beats but the first
+        ' written.
+        Dim story As String = Path.Combine(_dir, "Spider-Man 2.stcsf")
+        File.WriteAllBytes(story, RensaVan.My.Resources.SampleFiles.Spider_Man_2)
+        Dim scrn As Screenplay = Reload(story)
+        scrn.Genre = "Superhero"
+        scrn.CurrentLogline.Logline = "A hero gives up his mask."
+        For Each b As Beat In scrn.Beats.Skip(1)
+            b.Description = "Beat " & b.BeatNumber
+        Next
+        Dim err As String = ""
+        Assert.True(scrn.Save(err), err)
+        scrn.Database.Close()
+        Dim frm As frmMain = Open(story)
+        frm.grdBeats.Rows(1).Cells(1).Value = "Dawn over the city"
+        Assert.Equal(15, Reload(story).SceneCards.Count)
+        frm.mnuRScript.PerformClick()
+        Assert.Empty(_errors)
+        Assert.Single(Application.OpenForms.OfType(Of frmReportPreview)())
+    End Sub
+
+    <Fact>
     Public Sub LoglineIsAddedMadeCurrentAndDeletedAfterTheQuestion()
         Dim story As String = NewStory()
         Dim frm As frmMain = Open(story)
