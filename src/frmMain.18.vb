@@ -482,10 +482,10 @@ Partial Public Class frmMain
 
             End If
 
-            ' A trailing backslash is added so the folder and file name join into a valid path.
-            If Not strPath.EndsWith("\") Then strPath = strPath & "\"
+            ' A trailing separator is added so the folder and file name join into a valid path.
+            If Not strPath.EndsWith(IO.Path.DirectorySeparatorChar) Then strPath = strPath & IO.Path.DirectorySeparatorChar
 
-            Dim strBFName As String = _FileName.Substring(_FileName.LastIndexOf("\") + 1)
+            Dim strBFName As String = _FileName.Substring(_FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
 
             ' The backup name is the project name without its extension, then "Backup", then a
             ' timestamp, then ".stcsf"; "MyFilm.stcsf" in "D:\Backups\" becomes

@@ -220,7 +220,7 @@ LabelActivationCode:
             frm.txtLastName.Text = asUserInfo(4)
             frm.txtCity.Text = asUserInfo(5)
             frm.txtState.Text = asUserInfo(6)
-            frm.txtEmail.Text = asUserInfo(7)
+            frm.txtEmail.Text = asUserInfo(8)
 
             If sPreviousActivationCode.Length > 0 Then
                 frm.txtActivationCode.Text = sPreviousActivationCode
@@ -583,7 +583,7 @@ labelNewMasterFile:
                 _UserInformation.SerialNumber = sSerialNumber
                 _UserInformation.FirstName = asUserInfo(3)
                 _UserInformation.LastName = asUserInfo(4)
-                _UserInformation.EmailAddress = asUserInfo(7)
+                _UserInformation.EmailAddress = asUserInfo(8)
                 _UserInformation.InsertNewRecord(_MasterDatabase, sNotes)
                 _UserInformation.CreateDefaultColorCodes(sNotes)
 

@@ -789,6 +789,9 @@ Public Class Screenplay
     ''' PRAGMA synchronous for the connection: 0 off, 1 normal, 2 full.
     ''' </summary>
     Public Sub SetDatabaseSynchronous(ByVal Level As Integer)
+        ' A screenplay not yet written to a file (the converter's, when its story fails to load) has
+        ' no connection to set.
+        If _database Is Nothing Then Exit Sub
         ' A PRAGMA takes no bound parameter; Level is an Integer, so only its digits reach the text.
         Dim command As New SQLite.SQLiteCommand("PRAGMA synchronous = " & Level.ToString, _database)
         command.ExecuteNonQuery()

@@ -145,9 +145,11 @@ Public Class ImportExportTests
 
     <Fact>
     Public Sub FirstStartConvertsTheEarlierEditionsStories()
-        ' The earlier edition's data folder: its application data listing one story, and the story.
+        ' The earlier edition's data folder: its application data listing two stories, the first
+        ' of them with no file, and the second story.
         Dim data As String = Directory.CreateDirectory(Path.Combine(_dir, "Earlier")).FullName
         Dim title As String = "Converted " & Guid.NewGuid.ToString("N")
+        Dim missing As String = "Missing " & Guid.NewGuid.ToString("N")
         Dim app As New DataSet
         With app.Tables.Add("atblAppInfo")
             .Columns.Add("Property") : .Columns.Add("Value") : .Rows.Add("ActivationVersion", "2")
@@ -156,7 +158,7 @@ Public Class ImportExportTests
             .Columns.Add("LegendID", GetType(Integer)) : .Columns.Add("Description") : .Columns.Add("Color", GetType(Integer))
         End With
         With app.Tables.Add("tblScreenplay")
-            .Columns.Add("ScreenplayID", GetType(Integer)) : .Columns.Add("Title") : .Rows.Add(7, title)
+            .Columns.Add("ScreenplayID", GetType(Integer)) : .Columns.Add("Title") : .Rows.Add(6, missing) : .Rows.Add(7, title)
         End With
         WriteDataSet(app, Path.Combine(data, "SaveTheCatApplicationData.stc"))
         Dim old As DataSet = SaveTheCatMain.GetEmptyScreenPlay()
@@ -182,6 +184,8 @@ Public Class ImportExportTests
         Try
             startup = RunStartup()
             Assert.Empty(_errors)
+            Assert.Empty(Application.OpenForms.OfType(Of frmProgress)())
+            Assert.Contains(_messages, Function(m) m.StartsWith("Your converted files"))
             Assert.True(File.Exists(converted))
             Using db As New SQLiteConnection("data source=" & converted)
                 db.Open()
@@ -198,6 +202,7 @@ Public Class ImportExportTests
             Interaction.DeleteSetting("SaveTheCat", "Settings", "DataPath")
             startup?.UserInformation.Database?.Close()
             File.Delete(converted)
+            File.Delete(Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, missing & ".stcsf"))
             If File.Exists(master) Then File.Delete(master)
             If File.Exists(master & ".kept") Then File.Move(master & ".kept", master)
         End Try

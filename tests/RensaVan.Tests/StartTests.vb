@@ -118,20 +118,23 @@ Public Class StartTests
 
     <Fact>
     Public Sub EmailActivationRefusesAWrongCode()
+        Dim email As String = Nothing
         _activation.Enqueue(Sub(a)
                                 a.optEmail.PerformClick()
                                 a.txtEmailSerialNumber.Text = "STC30" : a.txtEmailSerial2.Text = "AAAAA" : a.txtEmailSerial3.Text = "BBBBB"
                                 a.txtEmailSerial4.Text = "CCCCC" : a.txtEmailSerial5.Text = "DDDDD"
-                                a.txtActivationCode.Text = "12345"
+                                a.txtActivationCode.Text = "12345" : a.txtEmail.Text = "ann@example.com"
                                 a.cmdActivateEmail.PerformClick()
                             End Sub)
         _activation.Enqueue(Sub(a)
                                 Assert.Equal("12345", a.txtActivationCode.Text)
+                                email = a.txtEmail.Text
                                 a.cmdDemo.PerformClick()
                             End Sub)
         RunStartup()
         Assert.Empty(_activation)
         Assert.Contains("The Activation Code you entered is incorrect.", _messages)
+        Assert.Equal("ann@example.com", email)
         Assert.Equal("", Settings.ActivationCode)
     End Sub
 
@@ -216,6 +219,19 @@ Public Class StartTests
         Assert.Null(frm.Screenplay)
         Assert.False(frm.menuView.Available)
         Assert.False(frm.splLogline.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub NewVersionAndBackupCopyTheStory()
+        Dim frm As frmMain = Open(NewStory())
+        Dim version As String = Path.Combine(_dir, "Heist v2.stcsf")
+        _answers.Enqueue(version)
+        frm.mnuFNewVersion.PerformClick()
+        Assert.Equal(version, frm.FileName)
+        Settings.LastBackupPath = Directory.CreateDirectory(Path.Combine(_dir, "backups")).FullName
+        frm.tbFileBackup.PerformClick()
+        Assert.Equal({"Backup saved successfully."}, _messages)
+        Assert.Single(Directory.GetFiles(Settings.LastBackupPath, "Heist v2Backup*.stcsf"))
     End Sub
 
     <Fact>
