@@ -5,10 +5,11 @@ Partial Public Class frmMain
 
 
     ''' <summary>
-    ''' Imports a Final Draft 8/9 XML script into the open screenplay. It returns True on success.
+    ''' Imports a Final Draft 8/9 XML script into the given screenplay through its connection; the
+    ''' two parameters hide the window's fields of the same names. It returns True on success.
     ''' On failure it sets ErrorMessage and returns False, and every exit closes the progress form.
     ''' </summary>
-    Private Function ImportFromFinalDraftXMLFile(ScriptFileName As String, ByRef ErrorMessage As String) As Boolean
+    Private Function ImportFromFinalDraftXMLFile(ScriptFileName As String, ByRef ErrorMessage As String, _database As SQLite.SQLiteConnection, _Screenplay As Screenplay) As Boolean
 
         ' Created before the Try so the outer handler can close it.
         Dim e As New frmProgress

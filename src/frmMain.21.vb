@@ -92,10 +92,12 @@ Partial Public Class frmMain
             Call PopulateDefaultsInFile(sSaveFileName)
 
             'open the file
-            _database = New SQLite.SQLiteConnection("data source=" & sSaveFileName)
+            ' The import works on its own connection and screenplay. These locals hide the
+            ' window's _database and _Screenplay, so a window holding a story keeps it.
+            Dim _database As New SQLite.SQLiteConnection("data source=" & sSaveFileName)
             _database.Open()
 
-            _Screenplay = New Screenplay
+            Dim _Screenplay As New Screenplay
             If Not _Screenplay.LoadScreenplay(_database, sText) Then
                 ' An empty _FileName means this window holds no story, and below that sends the
                 ' imported file to this window instead of a new one.
@@ -114,7 +116,7 @@ Partial Public Class frmMain
 
             ' The import runs only when the chosen name ends in lowercase "fdx".
             If sFDText.EndsWith("fdx") Then
-                If Not ImportFromFinalDraftXMLFile(sFDText, sText) Then
+                If Not ImportFromFinalDraftXMLFile(sFDText, sText, _database, _Screenplay) Then
                     'clean up and get out
                     Call ShowMessage(sText, 1)
                     Call _Screenplay.SetDatabaseSynchronous(2)
@@ -128,6 +130,7 @@ Partial Public Class frmMain
             'success!
             'set synchronous back to Normal again (2)
             Call _Screenplay.SetDatabaseSynchronous(2)
+            _database.Close()
         End With
 
         'now just need to open the new file

@@ -76,10 +76,22 @@ Public Class ImportExportTests
         AssertScript(ImportFdx(WriteFdx(), story))
 
         Dim exported As String = Path.Combine(_dir, "again.fdx")
+        Dim frm As frmMain = WindowOf(story)
         _answers.Enqueue(exported)
-        WindowOf(story).mnuFEFinalDraft.PerformClick()
+        frm.mnuFEFinalDraft.PerformClick()
+        ' Imported from the window holding the first story: the import opens in a new window, and
+        ' the window keeps its story, which still saves.
+        Dim second As String = Path.Combine(_dir, "second.stcsf")
+        _answers.Enqueue(exported)
+        _answers.Enqueue(second)
+        frm.mnuFIFinalDraft.PerformClick()
         Assert.Empty(_errors)
-        AssertScript(ImportFdx(exported, Path.Combine(_dir, "second.stcsf")))
+        AssertScript(WindowOf(second).Screenplay)
+        Assert.Equal("Night Visit", frm.Screenplay.ScreenplayTitle)
+        frm.txtTitle.Text = "Kept"
+        Raise(frm.txtTitle, "OnValidated", EventArgs.Empty)
+        Assert.Equal("Kept", Reload(story).ScreenplayTitle)
+        Assert.Equal("again", Reload(second).ScreenplayTitle)
     End Sub
 
     <Fact>
@@ -87,12 +99,17 @@ Public Class ImportExportTests
         Dim fdx As String = WriteFdx()
         File.WriteAllText(fdx, File.ReadAllText(fdx).Replace("LockedPages>", "Unlocked>"))
         Dim story As String = Path.Combine(_dir, "refused.stcsf")
-        Dim frm As frmMain = Open()
+        ' Refused in a window holding a story, which it keeps and still saves.
+        Dim held As String = NewStory()
+        Dim frm As frmMain = Open(held)
         _answers.Enqueue(fdx)
         _answers.Enqueue(story)
         frm.mnuFIFinalDraft.PerformClick()
         Assert.False(File.Exists(story))
-        Assert.Equal("", frm.FileName)
+        Assert.Equal(held, frm.FileName)
+        frm.txtTitle.Text = "Kept"
+        Raise(frm.txtTitle, "OnValidated", EventArgs.Empty)
+        Assert.Equal("Kept", Reload(held).ScreenplayTitle)
     End Sub
 
     <Fact>
