@@ -167,11 +167,12 @@ Partial Public Class frmMain
                         '
                         Dim strLongString As String
                         '
-                        _database = New SQLiteConnection("data source=" & strFilePath)
-                        ' A new connection is opened for each downloaded screenplay and closed
-                        ' after its data is saved.
+                        ' A new connection and screenplay for each downloaded screenplay, closed
+                        ' after its data is saved. These locals hide the window's _database and
+                        ' _Screenplay, so the window keeps its own story.
+                        Dim _database As New SQLiteConnection("data source=" & strFilePath)
                         _database.Open()
-                        _Screenplay = New Screenplay
+                        Dim _Screenplay As New Screenplay
                         ' A failed load only clears _FileName. The import carries on.
                         If _Screenplay.LoadScreenplay(_database, strError) = False Then _FileName = String.Empty
 

@@ -145,24 +145,29 @@ Public Class ServicesTests
                                    Next
                                    dlg.cmdProceed.PerformClick()
                                End Sub, AddressOf Accept))
-        ' Retrieved in an empty window: saved beside the latest file under its title, then
-        ' removed from the queue.
-        Dim empty As frmMain = MainWindow()
-        Assert.Empty(Answering(Sub() empty.mnuFRetreiveFromiPhone.PerformClick(), AddressOf Accept, AddressOf Accept, AddressOf Accept))
+        scrn.ScreenplayTitle = "Heist Two"
+        Assert.Empty(Answering(Sub() frm.mnuFSendToiPhone.PerformClick(), AddressOf Accept))
+        ' Retrieved in the window holding the story: each is saved beside the latest file under
+        ' its title, then removed from the queue; the window keeps its story, which still saves.
+        Assert.Empty(Answering(Sub() frm.mnuFRetreiveFromiPhone.PerformClick(), AddressOf Accept, AddressOf Accept, AddressOf Accept, AddressOf Accept))
         Assert.Empty(Directory.GetFiles(Path.Combine(_Server.Folder, "Phones", sSerial)))
+        Assert.Same(scrn, frm.Screenplay)
+        frm.txtTitle.Text = "Kept"
+        GetType(Control).GetMethod("OnValidated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.txtTitle, {EventArgs.Empty})
 
-        Using db As New SQLiteConnection("data source=" & Path.Combine(_Folder, "Heist.stcsf"))
-            db.Open()
-            Dim loaded As New Screenplay
-            Assert.True(loaded.LoadScreenplay(db, err), err)
-            Assert.Equal("Heist", loaded.ScreenplayTitle)
-            Assert.Equal("INT. VAULT", Assert.Single(loaded.SceneCards).Heading)
-            Assert.Equal("a gun", Assert.Single(loaded.SceneSetups).SceneSetup)
-            Assert.Equal("the gun fires", Assert.Single(loaded.ScenePayoffs).ScenePayoff)
-            Assert.Equal(loaded.ScenePayoffs(0).ScenePayoffID, loaded.SceneSetups(0).ScenePayoffID)
-        End Using
+        For Each oStory In New Dictionary(Of String, String) From {{"Heist", "Heist"}, {"Heist Two", "Heist Two"}, {"NewScreenplay", "Kept"}}
+            Using db As New SQLiteConnection("data source=" & Path.Combine(_Folder, oStory.Key & ".stcsf"))
+                db.Open()
+                Dim loaded As New Screenplay
+                Assert.True(loaded.LoadScreenplay(db, err), err)
+                Assert.Equal(oStory.Value, loaded.ScreenplayTitle)
+                Assert.Equal("INT. VAULT", Assert.Single(loaded.SceneCards).Heading)
+                Assert.Equal("a gun", Assert.Single(loaded.SceneSetups).SceneSetup)
+                Assert.Equal("the gun fires", Assert.Single(loaded.ScenePayoffs).ScenePayoff)
+                Assert.Equal(loaded.ScenePayoffs(0).ScenePayoffID, loaded.SceneSetups(0).ScenePayoffID)
+            End Using
+        Next
         frm.Dispose()
-        empty.Dispose()
     End Sub
 
     <Fact>
