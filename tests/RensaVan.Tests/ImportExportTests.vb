@@ -76,14 +76,28 @@ Public Class ImportExportTests
         AssertScript(ImportFdx(WriteFdx(), story))
 
         Dim exported As String = Path.Combine(_dir, "again.fdx")
+        Dim frm As frmMain = WindowOf(story)
         _answers.Enqueue(exported)
-        WindowOf(story).mnuFEFinalDraft.PerformClick()
+        frm.mnuFEFinalDraft.PerformClick()
         Assert.Empty(_errors)
         Dim doc As New Xml.XmlDocument
         doc.Load(exported)
         Assert.Equal({"Scene Heading:INT. HOUSE - NIGHT", "Action:Rain hits the window.", "Character:ANN", "Dialogue:Who's there?",
                       "Scene Heading:EXT. GARDEN - DAY", "Character:BOB (V.O.)", "Parenthetical:(whispering)", "Dialogue:Only me."},
                      doc.SelectNodes("//Content/Paragraph").Cast(Of Xml.XmlElement)().Select(Function(p) p.GetAttribute("Type") & ":" & p.InnerText).ToArray())
+
+        ' Imported from the window holding the first story: the import opens in a new window, and
+        ' the window keeps its story, which still saves.
+        Dim second As String = Path.Combine(_dir, "second.stcsf")
+        _answers.Enqueue(WriteFdx())
+        _answers.Enqueue(second)
+        frm.mnuFIFinalDraft.PerformClick()
+        Assert.Empty(_errors)
+        AssertScript(WindowOf(second).Screenplay)
+        frm.txtTitle.Text = "Kept"
+        Raise(frm.txtTitle, "OnValidated", EventArgs.Empty)
+        Assert.Equal("Kept", Reload(story).ScreenplayTitle)
+        Assert.Equal("Night Visit", Reload(second).ScreenplayTitle)
     End Sub
 
     <Fact>
@@ -91,12 +105,17 @@ Public Class ImportExportTests
         Dim fdx As String = WriteFdx()
         File.WriteAllText(fdx, File.ReadAllText(fdx).Replace("LockedPages>", "Unlocked>"))
         Dim story As String = Path.Combine(_dir, "refused.stcsf")
-        Dim frm As frmMain = Open()
+        ' Refused in a window holding a story, which it keeps and still saves.
+        Dim held As String = NewStory()
+        Dim frm As frmMain = Open(held)
         _answers.Enqueue(fdx)
         _answers.Enqueue(story)
         frm.mnuFIFinalDraft.PerformClick()
         Assert.False(File.Exists(story))
-        Assert.Equal("", frm.FileName)
+        Assert.Equal(held, frm.FileName)
+        frm.txtTitle.Text = "Kept"
+        Raise(frm.txtTitle, "OnValidated", EventArgs.Empty)
+        Assert.Equal("Kept", Reload(held).ScreenplayTitle)
     End Sub
 
     <Fact>
