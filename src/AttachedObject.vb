@@ -157,6 +157,13 @@ Public Class AttachedObject
         End Set
     End Property
 
+    ''' <summary>
+    ''' Validates the box in edit, under Mono as well; see ValidateBoxInEdit.
+    ''' </summary>
+    Public Shadows Function Validate() As Boolean
+        Return ValidateBoxInEdit(Me)
+    End Function
+
     Private Sub picThumbTack_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picThumbTack.MouseDown
 
         ' Validate raises Validating and Validated on the focused title or notes box. Those

@@ -26,6 +26,13 @@ Partial Public Class BigSceneCard
         End If
     End Sub
 
+    ''' <summary>
+    ''' Validates the box in edit, under Mono as well; see ValidateBoxInEdit.
+    ''' </summary>
+    Public Shadows Function Validate() As Boolean
+        Return ValidateBoxInEdit(Me)
+    End Function
+
 #Region "Close Button Handling"
     Private Sub lblCloseBigSceneCard_Click(sender As Object, e As EventArgs) Handles lblCloseBigSceneCard.Click
         ' Validate runs first so a pending grid edit can reach RowValidated and be saved before

@@ -580,6 +580,25 @@ End Select
 
 End Function
 
+''' <summary>
+''' ContainerControl.Validate for the container (its own, not a Shadows one), except under Mono, whose
+''' Validate does nothing: there the box in edit (the innermost active control) gets Validating and,
+''' unless that is cancelled, Validated. Returns False when cancelled.
+''' </summary>
+Public Function ValidateBoxInEdit(ByVal Container As ContainerControl) As Boolean
+   If Type.GetType("Mono.Runtime") Is Nothing Then Return Container.Validate()
+   Dim Box As Control = Container.ActiveControl
+   Do While TypeOf Box Is ContainerControl
+      Box = CType(Box, ContainerControl).ActiveControl
+   Loop
+   If Box Is Nothing OrElse Not Box.CausesValidation Then Return True
+   Dim e As New System.ComponentModel.CancelEventArgs
+   GetType(Control).GetMethod("OnValidating", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Box, {e})
+   If e.Cancel Then Return False
+   GetType(Control).GetMethod("OnValidated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Box, {EventArgs.Empty})
+   Return True
+End Function
+
 ' The message kinds the callers name. Each value is the ButtonType ShowMessage acts on (or the
 ' frmMessage.MessageType): 1 shows OK, 2 asks Yes or No.
 Public Enum MessageType As Short

@@ -221,6 +221,12 @@ Partial Public Class frmMain
         End Try
     End Sub
     ''' <summary>
+    ''' Validates the box in edit, under Mono as well; see ValidateBoxInEdit.
+    ''' </summary>
+    Public Shadows Function Validate() As Boolean
+        Return ValidateBoxInEdit(Me)
+    End Function
+    ''' <summary>
     ''' Validates only the first big card tagged "MainCard"; nothing happens when none is open.
     ''' </summary>
     Public Sub ValidateBigSceneCard()
