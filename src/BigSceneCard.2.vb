@@ -156,6 +156,9 @@ Partial Public Class BigSceneCard
     Private Sub txtSceneHeading_Validated(sender As Object, e As EventArgs) Handles txtSceneHeading.Validated, txtSceneDescription.Validated, txtPageNumber.Validated, txtSceneStart.Validated, txtSceneEnd.Validated, txtConflict.Validated, txtEmotionalChange.Validated, txtNotes.Validated
 
         Dim Failure As String = String.Empty
+        ' A card being closed is off its form while its boxes are validated once more; Close has
+        ' validated them already.
+        If FindForm() Is Nothing Then Exit Sub
 
         Try
             If sender Is txtSceneHeading Then _SceneCard.Heading = txtSceneHeading.Text

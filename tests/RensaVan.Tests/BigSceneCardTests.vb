@@ -73,6 +73,28 @@ Public Class BigSceneCardTests
     End Sub
 
     <Fact>
+    Public Sub AHeadingTypedBeforeNextIsSavedAndClosingBringsBackTheBoard()
+        Dim story As String = NewStory(Sub(db, scrn)
+                                           AddCard(db, scrn, "INT. VAULT", 1)
+                                           AddCard(db, scrn, "INT. OFFICE", 80)
+                                       End Sub)
+        Dim frm As frmMain = Open(story)
+        Dim card As BigSceneCard = OpenBig(frm, "INT. VAULT")
+
+        ' Typed without leaving the box, then Next, then the card closed.
+        card.txtSceneHeading.Focus()
+        card.txtSceneHeading.Text = "int. bank - night"
+        Raise(card.lblCardNext, "OnClick", EventArgs.Empty)
+        Assert.Equal("INT. OFFICE", card.txtSceneHeading.Text)
+        Raise(card.lblCloseBigSceneCard, "OnClick", EventArgs.Empty)
+
+        Assert.Equal({"INT. BANK - NIGHT", "INT. OFFICE"}, Reload(story).SceneCards.Select(Function(c) c.Heading).ToArray())
+        Assert.Empty(frm.pnlBoardContainer.Controls.OfType(Of BigSceneCard)())
+        Assert.True(frm.pnlBoard.Visible)
+        Assert.Equal(2, frm.pnlBoard.Controls.OfType(Of SceneCard)().Count())
+    End Sub
+
+    <Fact>
     Public Sub AWrongPageNumberOrDateIsRefusedAndNothingMoves()
         Dim story As String = NewStory(Sub(db, scrn) AddCard(db, scrn, "INT. VAULT", 1))
         Dim frm As frmMain = Open(story)
