@@ -232,7 +232,7 @@ Partial Public Class BigSceneCard
             e.Response = grdCharacters.IsCurrentCellDirty
         End If
     End Sub
-    Private Sub grdCharacters_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdCharacters.RowValidated
+    Private Sub grdCharacters_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdCharacters.RowValidated, grdCharacters.CellEndEdit
         Dim msg As String = String.Empty
         If _CharacterInEdit IsNot Nothing _
             AndAlso e.RowIndex < _Characters.Count Then
@@ -619,7 +619,7 @@ Partial Public Class BigSceneCard
             e.Response = grdAttachments.IsCurrentCellDirty
         End If
     End Sub
-    Private Sub grdAttachments_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdAttachments.RowValidated
+    Private Sub grdAttachments_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdAttachments.RowValidated, grdAttachments.CellEndEdit
         Dim msg As String = String.Empty
         If _AttachmentInEdit IsNot Nothing _
             AndAlso e.RowIndex < _Attachments.Count Then

@@ -485,7 +485,7 @@ Partial Public Class BigSceneCard
         If Not _RowScopeCommit Then e.Response = grdSetups.IsCurrentCellDirty
     End Sub
 
-    Private Sub grdSetups_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdSetups.RowValidated
+    Private Sub grdSetups_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdSetups.RowValidated, grdSetups.CellEndEdit
         Dim TheMessage As String = String.Empty
 
         'save the setup on the screenplay
@@ -505,6 +505,9 @@ Partial Public Class BigSceneCard
 
                 'update the cell in the grid
                 grdSetups.UpdateCellValue(1, e.RowIndex)
+                ' A card being closed is off its form when its grid ends the edit; the rest is
+                ' for the cards and grids there.
+                If Me.FindForm() Is Nothing Then Exit Try
 
                 'update the small scene card
                 UpdateSmallSceneCard(False)

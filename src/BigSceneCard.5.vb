@@ -218,7 +218,7 @@ Partial Public Class BigSceneCard
         End If
     End Sub
 
-    Private Sub grdPayoffs_RowValidated(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdPayoffs.RowValidated
+    Private Sub grdPayoffs_RowValidated(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdPayoffs.RowValidated, grdPayoffs.CellEndEdit
         Dim FileName As String = String.Empty
         ' Only rows inside the list that have a working copy are saved. The placeholder row is
         ' never saved.
@@ -229,6 +229,8 @@ Partial Public Class BigSceneCard
                 If Not Screenplay.FileIsReadOnly Then If Me._Screenplay.Save(FileName) = False Then ShowMessage("Unable to save the screenplay due to: " & FileName, 1)
                 ' Only the pay-off text cell of this row is redrawn.
                 Me.grdPayoffs.UpdateCellValue(1, e.RowIndex)
+                ' A card being closed is off its form when its grid ends the edit.
+                If Me.FindForm Is Nothing Then Exit Try
                 Me.UpdateSmallSceneCard(False)
                 ' The main form's grids are rebuilt without re-sorting, unlike after a tick
                 ' change.

@@ -397,7 +397,7 @@ Public Class frmColorCoding
             e.Response = grdColors.IsCurrentCellDirty
         End If
     End Sub
-    Private Sub grdColors_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdColors.RowValidated
+    Private Sub grdColors_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdColors.RowValidated, grdColors.CellEndEdit
         Dim sMessage As String = String.Empty
         If Not _Screenplay Is Nothing Then
             If Not _ScreenplayColorInEdit Is Nothing AndAlso e.RowIndex <= _Screenplay.ColorCodes.Count Then   'the record is an existing record

@@ -259,7 +259,7 @@ Partial Public Class frmMain
     e.Response = grdLocationAttachments.IsCurrentRowDirty
 
   End Sub
-  Private Sub grdLocationAttachments_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdLocationAttachments.RowValidated
+  Private Sub grdLocationAttachments_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdLocationAttachments.RowValidated, grdLocationAttachments.CellEndEdit
     'Save the record in the SLOL file
     Dim Errmsg As String = String.Empty
 

@@ -315,7 +315,7 @@ Partial Public Class frmMain
     End Sub
 
     ' grdsetups - rowvalidated - edit end
-    Private Sub grdSetups_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdSetups.RowValidated
+    Private Sub grdSetups_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdSetups.RowValidated, grdSetups.CellEndEdit
         ' Update the screenplay memory resident image and save the screenplay as a
         ' temporary backup
         Dim msg As String
@@ -505,7 +505,7 @@ Partial Public Class frmMain
     End Sub
 
     ' grdpayoffs - rowvalidated - edit end
-    Private Sub grdPayoffs_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdPayoffs.RowValidated
+    Private Sub grdPayoffs_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdPayoffs.RowValidated, grdPayoffs.CellEndEdit
 
         Dim msg As String
         Dim ex As Exception

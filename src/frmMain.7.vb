@@ -645,7 +645,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub grdSixThings_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdSixThings.RowValidated
+    Private Sub grdSixThings_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdSixThings.RowValidated, grdSixThings.CellEndEdit
         Dim msg As String = String.Empty
 
         Try

@@ -359,7 +359,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub grdCharacterAttachments_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdCharacterAttachments.RowValidated
+    Private Sub grdCharacterAttachments_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdCharacterAttachments.RowValidated, grdCharacterAttachments.CellEndEdit
         Try
             Dim msg As String = String.Empty
             ' Only description rows carry edits, so title rows and the marker column are ignored.

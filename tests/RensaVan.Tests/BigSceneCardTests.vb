@@ -211,6 +211,23 @@ Public Class BigSceneCardTests
     End Sub
 
     <Fact>
+    Public Sub ASetupTypedInTheMainGridIsSavedOnMovingOn()
+        Dim story As String = NewStory()
+        Dim frm As frmMain = Open(story)
+        frm.optSetups.Checked = True
+        frm.mnuSSetupAdd.PerformClick()
+
+        ' Typed into the new set-up's text cell, then another row chosen.
+        frm.grdSetups.CurrentCell = frm.grdSetups.Rows(0).Cells(1)
+        frm.grdSetups.BeginEdit(True)
+        frm.grdSetups.EditingControl.Text = "a gun in the drawer"
+        frm.grdSetups.CurrentCell = frm.grdSetups.Rows(1).Cells(1)
+
+        Assert.Equal("a gun in the drawer", Reload(story).SceneSetups.Single().SceneSetup)
+        Assert.Equal("a gun in the drawer", frm.grdSetups.Rows(0).Cells(1).Value)
+    End Sub
+
+    <Fact>
     Public Sub TypedScriptLinesBecomePartsInOrderAndComeBackOnReopening()
         Dim story As String = NewStory(Sub(db, scrn) AddCard(db, scrn, "INT. VAULT", 1))
         Dim frm As frmMain = Open(story)

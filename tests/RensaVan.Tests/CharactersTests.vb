@@ -185,13 +185,17 @@ Public Class CharactersTests
     End Sub
 
     <Fact>
-    Public Sub MasterColourCodeIsDeletedAfterTheQuestion()
+    Public Sub MasterColourMeaningTypedIsKeptAndACodeIsDeletedAfterTheQuestion()
         Dim story As String = NewStory()
         Dim frm As frmMain = Open(story)
         frm.mnuEMPColorCoding.PerformClick()
         Dim codes As frmColorCoding = Application.OpenForms.OfType(Of frmColorCoding)().Single()
         Dim count As Integer = _user.ColorCodes.Count
-        codes.grdColors.Rows(1).Cells(1).Selected = True
+        ' A meaning typed into row 2, then row 1 chosen and deleted.
+        codes.grdColors.CurrentCell = codes.grdColors.Rows(2).Cells(1)
+        codes.grdColors.BeginEdit(True)
+        codes.grdColors.EditingControl.Text = "Villain"
+        codes.grdColors.CurrentCell = codes.grdColors.Rows(1).Cells(1)
         codes.cmdDelete.PerformClick()
         Assert.Single(_questions)
         Dim again As New UserClasses.UserInformation
@@ -199,6 +203,7 @@ Public Class CharactersTests
         Assert.True(again.Init(_user.Database, err), err)
         Assert.True(again.LoadColorCodes(err), err)
         Assert.Equal(count - 1, again.ColorCodes.Count)
+        Assert.Contains(again.ColorCodes, Function(c) c.Description = "Villain")
     End Sub
 
 End Class
