@@ -747,7 +747,8 @@ Partial Public Class BigSceneCard
                         _TextBoxes(Index - 1).SelectionStart = _TextBoxes(Index - 1).TextLength
                     End If
                 Case Keys.Up
-                    If Index > 0 AndAlso Box.GetLineFromCharIndex(Box.SelectionStart) = 0 Then _TextBoxes(Index - 1).Focus()
+                    ' The first line is the line of character 0: Mono counts lines from 1.
+                    If Index > 0 AndAlso Box.GetLineFromCharIndex(Box.SelectionStart) = Box.GetLineFromCharIndex(0) Then _TextBoxes(Index - 1).Focus()
                 Case Keys.Down
                     If Index < _TextBoxes.Count - 1 AndAlso Box.GetLineFromCharIndex(Box.SelectionStart) = Box.GetLineFromCharIndex(Box.TextLength) Then _TextBoxes(Index + 1).Focus()
             End Select

@@ -251,6 +251,12 @@ Public Class BigSceneCardTests
         card = OpenBig(Open(story), "INT. VAULT")
         Assert.Equal({"Rain hits the window.", "ANN", "Who's there?"}, ScriptBoxes(card).Select(Function(b) b.Text).ToArray())
         Assert.Equal({"Action", "Character", "Dialogue"}, ScriptBoxes(card).Select(Function(b) CStr(b.Tag)).ToArray())
+
+        ' Up on the first line of an element goes to the element before.
+        card.optScript.Checked = True
+        ScriptBoxes(card)(1).Focus()
+        Raise(ScriptBoxes(card)(1), "OnKeyDown", New KeyEventArgs(Keys.Up))
+        Assert.True(ScriptBoxes(card)(0).Focused)
     End Sub
 
     <Fact>
