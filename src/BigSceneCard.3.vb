@@ -26,6 +26,13 @@ Partial Public Class BigSceneCard
         End If
     End Sub
 
+    ''' <summary>
+    ''' Validates the box in edit, under Mono as well; see ValidateBoxInEdit.
+    ''' </summary>
+    Public Shadows Function Validate() As Boolean
+        Return ValidateBoxInEdit(Me)
+    End Function
+
 #Region "Close Button Handling"
     Private Sub lblCloseBigSceneCard_Click(sender As Object, e As EventArgs) Handles lblCloseBigSceneCard.Click
         ' Validate runs first so a pending grid edit can reach RowValidated and be saved before
@@ -225,7 +232,7 @@ Partial Public Class BigSceneCard
             e.Response = grdCharacters.IsCurrentCellDirty
         End If
     End Sub
-    Private Sub grdCharacters_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdCharacters.RowValidated
+    Private Sub grdCharacters_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdCharacters.RowValidated, grdCharacters.CellEndEdit
         Dim msg As String = String.Empty
         If _CharacterInEdit IsNot Nothing _
             AndAlso e.RowIndex < _Characters.Count Then
@@ -612,7 +619,7 @@ Partial Public Class BigSceneCard
             e.Response = grdAttachments.IsCurrentCellDirty
         End If
     End Sub
-    Private Sub grdAttachments_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdAttachments.RowValidated
+    Private Sub grdAttachments_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdAttachments.RowValidated, grdAttachments.CellEndEdit
         Dim msg As String = String.Empty
         If _AttachmentInEdit IsNot Nothing _
             AndAlso e.RowIndex < _Attachments.Count Then

@@ -73,6 +73,28 @@ Public Class BigSceneCardTests
     End Sub
 
     <Fact>
+    Public Sub AHeadingTypedBeforeNextIsSavedAndClosingBringsBackTheBoard()
+        Dim story As String = NewStory(Sub(db, scrn)
+                                           AddCard(db, scrn, "INT. VAULT", 1)
+                                           AddCard(db, scrn, "INT. OFFICE", 80)
+                                       End Sub)
+        Dim frm As frmMain = Open(story)
+        Dim card As BigSceneCard = OpenBig(frm, "INT. VAULT")
+
+        ' Typed without leaving the box, then Next, then the card closed.
+        card.txtSceneHeading.Focus()
+        card.txtSceneHeading.Text = "int. bank - night"
+        Raise(card.lblCardNext, "OnClick", EventArgs.Empty)
+        Assert.Equal("INT. OFFICE", card.txtSceneHeading.Text)
+        Raise(card.lblCloseBigSceneCard, "OnClick", EventArgs.Empty)
+
+        Assert.Equal({"INT. BANK - NIGHT", "INT. OFFICE"}, Reload(story).SceneCards.Select(Function(c) c.Heading).ToArray())
+        Assert.Empty(frm.pnlBoardContainer.Controls.OfType(Of BigSceneCard)())
+        Assert.True(frm.pnlBoard.Visible)
+        Assert.Equal(2, frm.pnlBoard.Controls.OfType(Of SceneCard)().Count())
+    End Sub
+
+    <Fact>
     Public Sub AWrongPageNumberOrDateIsRefusedAndNothingMoves()
         Dim story As String = NewStory(Sub(db, scrn) AddCard(db, scrn, "INT. VAULT", 1))
         Dim frm As frmMain = Open(story)
@@ -189,6 +211,23 @@ Public Class BigSceneCardTests
     End Sub
 
     <Fact>
+    Public Sub ASetupTypedInTheMainGridIsSavedOnMovingOn()
+        Dim story As String = NewStory()
+        Dim frm As frmMain = Open(story)
+        frm.optSetups.Checked = True
+        frm.mnuSSetupAdd.PerformClick()
+
+        ' Typed into the new set-up's text cell, then another row chosen.
+        frm.grdSetups.CurrentCell = frm.grdSetups.Rows(0).Cells(1)
+        frm.grdSetups.BeginEdit(True)
+        frm.grdSetups.EditingControl.Text = "a gun in the drawer"
+        frm.grdSetups.CurrentCell = frm.grdSetups.Rows(1).Cells(1)
+
+        Assert.Equal("a gun in the drawer", Reload(story).SceneSetups.Single().SceneSetup)
+        Assert.Equal("a gun in the drawer", frm.grdSetups.Rows(0).Cells(1).Value)
+    End Sub
+
+    <Fact>
     Public Sub TypedScriptLinesBecomePartsInOrderAndComeBackOnReopening()
         Dim story As String = NewStory(Sub(db, scrn) AddCard(db, scrn, "INT. VAULT", 1))
         Dim frm As frmMain = Open(story)
@@ -212,6 +251,12 @@ Public Class BigSceneCardTests
         card = OpenBig(Open(story), "INT. VAULT")
         Assert.Equal({"Rain hits the window.", "ANN", "Who's there?"}, ScriptBoxes(card).Select(Function(b) b.Text).ToArray())
         Assert.Equal({"Action", "Character", "Dialogue"}, ScriptBoxes(card).Select(Function(b) CStr(b.Tag)).ToArray())
+
+        ' Up on the first line of an element goes to the element before.
+        card.optScript.Checked = True
+        ScriptBoxes(card)(1).Focus()
+        Raise(ScriptBoxes(card)(1), "OnKeyDown", New KeyEventArgs(Keys.Up))
+        Assert.True(ScriptBoxes(card)(0).Focused)
     End Sub
 
     <Fact>
