@@ -181,6 +181,8 @@ Partial Public Class BigSceneCard
     End Sub
 
     Private Sub grdCharacters_CellValuePushed(sender As Object, e As DataGridViewCellValueEventArgs) Handles grdCharacters.CellValuePushed
+        ' The tick column is handled in CellContentClick, so pushed values for it are ignored.
+        If e.ColumnIndex = 0 Then Exit Sub
         Try
             Dim ctToChange As SceneCardCharacter = Nothing
             If e.RowIndex < _Characters.Count Then
@@ -569,7 +571,9 @@ Partial Public Class BigSceneCard
         End Try
     End Sub
     Private Sub grdAttachments_CellValuePushed(sender As Object, e As DataGridViewCellValueEventArgs) Handles grdAttachments.CellValuePushed
-        ' Pushed on losing focus for the cell data entry for every cell in the data grid.
+        ' Pushed on losing focus for the cell data entry for every cell in the data grid. The tick
+        ' column is handled in CellContentClick, so pushed values for it are ignored.
+        If e.ColumnIndex = 0 Then Exit Sub
 
         Try
             Dim attachmentToChange As SceneCardObject = Nothing

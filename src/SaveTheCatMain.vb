@@ -580,10 +580,14 @@ End Select
 
 End Function
 
+Private _EndingGridEdit As Boolean
+
 ''' <summary>
 ''' ContainerControl.Validate for the container (its own, not a Shadows one), except under Mono, whose
 ''' Validate does nothing: there the box in edit (the innermost active control) gets Validating and,
-''' unless that is cancelled, Validated. Returns False when cancelled.
+''' unless that is cancelled, Validated. Returns False when cancelled. A grid's cell in edit is
+''' ended instead, which pushes its value, as validating the grid does on .NET; a grid handler that
+''' validates again meanwhile finds _EndingGridEdit set.
 ''' </summary>
 Public Function ValidateBoxInEdit(ByVal Container As ContainerControl) As Boolean
    If Type.GetType("Mono.Runtime") Is Nothing Then Return Container.Validate()
@@ -592,6 +596,14 @@ Public Function ValidateBoxInEdit(ByVal Container As ContainerControl) As Boolea
       Box = CType(Box, ContainerControl).ActiveControl
    Loop
    If Box Is Nothing OrElse Not Box.CausesValidation Then Return True
+   If TypeOf Box Is IDataGridViewEditingControl AndAlso Not _EndingGridEdit Then
+      _EndingGridEdit = True
+      Try
+         Return CType(Box, IDataGridViewEditingControl).EditingControlDataGridView.EndEdit()
+      Finally
+         _EndingGridEdit = False
+      End Try
+   End If
    Dim e As New System.ComponentModel.CancelEventArgs
    GetType(Control).GetMethod("OnValidating", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Box, {e})
    If e.Cancel Then Return False
