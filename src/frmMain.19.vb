@@ -182,12 +182,14 @@ Partial Public Class frmMain
                     blnEnough = False
 
                     Do
-                        ' This branch is reached only when the notes already overflow. On the
-                        ' first pass the notes still equal srcOrig.Notes, so a sentence is cut
-                        ' before any trial run. As with the description, notes that end in a
-                        ' period lose exactly their last sentence.
+                        ' This branch is reached only when the notes overflow the card that
+                        ' holds the description. There the notes still equal srcOrig.Notes, so a
+                        ' sentence is cut before any trial run. As with the description, notes
+                        ' that end in a period lose exactly their last sentence. A card with no
+                        ' description tries the notes whole, so a note of one sentence is not
+                        ' cut to nothing and spilled again on every new card.
                         shtLastIndex = CType(strNotesLeft.Trim.Length, Int16)
-                        If src.Notes = srcOrig.Notes Then
+                        If src.Notes = srcOrig.Notes AndAlso src.Description <> String.Empty Then
                             shtLastIndex = CType(src.Notes.Substring(0, shtLastIndex).Trim.LastIndexOf("."), Int16)
                             src.Notes = strNotesLeft.Substring(0, shtLastIndex + 1)
                             If src.Notes.Length = strNotesLeft.Length Then

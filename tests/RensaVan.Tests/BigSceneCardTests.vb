@@ -33,6 +33,17 @@ Public Class BigSceneCardTests
         If Not e.Cancel Then Raise(box, "OnValidated", EventArgs.Empty)
     End Sub
 
+    ' A click on a grid's cell as the mouse makes it: Mono's own handling raises the grid's events
+    ' in the order real input does.
+    Private Shared Sub ClickCell(grid As DataGridView, column As Integer, row As Integer)
+        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(column, row, False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)
+        Raise(grid, "OnMouseDown", e)
+        Raise(grid, "OnMouseUp", e)
+        Raise(grid, "OnMouseClick", e)
+        Application.DoEvents()
+    End Sub
+
     ' The script page's element boxes, top to bottom.
     Private Shared Function ScriptBoxes(card As BigSceneCard) As List(Of TextBox)
         Return card.pnlScriptPage.Controls.OfType(Of TextBox)().OrderBy(Function(b) b.Top).ToList()
@@ -125,7 +136,7 @@ Public Class BigSceneCardTests
         Raise(card.chkShowAllCharacters, "OnClick", EventArgs.Empty)
         Assert.Equal(1, card.grdCharacters.RowCount)
         Assert.Equal("ANN", card.grdCharacters.Rows(0).Cells("CharacterName").Value)
-        Raise(card.grdCharacters, "OnCellContentClick", New DataGridViewCellEventArgs(0, 0))
+        ClickCell(card.grdCharacters, 0, 0)
 
         Assert.Equal(True, card.grdCharacters.Rows(0).Cells("IncludedInScene").Value)
         Assert.True(card.lblCharacters.Visible)
@@ -163,6 +174,55 @@ Public Class BigSceneCardTests
         Dim saved As SceneSetup = Reload(story).SceneSetups.Single()
         Assert.Equal(payoffID, saved.ScenePayoffID)
         Assert.Equal("a gun in the drawer", saved.SceneSetup)
+    End Sub
+
+    <Fact>
+    Public Sub ASetupTypedOnTheCardIsKeptOnNext()
+        Dim story As String = NewStory(Sub(db, scrn)
+                                           AddCard(db, scrn, "INT. VAULT", 1)
+                                           AddCard(db, scrn, "INT. OFFICE", 80)
+                                       End Sub)
+        Dim frm As frmMain = Open(story)
+        Dim card As BigSceneCard = OpenBig(frm, "INT. VAULT")
+        card.optSetups.Checked = True
+        card.cmdSetupAdd.PerformClick()
+
+        ClickCell(card.grdSetups, 1, 0)
+        card.grdSetups.EditingControl.Text = "a gun in the drawer"
+        Raise(card.lblCardNext, "OnClick", EventArgs.Empty)
+
+        Assert.Equal("INT. OFFICE", card.txtSceneHeading.Text)
+        Dim saved As SceneSetup = Reload(story).SceneSetups.Single()
+        Assert.Equal("a gun in the drawer", saved.SceneSetup)
+        Assert.Equal(frm.Screenplay.SceneCards.Single(Function(c) c.Heading = "INT. VAULT").SceneCardID, saved.SceneCardID)
+    End Sub
+
+    <Fact>
+    Public Sub AnAttachmentTickedOnTheCardKeepsItsDescriptionOnNext()
+        Dim png As String = Path.Combine(_dir, "map.png")
+        Using bmp As New Drawing.Bitmap(8, 8)
+            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim story As String = NewStory(Sub(db, scrn)
+                                           AddCard(db, scrn, "INT. VAULT", 1)
+                                           AddCard(db, scrn, "INT. OFFICE", 80)
+                                           Dim map As New ScreenplayClasses.AttachedObject With {.ScreenplayID = scrn.ScreenplayID, .Title = "Map", .ObjectType = 1, .FileName = png}
+                                           Assert.True(map.InsertNewRecord(db, ""))
+                                           Assert.True(map.SaveThumbnail(New MemoryStream(File.ReadAllBytes(png)), ""))
+                                       End Sub)
+        Dim frm As frmMain = Open(story)
+        Dim card As BigSceneCard = OpenBig(frm, "INT. VAULT")
+        card.optAttachments.Checked = True
+        Raise(card.chkShowAllAttachments, "OnClick", EventArgs.Empty)
+
+        ClickCell(card.grdAttachments, 0, 0)
+        Assert.Equal(1L, Scalar(story, "SELECT COUNT(*) FROM SceneCardObject"))
+        ClickCell(card.grdAttachments, 4, 0)
+        card.grdAttachments.EditingControl.Text = "the way in"
+        Raise(card.lblCardNext, "OnClick", EventArgs.Empty)
+
+        Assert.Equal("INT. OFFICE", card.txtSceneHeading.Text)
+        Assert.Equal("the way in", Reload(story).SceneCards.Single(Function(c) c.Heading = "INT. VAULT").SceneCardObjects.Single().Description)
     End Sub
 
     <Fact>

@@ -156,7 +156,7 @@ Public Class ReportTests
         Dim text As String = PagesText(pre)
         Assert.True(text.Split({"INT. VAULT - NIGHT"}, StringSplitOptions.None).Length > 3, text)
         AssertHolds(System.Text.RegularExpressions.Regex.Replace(text, "\s+", " "), sentences)
-        AssertHolds(text, "+/-", "Hope to fear", "Guards", "EXT. DOCKS - DAY")
+        AssertHolds(text, "+/-", "Hope to fear", "Guards", "Alarm is off.", "EXT. DOCKS - DAY")
     End Sub
 
     ' Clicks a button of the preview's toolbar.
