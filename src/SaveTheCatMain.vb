@@ -28,6 +28,9 @@ Module SaveTheCatMain
    Public gbMultiUserRunningServer As Boolean
    Public gsComputerCode As String
 
+   'holds whether ValidateBoxInEdit is ending a grid's edit
+   Private gbEndingGridEdit As Boolean
+
 ''' <summary>
 ''' The first row whose Property matches wins. A missing property and an empty value both return "",
 ''' so callers cannot tell them apart.
@@ -580,14 +583,12 @@ End Select
 
 End Function
 
-Private _EndingGridEdit As Boolean
-
 ''' <summary>
 ''' ContainerControl.Validate for the container (its own, not a Shadows one), except under Mono, whose
 ''' Validate does nothing: there the box in edit (the innermost active control) gets Validating and,
 ''' unless that is cancelled, Validated. Returns False when cancelled. A grid's cell in edit is
 ''' ended instead, which pushes its value, as validating the grid does on .NET; a grid handler that
-''' validates again meanwhile finds _EndingGridEdit set.
+''' validates again meanwhile finds gbEndingGridEdit set.
 ''' </summary>
 Public Function ValidateBoxInEdit(ByVal Container As ContainerControl) As Boolean
    If Type.GetType("Mono.Runtime") Is Nothing Then Return Container.Validate()
@@ -596,12 +597,12 @@ Public Function ValidateBoxInEdit(ByVal Container As ContainerControl) As Boolea
       Box = CType(Box, ContainerControl).ActiveControl
    Loop
    If Box Is Nothing OrElse Not Box.CausesValidation Then Return True
-   If TypeOf Box Is IDataGridViewEditingControl AndAlso Not _EndingGridEdit Then
-      _EndingGridEdit = True
+   If TypeOf Box Is IDataGridViewEditingControl AndAlso Not gbEndingGridEdit Then
+      gbEndingGridEdit = True
       Try
          Return CType(Box, IDataGridViewEditingControl).EditingControlDataGridView.EndEdit()
       Finally
-         _EndingGridEdit = False
+         gbEndingGridEdit = False
       End Try
    End If
    Dim e As New System.ComponentModel.CancelEventArgs

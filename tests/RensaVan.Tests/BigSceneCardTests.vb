@@ -199,10 +199,7 @@ Public Class BigSceneCardTests
 
     <Fact>
     Public Sub AnAttachmentTickedOnTheCardKeepsItsDescriptionOnNext()
-        Dim png As String = Path.Combine(_dir, "map.png")
-        Using bmp As New Drawing.Bitmap(8, 8)
-            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
-        End Using
+        Dim png As String = NewPicture("map.png")
         Dim story As String = NewStory(Sub(db, scrn)
                                            AddCard(db, scrn, "INT. VAULT", 1)
                                            AddCard(db, scrn, "INT. OFFICE", 80)

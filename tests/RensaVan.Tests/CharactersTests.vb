@@ -95,10 +95,7 @@ Public Class CharactersTests
 
     <Fact>
     Public Sub AttachmentDroppedOnACharacterRowBecomesItsPicture()
-        Dim png As String = Path.Combine(_dir, "face.png")
-        Using bmp As New Drawing.Bitmap(8, 8)
-            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
-        End Using
+        Dim png As String = NewPicture("face.png")
         Dim attachment As ScreenplayClasses.AttachedObject = Nothing
         Dim story As String = NewStory(Sub(db, s)
                                            Dim err As String = ""

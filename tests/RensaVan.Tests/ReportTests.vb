@@ -21,10 +21,7 @@ Public Class ReportTests
     ' locations, cards with notes, characters, colour, script, set-ups and pay-offs, litter box
     ' cards, and general notes in colours 1 and 2.
     Private Function OpenStory(Optional description As String = Nothing) As frmMain
-        Dim png As String = Path.Combine(_dir, "face.png")
-        Using bmp As New Drawing.Bitmap(8, 8)
-            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
-        End Using
+        Dim png As String = NewPicture("face.png")
         Return Open(NewStory(Sub(db, scrn) AddEveryKind(db, scrn, png, description)))
     End Function
 

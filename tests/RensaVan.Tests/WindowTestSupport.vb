@@ -197,6 +197,15 @@ Public MustInherit Class WindowTest
         Return scrn
     End Function
 
+    ' A small picture file of that name in the test's folder.
+    Protected Function NewPicture(name As String) As String
+        Dim png As String = Path.Combine(_dir, name)
+        Using bmp As New Drawing.Bitmap(8, 8)
+            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Return png
+    End Function
+
     ' Runs sql on the story file; a value, if given, stands for @ID.
     Protected Shared Function Scalar(story As String, sql As String, Optional id As Object = Nothing) As Object
         Using db As New SQLiteConnection("data source=" & story)
