@@ -291,7 +291,7 @@ Partial Public Class BigSceneCard
         Dim msg As String = String.Empty
 
         ' (0) Attached, (1) Image, (2) Primary Display, (3) Title, (4) Description
-        If (e.ColumnIndex = 2 And Not (e.ColumnIndex = 2 And _Attachments(e.RowIndex).SceneCardObjectID = 0)) Then
+        If (e.ColumnIndex = 2 AndAlso e.RowIndex >= 0 AndAlso Not (e.ColumnIndex = 2 And _Attachments(e.RowIndex).SceneCardObjectID = 0)) Then
             ' This only acts when the clicked row is not already primary, so clicking the primary
             ' row again changes nothing.
             If _Attachments(e.RowIndex).PrimaryDisplayFlag = 0 Then
@@ -631,6 +631,8 @@ Partial Public Class BigSceneCard
             Try
                 If Screenplay.FileIsReadOnly OrElse _AttachmentInEdit.Save(msg) Then
                     _AttachmentInEdit.Copy(_Attachments(e.RowIndex))
+                Else
+                    SaveTheCatMain.ShowMessage("Unable to save the attachment due to: " & msg, 1)
                 End If
             Catch ex As Exception
                 Dim frmE = frmError
