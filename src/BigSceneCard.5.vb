@@ -378,6 +378,7 @@ Partial Public Class BigSceneCard
             SC.lblDeleteCard.DrawToBitmap(BM, New Rectangle(SC.lblDeleteCard.Left, SC.lblDeleteCard.Top + SC.Height - 10, SC.lblDeleteCard.Width, SC.lblDeleteCard.Height))
 
             Me.Controls.Remove(SC)
+            SC.Dispose()
             Dim BMD As IntPtr = BM.GetHicon
             Dim frmMain As RensaVan.frmMain = CType(Me.FindForm, RensaVan.frmMain)
             CType(Me.FindForm, RensaVan.frmMain).SceneCardCursor = New Cursor(BMD)
