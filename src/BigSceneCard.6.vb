@@ -59,8 +59,8 @@ Partial Public Class BigSceneCard
 
                         If Found Then
                             ' Only a parenthetical that comes before the first dialogue goes to
-                            ' the left column. Once DialogueDone is set, the same tag goes to the
-                            ' right column.
+                            ' the left column. Once the right character is done, the same tag goes
+                            ' to the right column.
                             If Not DialogueDone And TxtBox.Tag = "Parenthetical" Then
                                 TxtBox.Left = 276
                                 LeftHeight = LeftHeight + TxtBox.Height
@@ -130,7 +130,7 @@ Partial Public Class BigSceneCard
                                 Continue For
                             End If
 
-                            If DialogueDone And TxtBox.Tag = "Parenthetical" Then
+                            If DialogueDone And RightCharacterDone And TxtBox.Tag = "Parenthetical" Then
                                 TxtBox.Left = 552
                                 ' Right column boxes are stacked under the previous right box, not
                                 ' left at their old position, because the column now starts at the
@@ -155,7 +155,7 @@ Partial Public Class BigSceneCard
                                 Continue For
                             End If
 
-                            If DialogueDone And TxtBox.Tag = "Dialogue" Then
+                            If DialogueDone And RightCharacterDone And TxtBox.Tag = "Dialogue" Then
                                 TxtBox.Left = 414
                                 TxtBox.Width = 276
                                 TxtBox.Top = LastRightBox.Top + LastRightBox.Height
@@ -179,8 +179,8 @@ Partial Public Class BigSceneCard
                             End If
 
                             ' Reached only by a box that none of the branches above took. After
-                            ' both sides have started, the first such box ends the exchange.
-                            If DialogueDone And RightCharacterDone Then Exit For
+                            ' the left dialogue, the first such box ends the exchange.
+                            If DialogueDone Then Exit For
                         End If
                     Next
 
@@ -195,13 +195,15 @@ Partial Public Class BigSceneCard
                         Shift = RightHeight - (RightHeight - LeftHeight) + 22
                     End If
 
-                    For Each TxtBox As TextBox In _TextBoxes
-                        ' Only the boxes after the last right column box move. Boxes in the
-                        ' exchange already have their new positions.
-                        If _TextBoxes.IndexOf(TxtBox) > _TextBoxes.IndexOf(LastRightBox) Then
-                            TxtBox.Top = TxtBox.Top - Shift
-                        End If
-                    Next
+                    If LastRightBox IsNot Nothing Then
+                        For Each TxtBox As TextBox In _TextBoxes
+                            ' Only the boxes after the last right column box move. Boxes in the
+                            ' exchange already have their new positions.
+                            If _TextBoxes.IndexOf(TxtBox) > _TextBoxes.IndexOf(LastRightBox) Then
+                                TxtBox.Top = TxtBox.Top - Shift
+                            End If
+                        Next
+                    End If
 
                     cmdDualDialog.Text = "SD"
 
@@ -353,9 +355,9 @@ Partial Public Class BigSceneCard
                                 Continue For
                             End If
 
-                            ' An Action or Transition ends the exchange. Boxes after it keep their
+                            ' Any other element ends the exchange. Boxes after it keep their
                             ' place until the shift below.
-                            If TxtBox.Tag = "Action" Or TxtBox.Tag = "Transition" Then Exit For
+                            Exit For
                         End If
                     Next
 
@@ -427,6 +429,7 @@ Partial Public Class BigSceneCard
                 For Each Ctrl In pnlScriptPage.Controls
                     If Ctrl.name <> "cmdDualDialog" And Ctrl.name <> "lblScriptTip" Then
                         pnlScriptPage.Controls.Remove(Ctrl)
+                        Ctrl.Dispose()
                         Loop1 = True
                         Exit For
                     End If
