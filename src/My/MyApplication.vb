@@ -21,10 +21,11 @@ Partial Class MyApplication
         If File.Exists(sFileName) Then
           For Each fr As Form In My.Application.OpenForms
             If TypeOf fr Is frmMain Then
-              ' The first window already showing this file, or showing no file, is reused; an
-              ' empty window takes the file.
+              ' A window already showing this file is reused; only when none shows it does the
+              ' first empty window take the file.
               If DirectCast(fr, frmMain).FileName = sFileName _
-               Or DirectCast(fr, frmMain).FileName = String.Empty Then
+               Or (DirectCast(fr, frmMain).FileName = String.Empty _
+               AndAlso Not My.Application.OpenForms.OfType(Of frmMain)().Any(Function(m) m.FileName = sFileName)) Then
 
                 If DirectCast(fr, frmMain).FileName = String.Empty Then
                   DirectCast(fr, frmMain).FileName = sFileName
