@@ -462,7 +462,7 @@ Public Function GetBeatTitle(ByVal beat As Integer) As String
    Select Case beat
 
       Case 1 : Return "Opening Image"
-      Case 2 : Return "Theme State"
+      Case 2 : Return "Theme Stated"
       Case 3 : Return "Set-up"
       Case 4 : Return "Catalyst"
       Case 5 : Return "Debate"
@@ -478,7 +478,7 @@ Public Function GetBeatTitle(ByVal beat As Integer) As String
       Case 13 : Return "Break into Three"
 
       Case 14 : Return "Finale"
-      Case 15 : Return "Finale Image"
+      Case 15 : Return "Final Image"
 
       Case Else : Return ""
 
@@ -510,7 +510,7 @@ Public Sub ParseScript(ByVal sScript As String, _
    While Strings.Len(sScript) > 0
 
       ' take the text up to the next line break
-      If sScript.IndexOf(vbCrLf) > 0 Then
+      If sScript.IndexOf(vbCrLf) >= 0 Then
 
          ' CR LF is checked before a lone CR so both characters of the break are removed together.
          ' Otherwise the LF would start the next line.
@@ -520,13 +520,13 @@ Public Sub ParseScript(ByVal sScript As String, _
          ' "JOE".
          sScript = sScript.Substring(Strings.Len(sLineScript) + 2) 'marches on the field - removes these characters from sScript
 
-      ElseIf sScript.IndexOf(vbCr) > 0 Then
+      ElseIf sScript.IndexOf(vbCr) >= 0 Then
 
          sLineScript = sScript.Substring(0, sScript.IndexOf(vbCr))
 
          sScript = sScript.Substring(Strings.Len(sLineScript) + 1) 'marches on the field - removes these characters from sScript
 
-      ElseIf sScript.IndexOf(vbLf) > 0 Then
+      ElseIf sScript.IndexOf(vbLf) >= 0 Then
 
          sLineScript = sScript.Substring(0, sScript.IndexOf(vbLf))
 
