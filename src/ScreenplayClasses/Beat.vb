@@ -88,8 +88,8 @@ Public Class Beat
         _BeatID = ID
         Dim query As String = "SELECT ScreenplayID,BeatNumber,Description FROM Beat WHERE BeatID = " & ID.ToString
         Try
-            Dim command As New SQLite.SQLiteCommand(query, _database)
-            Dim adapter As New SQLite.SQLiteDataAdapter()
+            Using command As New SQLite.SQLiteCommand(query, _database)
+            Using adapter As New SQLite.SQLiteDataAdapter()
             Dim dt As New DataTable
             adapter.SelectCommand = command
             adapter.Fill(dt)
@@ -106,6 +106,8 @@ Public Class Beat
             _Description = aRow("Description")
             _dirty = False
             Return True
+            End Using
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -115,7 +117,7 @@ Public Class Beat
         _database = db
         Dim query As String = String.Empty
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
             command.Connection = _database
             ' BeatID is never sent, so SQLite always assigns the key and any ID set beforehand is
             ' replaced.
@@ -137,6 +139,7 @@ Public Class Beat
             _BeatID = newID
             _dirty = False
             Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -150,7 +153,7 @@ Public Class Beat
         End If
         Try
             Dim query As String = String.Empty
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
             command.Connection = _database
             query = "UPDATE Beat SET ScreenplayID = @ScreenplayID,BeatNumber = @BeatNumber," &
                 "Description = @Description" &
@@ -169,6 +172,7 @@ Public Class Beat
             End If
             _dirty = False
             Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -177,7 +181,7 @@ Public Class Beat
         Try
             Dim query As String = "DELETE FROM Beat WHERE BeatID = "
             query = query & _BeatID.ToString
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
             command.Connection = _database
             command.CommandText = query
             Dim count As Integer
@@ -190,6 +194,7 @@ Public Class Beat
             ' property changes.
             _dirty = False
             Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
