@@ -382,8 +382,8 @@ Public Class Character
                     & " WHERE CharacterID = " & ID.ToString
 
         Try
-            Dim command As SQLite.SQLiteCommand = New SQLite.SQLiteCommand(query, _database)
-            Dim dataAdapter As System.Data.SQLite.SQLiteDataAdapter = New System.Data.SQLite.SQLiteDataAdapter
+            Using command As SQLite.SQLiteCommand = New SQLite.SQLiteCommand(query, _database)
+            Using dataAdapter As System.Data.SQLite.SQLiteDataAdapter = New System.Data.SQLite.SQLiteDataAdapter
             Dim dt As New DataTable
 
             dataAdapter.SelectCommand = command
@@ -426,6 +426,8 @@ Public Class Character
             _dirty = False
 
             Return True
+            End Using
+            End Using
 
         Catch ex As Exception
 
@@ -448,7 +450,7 @@ Public Class Character
         ' create the insert command
         Try
 
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
 
             command.Connection = _database
 
@@ -496,6 +498,7 @@ Public Class Character
             _dirty = False
 
             Return True
+            End Using
 
         Catch ex As Exception
 
@@ -519,7 +522,7 @@ Public Class Character
         Try
 
             Dim query As String = String.Empty
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
 
             command.Connection = _database
 
@@ -559,6 +562,7 @@ Public Class Character
             _dirty = False
 
             Return True
+            End Using
 
         Catch ex As Exception
 
@@ -576,7 +580,7 @@ Public Class Character
             ' After deletion the object keeps its CharacterID and field values. A later Save of
             ' changes matches no row and returns False.
             Dim query As String = "DELETE FROM Character WHERE CharacterID = " & _CharacterID.ToString
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
 
             command.Connection = _database
 
@@ -597,6 +601,7 @@ Public Class Character
             _dirty = False
 
             Return True
+            End Using
 
         Catch ex As Exception
 
