@@ -91,10 +91,10 @@ Public Class GreenlightChecklistQuestion
       Dim SQLCommand As String
       SQLCommand = "SELECT ScreenplayID,QuestionNumber,Answer FROM GreenlightChecklistQuestion WHERE GreenlightChecklistQuestionID = @GreenlightChecklistQuestionID"
       Try
-         Dim command As New SQLite.SQLiteCommand(SQLCommand, _database)
+         Using command As New SQLite.SQLiteCommand(SQLCommand, _database)
          command.Parameters.Add("@GreenlightChecklistQuestionID", DbType.Int32)
          command.Parameters("@GreenlightChecklistQuestionID").Value = ID
-         Dim adapter As New SQLite.SQLiteDataAdapter
+         Using adapter As New SQLite.SQLiteDataAdapter
          Dim DT As New DataTable
          adapter.SelectCommand = command
          adapter.Fill(DT)
@@ -114,6 +114,8 @@ Public Class GreenlightChecklistQuestion
             _dirty = False
             Return True
          End If
+         End Using
+         End Using
       Catch ex As Exception
          Throw
       End Try
@@ -123,7 +125,7 @@ Public Class GreenlightChecklistQuestion
       Dim SQLCommand As String = String.Empty
       Try
          ' Let's do the insert
-         Dim command As SQLite.SQLiteCommand = _database.CreateCommand
+         Using command As SQLite.SQLiteCommand = _database.CreateCommand
          command.Connection = _database
          ' Running last_insert_rowid in the same command lets ExecuteScalar hand back the
          ' generated key. The ID column is left for the database to fill.
@@ -144,6 +146,7 @@ Public Class GreenlightChecklistQuestion
          _GreenlightChecklistQuestionID = AutoID
          _dirty = False
          Return True
+         End Using
       Catch ex As Exception
          Throw
       End Try
@@ -154,7 +157,7 @@ Public Class GreenlightChecklistQuestion
       If _dirty = False Then Return True
       Try
          Dim SQLCommand As String = String.Empty
-         Dim command As SQLite.SQLiteCommand = _database.CreateCommand
+         Using command As SQLite.SQLiteCommand = _database.CreateCommand
          command.Connection = _database
          SQLCommand = "UPDATE GreenlightChecklistQuestion "
          SQLCommand = SQLCommand & "SET ScreenplayID = @ScreenplayID,QuestionNumber = @QuestionNumber,Answer = @Answer "
@@ -178,6 +181,7 @@ Public Class GreenlightChecklistQuestion
          End If
          _dirty = False
          Return True
+         End Using
       Catch ex As Exception
          Throw
       End Try
@@ -189,6 +193,7 @@ Public Class GreenlightChecklistQuestion
          SQLCommand = "DELETE FROM GreenlightChecklistQuestion WHERE GreenlightChecklistQuestionID = @GreenlightChecklistQuestionID"
          Dim command As SQLite.SQLiteCommand
          command = _database.CreateCommand
+         Using command
          command.Connection = _database
          command.CommandText = SQLCommand
          command.Parameters.Add("@GreenlightChecklistQuestionID", DbType.Int32)
@@ -203,6 +208,7 @@ Public Class GreenlightChecklistQuestion
          ' without writing.
          _dirty = False
          Return True
+         End Using
       Catch ex As Exception
          Throw
       End Try
