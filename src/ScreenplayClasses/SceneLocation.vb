@@ -176,8 +176,8 @@ Namespace ScreenplayClasses
                                 "WHERE SceneLocationID = " & ID.ToString
 
             Try
-                Dim command As New SQLite.SQLiteCommand(sql, _database)
-                Dim adapter As New SQLite.SQLiteDataAdapter With {
+                Using command As New SQLite.SQLiteCommand(sql, _database)
+                Using adapter As New SQLite.SQLiteDataAdapter With {
                     .SelectCommand = command
                 }
                 Dim datatable As New DataTable
@@ -200,6 +200,8 @@ Namespace ScreenplayClasses
                 _dirty = False
 
                 Return True
+                End Using
+                End Using
 
             Catch ex As Exception
 
@@ -214,7 +216,7 @@ Namespace ScreenplayClasses
             Dim sql As String = String.Empty
 
             Try
-                Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
+                Using command As SQLite.SQLiteCommand = _database.CreateCommand()
                 command.Connection = _database
 
                 ' SQLite assigns SceneLocationID. The trailing SELECT in the same command returns
@@ -240,6 +242,7 @@ Namespace ScreenplayClasses
                 _SceneLocationID = IDX
                 _dirty = False
                 Return True
+                End Using
 
             Catch ex As Exception
 
@@ -256,7 +259,7 @@ Namespace ScreenplayClasses
 
             Try
                 Dim sql As String = String.Empty
-                Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
+                Using command As SQLite.SQLiteCommand = _database.CreateCommand()
                 command.Connection = _database
 
                 sql = "UPDATE SceneLocation SET ScreenplayID = @ScreenplayID,Location = @Location,Description = @Description, Notes = @Notes " &
@@ -277,6 +280,7 @@ Namespace ScreenplayClasses
 
                 _dirty = False
                 Return True
+                End Using
 
             Catch ex As Exception
                 Throw
@@ -290,7 +294,7 @@ Namespace ScreenplayClasses
                 ' Only the SceneLocation row is named here. This method issues no statement for
                 ' its objects.
                 Dim sql As String = "DELETE FROM SceneLocation WHERE SceneLocationID = " & _SceneLocationID.ToString
-                Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
+                Using command As SQLite.SQLiteCommand = _database.CreateCommand()
                 command.Connection = _database
                 command.CommandText = sql
 
@@ -302,6 +306,7 @@ Namespace ScreenplayClasses
 
                 _dirty = False
                 Return True
+                End Using
 
             Catch ex As Exception
                 Throw
