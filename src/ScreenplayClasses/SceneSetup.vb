@@ -95,8 +95,7 @@ Public Class SceneSetup
         Dim sql As String = "SELECT SceneCardID,SceneSetup,ScenePayoffID" +
                             " FROM SceneSetup WHERE SceneSetupID = " + ID.ToString()
         Try
-            Dim command As New SQLite.SQLiteCommand(sql, _database)
-            Dim dataAdapter As New SQLite.SQLiteDataAdapter()
+            Using command As New SQLite.SQLiteCommand(sql, _database), dataAdapter As New SQLite.SQLiteDataAdapter()
             Dim dataTable As New DataTable()
 
             dataAdapter.SelectCommand = command
@@ -117,6 +116,7 @@ Public Class SceneSetup
 
             _dirty = False
             Return True
+            End Using
 
         Catch ex As Exception
             Throw
@@ -135,7 +135,7 @@ Public Class SceneSetup
 
         Dim sql As String = String.Empty
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
             command.Connection = _database
 
             sql = "INSERT INTO SceneSetup (SceneCardID,SceneSetup,ScenePayoffID)" +
@@ -161,6 +161,7 @@ Public Class SceneSetup
             _dirty = False
 
             Return True
+            End Using
 
         Catch ex As Exception
             Throw
@@ -180,7 +181,7 @@ Public Class SceneSetup
 
         Dim sql As String = String.Empty
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
             command.Connection = _database
 
             sql = "INSERT INTO SceneSetup (SceneSetupID,SceneCardID,SceneSetup,ScenePayoffID)" +
@@ -201,6 +202,7 @@ Public Class SceneSetup
             _dirty = False
 
             Return True
+            End Using
 
         Catch ex As Exception
             Throw
@@ -217,7 +219,7 @@ Public Class SceneSetup
 
         Try
             Dim sql As String = String.Empty
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
             command.Connection = _database
 
             sql = "UPDATE SceneSetup SET " +
@@ -243,6 +245,7 @@ Public Class SceneSetup
                 _dirty = False
                 Return True
             End If
+            End Using
 
         Catch ex As Exception
             Throw
@@ -258,7 +261,7 @@ Public Class SceneSetup
 
         Dim sql = "DELETE FROM SceneSetup WHERE SceneSetupID = " + _SceneSetupID.ToString()
 
-        Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
+        Using command As SQLite.SQLiteCommand = _database.CreateCommand()
         command.Connection = _database
         command.CommandText = sql
 
@@ -271,6 +274,7 @@ Public Class SceneSetup
             _dirty = False
             Return True
         End If
+        End Using
 
     End Function
 
