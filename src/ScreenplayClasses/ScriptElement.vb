@@ -116,12 +116,14 @@ Public Class ScriptElement
         sql = "SELECT ElementType,LeftIndent,RightIndent,Alignment FROM ScriptElement WHERE ScriptElementID = " + ID.ToString()
 
         Try
-            Dim command As New SQLite.SQLiteCommand(sql, _database)
-            Dim dataAdapter As New SQLite.SQLiteDataAdapter()
             Dim dataTable As New DataTable()
+            Using command As New SQLite.SQLiteCommand(sql, _database)
+                Using dataAdapter As New SQLite.SQLiteDataAdapter()
 
-            dataAdapter.SelectCommand = command
-            dataAdapter.Fill(dataTable)
+                    dataAdapter.SelectCommand = command
+                    dataAdapter.Fill(dataTable)
+                End Using
+            End Using
 
             If dataTable.Rows.Count = 0 Then
                 ErrorMessage = "Record with ID = " + ID.ToString + " doesn't exist in ScriptElement."
