@@ -128,8 +128,7 @@ Public Class ScriptPart
         _database = db
         Dim sSQL As String = String.Empty
         Try
-            Dim command As System.Data.SQLite.SQLiteCommand
-            command = _database.CreateCommand
+            Using command As System.Data.SQLite.SQLiteCommand = _database.CreateCommand
             command.Connection = _database
             sSQL = "INSERT INTO ScriptPart (SceneCardID,SortOrder,ElementTypeID,ScriptText) VALUES (@SceneCardID,@SortOrder,@ElementTypeID,@ScriptText);SELECT last_insert_rowid() from ScriptPart"
             command.CommandText = sSQL
@@ -146,6 +145,7 @@ Public Class ScriptPart
             _ScriptPartID = lNewPK
             _dirty = False
             Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -160,8 +160,7 @@ Public Class ScriptPart
 
         Try
             Dim sSQL As String = String.Empty
-            Dim command As System.Data.SQLite.SQLiteCommand
-            command = _database.CreateCommand
+            Using command As System.Data.SQLite.SQLiteCommand = _database.CreateCommand
             command.Connection = _database
             sSQL = "UPDATE ScriptPart SET " _
                     & "SceneCardID = @SceneCardID," _
@@ -181,6 +180,7 @@ Public Class ScriptPart
             End If
             _dirty = False
             Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -192,8 +192,7 @@ Public Class ScriptPart
     Public Function Delete(ByRef ErrorMessage As String) As Boolean
         Try
             Dim sSQL As String = "DELETE FROM ScriptPart WHERE ScriptPartID = " & _ScriptPartID.ToString
-            Dim command As System.Data.SQLite.SQLiteCommand
-            command = _database.CreateCommand
+            Using command As System.Data.SQLite.SQLiteCommand = _database.CreateCommand
             command.Connection = _database
             command.CommandText = sSQL
             If command.ExecuteNonQuery = 0 Then
@@ -202,6 +201,7 @@ Public Class ScriptPart
             End If
             _dirty = False
             Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
