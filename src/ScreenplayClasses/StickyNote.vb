@@ -292,8 +292,8 @@ Namespace ScreenplayClasses
                                  "WHERE StickyNoteID = " & ID.ToString
 
             Try
-                Dim command As New SQLite.SQLiteCommand(sql, _database)
-                Dim adapter As New SQLite.SQLiteDataAdapter With {
+                Using command As New SQLite.SQLiteCommand(sql, _database)
+                Using adapter As New SQLite.SQLiteDataAdapter With {
                     .SelectCommand = command
                 }
                 Dim datatable As New DataTable
@@ -329,6 +329,8 @@ Namespace ScreenplayClasses
                 _dirty = False
 
                 Return True
+                End Using
+                End Using
 
             Catch ex As Exception
 
@@ -344,6 +346,7 @@ Namespace ScreenplayClasses
 
             Try
                 Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
+                Using command
                 command.Connection = _database
 
                 ' StickyNoteID is left out so SQLite assigns the key. The trailing SELECT runs in
@@ -372,6 +375,7 @@ Namespace ScreenplayClasses
                 _StickyNoteID = IDX
                 _dirty = False
                 Return True
+                End Using
 
             Catch ex As Exception
 
@@ -390,6 +394,7 @@ Namespace ScreenplayClasses
             Try
                 Dim sql As String = String.Empty
                 Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
+                Using command
                 command.Connection = _database
 
                 ' The key is concatenated rather than passed as a parameter, which lets the one
@@ -413,6 +418,7 @@ Namespace ScreenplayClasses
 
                 _dirty = False
                 Return True
+                End Using
 
             Catch ex As Exception
                 Throw
@@ -425,6 +431,7 @@ Namespace ScreenplayClasses
             Try
                 Dim sql As String = "DELETE FROM StickyNote WHERE StickyNoteID = " & _StickyNoteID.ToString
                 Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
+                Using command
                 command.Connection = _database
                 command.CommandText = sql
 
@@ -438,6 +445,7 @@ Namespace ScreenplayClasses
                 ' cleared, a later Save returns True without writing.
                 _dirty = False
                 Return True
+                End Using
 
             Catch ex As Exception
                 Throw
