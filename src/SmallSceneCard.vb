@@ -150,6 +150,7 @@ Public Class SmallSceneCard
         For Each item As Object In Me.Parent.Parent.Controls
             If item.name = "TempSceneCard" Then
                 Me.Parent.Parent.Controls.Remove(item)
+                CType(item, Control).Dispose()
                 ' Exiting right away is required, because changing the collection while a For Each
                 ' is still enumerating it would throw.
                 Exit For
