@@ -137,6 +137,7 @@ Public Class StickyNote
         Try
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 rm = New ResourceManager("SaveTheCat.Images", GetType(My.Resources.Images).Assembly)
+                Dim oldImage As Image = Me.picThumbTack.Image
                 Select Case _StickyNote.Color
                     Case 1
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpKhaki"), Image)
@@ -159,6 +160,7 @@ Public Class StickyNote
                     Case 10
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpBrightDarkOrange"), Image)
                 End Select
+                If oldImage IsNot Nothing AndAlso oldImage IsNot Me.picThumbTack.Image Then oldImage.Dispose()
                 ' The grab point is in picThumbTack coordinates. The tack moves with the note, so
                 ' later MouseMove coordinates stay relative to it, and the difference is the drag
                 ' distance. For example, grabbed at (10,10) with the mouse now at (15,12), the
@@ -225,6 +227,7 @@ Public Class StickyNote
         Dim ErrMsg As String = String.Empty
         Try
             rm = New ResourceManager("SaveTheCat.Images", GetType(My.Resources.Images).Assembly)
+            Dim oldImage As Image = Me.picThumbTack.Image
 
             ' The tack image goes back to the pinned-down picture for the current colour, matching
             ' SetCardColor.
@@ -250,6 +253,7 @@ Public Class StickyNote
                 Case 10
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownBrightDarkOrange"), Image)
             End Select
+            If oldImage IsNot Nothing AndAlso oldImage IsNot Me.picThumbTack.Image Then oldImage.Dispose()
             If _StickyNote IsNot Nothing Then
                 _StickyNote.PositionTop = Me.Top
                 _StickyNote.PositionLeft = Me.Left
