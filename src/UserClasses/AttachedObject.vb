@@ -171,8 +171,8 @@ Namespace UserClasses
             Try
 
                 ' Now try to load the record into a recordset
-                Dim command As New SQLiteCommand(sql, _database)
-                Dim da As New SQLiteDataAdapter
+                Using command As New SQLiteCommand(sql, _database)
+                Using da As New SQLiteDataAdapter
                 Dim dr As DataRow
                 Dim dt As New DataTable
                 da.SelectCommand = command
@@ -207,6 +207,8 @@ Namespace UserClasses
                 _dirty = False
 
                 Return True
+                End Using
+                End Using
 
             Catch ex As Exception
                 ' Throw an error 
@@ -233,7 +235,7 @@ Namespace UserClasses
             Try
 
                 ' Create the command object and set the insert string
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
 
                 ' Create the sql string
@@ -275,6 +277,7 @@ Namespace UserClasses
 
                 ' Return True
                 Return True
+                End Using
 
             Catch ex As Exception
                 ' There was an error...let the error handler deal with it
@@ -300,7 +303,7 @@ Namespace UserClasses
 
                 ' Create the command object and set the insert string
                 Dim sql As String = String.Empty
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
 
                 ' Set the sql string
@@ -333,6 +336,7 @@ Namespace UserClasses
                 _dirty = False
 
                 Return True
+                End Using
             Catch ex As Exception
                 ' There was an error...let the error handler deal with it
                 Throw
@@ -352,7 +356,7 @@ Namespace UserClasses
                 Dim sql As String = "DELETE FROM AttachedObject WHERE AttachedObjectID = " & _AttachedObjectID.ToString
                 ' After deletion the object still holds its ID and values. Only Dirty is cleared,
                 ' so reusing the object means resetting or reloading it.
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
                 command.CommandText = sql
 
@@ -365,6 +369,7 @@ Namespace UserClasses
                     _dirty = False
                     Return True
                 End If
+                End Using
 
             Catch ex As Exception
                 ' The rethrow keeps the stack. Exceptions never add to ErrorMessage, only the
