@@ -63,21 +63,21 @@ Public Class Category
         _CategoryID = ID
         Dim statement As String = "SELECT Description FROM Category WHERE CategoryID = " & ID.ToString
         Try
-            Dim cmd = New SQLite.SQLiteCommand(statement, _database)
-            Dim adapter = New SQLite.SQLiteDataAdapter()
-            Dim data_table = New DataTable()
-            adapter.SelectCommand = cmd
-            adapter.Fill(data_table)
-            If data_table.Rows.Count = 0 Then
-                ErrorMessage = ErrorMessage & "Record with ID = " & ID.ToString & " doesn't exist in Category." & vbCrLf
-                InitWithID = False
-                Exit Function
-            End If
-            Dim data_row = data_table.Rows(0)
-            ' A NULL Description arrives as DBNull, and the conversion to String throws.
-            _Description = data_row("Description")
-            _dirty = False
-            InitWithID = True
+            Using cmd = New SQLite.SQLiteCommand(statement, _database), adapter = New SQLite.SQLiteDataAdapter()
+                Dim data_table = New DataTable()
+                adapter.SelectCommand = cmd
+                adapter.Fill(data_table)
+                If data_table.Rows.Count = 0 Then
+                    ErrorMessage = ErrorMessage & "Record with ID = " & ID.ToString & " doesn't exist in Category." & vbCrLf
+                    InitWithID = False
+                    Exit Function
+                End If
+                Dim data_row = data_table.Rows(0)
+                ' A NULL Description arrives as DBNull, and the conversion to String throws.
+                _Description = data_row("Description")
+                _dirty = False
+                InitWithID = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -86,27 +86,28 @@ Public Class Category
         _database = db
         Dim statement As String = String.Empty
         Try
-            Dim command = _database.CreateCommand()
-            command.Connection = _database
-            ' The database assigns CategoryID. The FROM clause yields one row per category, each
-            ' with the same last rowid, and ExecuteScalar reads the first.
-            statement = "INSERT INTO Category (Description) VALUES (@Description);SELECT last_insert_rowid() from Category"
-            command.CommandText = statement
-            If AddParameters(command) = False Then
-                ErrorMessage = ErrorMessage & "Unable to insert the new row in Category." & vbCrLf
-                InsertNewRecord = False
-                Exit Function
-            End If
-            Dim newID As Integer = command.ExecuteScalar()
-            ' Zero counts as failure, matching the zero New uses for a category not yet stored.
-            If newID = 0 Then
-                ErrorMessage = ErrorMessage & "Unable to insert the new row in Category." & vbCrLf
-                InsertNewRecord = False
-                Exit Function
-            End If
-            _CategoryID = newID
-            _dirty = False
-            InsertNewRecord = True
+            Using command = _database.CreateCommand()
+                command.Connection = _database
+                ' The database assigns CategoryID. The FROM clause yields one row per category, each
+                ' with the same last rowid, and ExecuteScalar reads the first.
+                statement = "INSERT INTO Category (Description) VALUES (@Description);SELECT last_insert_rowid() from Category"
+                command.CommandText = statement
+                If AddParameters(command) = False Then
+                    ErrorMessage = ErrorMessage & "Unable to insert the new row in Category." & vbCrLf
+                    InsertNewRecord = False
+                    Exit Function
+                End If
+                Dim newID As Integer = command.ExecuteScalar()
+                ' Zero counts as failure, matching the zero New uses for a category not yet stored.
+                If newID = 0 Then
+                    ErrorMessage = ErrorMessage & "Unable to insert the new row in Category." & vbCrLf
+                    InsertNewRecord = False
+                    Exit Function
+                End If
+                _CategoryID = newID
+                _dirty = False
+                InsertNewRecord = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -115,24 +116,25 @@ Public Class Category
         If _dirty = False Then Return True
         Try
             Dim statement As String = String.Empty
-            Dim command = _database.CreateCommand()
-            command.Connection = _database
-            statement = "UPDATE Category SET Description = @Description WHERE CategoryID = " & _CategoryID
-            command.CommandText = statement
-            If AddParameters(command) = False Then
-                ErrorMessage = ErrorMessage & "Unable to update Category." & vbCrLf
-                Save = False
-                Exit Function
-            End If
-            Dim count = command.ExecuteNonQuery()
-            ' Zero rows means no category has the current ID. Dirty stays True.
-            If count = 0 Then
-                ErrorMessage = ErrorMessage & "Unable to update Category." & vbCrLf
-                Save = False
-                Exit Function
-            End If
-            _dirty = False
-            Save = True
+            Using command = _database.CreateCommand()
+                command.Connection = _database
+                statement = "UPDATE Category SET Description = @Description WHERE CategoryID = " & _CategoryID
+                command.CommandText = statement
+                If AddParameters(command) = False Then
+                    ErrorMessage = ErrorMessage & "Unable to update Category." & vbCrLf
+                    Save = False
+                    Exit Function
+                End If
+                Dim count = command.ExecuteNonQuery()
+                ' Zero rows means no category has the current ID. Dirty stays True.
+                If count = 0 Then
+                    ErrorMessage = ErrorMessage & "Unable to update Category." & vbCrLf
+                    Save = False
+                    Exit Function
+                End If
+                _dirty = False
+                Save = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -142,17 +144,18 @@ Public Class Category
             ' The delete runs even when the object is clean. Afterwards the object still holds its
             ' ID and Description.
             Dim statement As String = "DELETE FROM Category" & " WHERE CategoryID = " & _CategoryID.ToString
-            Dim command = _database.CreateCommand()
-            command.Connection = _database
-            command.CommandText = statement
-            Dim count = command.ExecuteNonQuery()
-            If count = 0 Then
-                ErrorMessage = ErrorMessage & "Unable to delete from Category." & vbCrLf
-                Delete = False
-                Exit Function
-            End If
-            _dirty = False
-            Delete = True
+            Using command = _database.CreateCommand()
+                command.Connection = _database
+                command.CommandText = statement
+                Dim count = command.ExecuteNonQuery()
+                If count = 0 Then
+                    ErrorMessage = ErrorMessage & "Unable to delete from Category." & vbCrLf
+                    Delete = False
+                    Exit Function
+                End If
+                _dirty = False
+                Delete = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
