@@ -221,7 +221,7 @@ Namespace UserClasses
             Try
 
                 ' Create the command object and set the insert string
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
 
                 ' Create the sql string
@@ -279,6 +279,7 @@ Namespace UserClasses
 
                 ' Return True
                 Return True
+                End Using
 
             Catch ex As Exception
                 ' There was an error...let the error handler deal with it
@@ -304,7 +305,7 @@ Namespace UserClasses
 
                 ' Create the command object and set the insert string
                 Dim sql As String = String.Empty
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
 
                 ' Set the sql string
@@ -336,6 +337,7 @@ Namespace UserClasses
                 _dirty = False
 
                 Return True
+                End Using
             Catch ex As Exception
                 ' There was an error...let the error handler deal with it
                 Throw
@@ -355,7 +357,7 @@ Namespace UserClasses
                 Dim sql As String = "DELETE FROM ColorCode WHERE ColorCodeID = " & _ColorCodeID.ToString
                 ' The object keeps its ID and values after deletion. A later InsertNewRecord with
                 ' a positive ID writes the row back under the same key.
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
                 command.CommandText = sql
 
@@ -368,6 +370,7 @@ Namespace UserClasses
                     _dirty = False
                     Return True
                 End If
+                End Using
 
             Catch ex As Exception
                 ' The rethrow keeps the original stack. ErrorMessage gets text only for missing or
