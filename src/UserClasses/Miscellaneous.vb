@@ -93,8 +93,8 @@ Namespace UserClasses
                                  " WHERE DefaultSettingID = " +
                                        ID.ToString
             Try
-                Dim cmd As New SQLite.SQLiteCommand(sSQL, Me._database)
-                Dim da As New SQLite.SQLiteDataAdapter
+                Using cmd As New SQLite.SQLiteCommand(sSQL, Me._database)
+                Using da As New SQLite.SQLiteDataAdapter
                 Dim dt As New DataTable
                 da.SelectCommand = cmd
                 da.Fill(dt)
@@ -114,6 +114,8 @@ Namespace UserClasses
                 Me._Value = CType(row.Item("Value"), String)
                 Me._dirty = False
                 InitWithID = True
+                End Using
+                End Using
             Catch ex As Exception
                 Throw
             End Try
@@ -123,7 +125,7 @@ Namespace UserClasses
             Me._database = db
             Dim sSQL As String = String.Empty
             Try
-                Dim cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
+                Using cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
                 cmd.Connection = Me._database
                 sSQL = "INSERT INTO DefaultSetting (Setting,Value)" +
                       " VALUES (@Setting,@Value);" +
@@ -145,6 +147,7 @@ Namespace UserClasses
                             Me._DefaultSettingID = NewID
                             Me._dirty = False
                             InsertNewRecord = True
+                End Using
             Catch ex As Exception
                             Throw
             End Try
@@ -163,7 +166,7 @@ Namespace UserClasses
 
             Try
                 Dim sql As String = String.Empty
-                Dim cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
+                Using cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
                 cmd.Connection = Me._database
 
                 sql = "UPDATE DefaultSetting" +
@@ -186,6 +189,7 @@ Namespace UserClasses
 
                             Me._dirty = False
                             Save = True
+                End Using
             Catch ex As Exception
                             Throw
             End Try
@@ -196,7 +200,7 @@ Namespace UserClasses
                 Dim sSQL As String = "DELETE FROM DefaultSetting" +
                                     " WHERE DefaultSettingID = " +
                                            Me._DefaultSettingID.ToString
-                Dim cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
+                Using cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
                 cmd.Connection = Me._database
                 cmd.CommandText = sSQL
                 If cmd.ExecuteNonQuery = 0 Then
@@ -208,6 +212,7 @@ Namespace UserClasses
                 ' until a property changes.
                 Me._dirty = False
                 Delete = True
+                End Using
             Catch ex As Exception
                 Throw
             End Try
@@ -300,8 +305,8 @@ Namespace UserClasses
                                  " WHERE TipHistoryID = " +
                                        ID.ToString
             Try
-                Dim cmd As New SQLite.SQLiteCommand(sSQL, Me._database)
-                Dim da As New SQLite.SQLiteDataAdapter
+                Using cmd As New SQLite.SQLiteCommand(sSQL, Me._database)
+                Using da As New SQLite.SQLiteDataAdapter
                 Dim dt As New DataTable
                 da.SelectCommand = cmd
                 da.Fill(dt)
@@ -316,6 +321,8 @@ Namespace UserClasses
                 Me._LastUsed = CType(row.Item("LastUsed"), Date)
                 Me._dirty = False
                 InitWithID = True
+                End Using
+                End Using
             Catch ex As Exception
                 Throw
             End Try
@@ -325,7 +332,7 @@ Namespace UserClasses
             Me._database = db
             Dim sSQL As String = String.Empty
             Try
-                Dim cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
+                Using cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
                 cmd.Connection = Me._database
                 sSQL = "INSERT INTO TipHistory (LastUsed) VALUES (@LastUsed);" +
                       "SELECT last_insert_rowid() from TipHistory"
@@ -344,6 +351,7 @@ Namespace UserClasses
                             Me._TipHistoryID = NewID
                             Me._dirty = False
                             InsertNewRecord = True
+                End Using
             Catch ex As Exception
                             Throw
             End Try
@@ -357,7 +365,7 @@ Namespace UserClasses
 
             Try
                 Dim sql As String = String.Empty
-                Dim cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
+                Using cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
                 cmd.Connection = Me._database
 
                 sql = "UPDATE TipHistory SET LastUsed = @LastUsed" +
@@ -378,6 +386,7 @@ Namespace UserClasses
 
                             Me._dirty = False
                             Save = True
+                End Using
             Catch ex As Exception
                             Throw
             End Try
@@ -388,7 +397,7 @@ Namespace UserClasses
                 Dim sSQL As String = "DELETE FROM TipHistory" +
                                     " WHERE TipHistoryID = " +
                                            Me._TipHistoryID.ToString
-                Dim cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
+                Using cmd As SQLite.SQLiteCommand = Me._database.CreateCommand
                 cmd.Connection = Me._database
                 cmd.CommandText = sSQL
                 If cmd.ExecuteNonQuery = 0 Then
@@ -398,6 +407,7 @@ Namespace UserClasses
 
                 Me._dirty = False
                 Delete = True
+                End Using
             Catch ex As Exception
                 Throw
             End Try
