@@ -176,14 +176,14 @@ Namespace UserClasses
             Try
 
                 ' Now try to load the record into a recordset
-                Dim command As New SQLiteCommand(sql, _database)
-                Dim da As New SQLiteDataAdapter
                 Dim dr As DataRow
                 Dim dt As New DataTable
-                da.SelectCommand = command
-                ' Fill opens a closed connection for the query and closes it after. Insert, Save
-                ' and Delete execute directly and need the connection open.
-                da.Fill(dt)
+                Using command As New SQLiteCommand(sql, _database), da As New SQLiteDataAdapter
+                    da.SelectCommand = command
+                    ' Fill opens a closed connection for the query and closes it after. Insert, Save
+                    ' and Delete execute directly and need the connection open.
+                    da.Fill(dt)
+                End Using
 
                 ' This should return a single record
                 If dt.Rows.Count = 0 Then
@@ -237,7 +237,7 @@ Namespace UserClasses
             Try
 
                 ' Create the command object and set the insert string
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
 
                 ' Create the sql string
@@ -279,6 +279,7 @@ Namespace UserClasses
 
                 ' Return True
                 Return True
+                End Using
 
             Catch ex As Exception
                 ' There was an error...let the error handler deal with it
@@ -304,7 +305,7 @@ Namespace UserClasses
 
                 ' Create the command object and set the insert string
                 Dim sql As String = String.Empty
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
 
                 ' Set the sql string
@@ -337,6 +338,7 @@ Namespace UserClasses
                 _dirty = False
 
                 Return True
+                End Using
             Catch ex As Exception
                 ' There was an error...let the error handler deal with it
                 Throw
@@ -356,7 +358,7 @@ Namespace UserClasses
                 Dim sql As String = "DELETE FROM StickyNote WHERE StickyNoteID = " & _StickyNoteID.ToString
                 ' Deletion leaves the ID and fields in the object and only clears Dirty, so the
                 ' object still describes the removed row.
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
                 command.CommandText = sql
 
@@ -369,6 +371,7 @@ Namespace UserClasses
                     _dirty = False
                     Return True
                 End If
+                End Using
 
             Catch ex As Exception
                 ' The rethrow keeps the stack. ErrorMessage is appended to only for missing or
