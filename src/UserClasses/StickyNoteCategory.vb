@@ -74,9 +74,7 @@ Public Class StickyNoteCategory
         _StickyNoteCategoryID = ID
         Dim statement As String = "SELECT StickyNoteID,CategoryID FROM StickNoteCategory WHERE StickyNoteCategoryID = " & ID.ToString
         Try
-            Dim cmd = New SQLite.SQLiteCommand(statement, _database)
-            Dim adapter = New SQLite.SQLiteDataAdapter()
-            Dim data_table = New DataTable()
+            Using cmd = New SQLite.SQLiteCommand(statement, _database), adapter = New SQLite.SQLiteDataAdapter(), data_table = New DataTable()
             adapter.SelectCommand = cmd
             adapter.Fill(data_table)
             If data_table.Rows.Count = 0 Then
@@ -92,6 +90,7 @@ Public Class StickyNoteCategory
             ' saved.
             _dirty = False
             InitWithID = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -100,7 +99,7 @@ Public Class StickyNoteCategory
         _database = db
         Dim statement As String = String.Empty
         Try
-            Dim command = _database.CreateCommand()
+            Using command = _database.CreateCommand()
             command.Connection = _database
             ' The FROM clause returns the same last rowid once per existing row, and ExecuteScalar
             ' takes the first. StickyNoteCategoryID is chosen by the database.
@@ -122,6 +121,7 @@ Public Class StickyNoteCategory
             _StickyNoteCategoryID = newID
             _dirty = False
             InsertNewRecord = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -131,7 +131,7 @@ Public Class StickyNoteCategory
         If _dirty = False Then Return True
         Try
             Dim statement As String = String.Empty
-            Dim command = _database.CreateCommand()
+            Using command = _database.CreateCommand()
             command.Connection = _database
             statement = "UPDATE StickNoteCategory SET StickyNoteID = @StickyNoteID,CategoryID = @CategoryID WHERE StickyNoteCategoryID = " & _StickyNoteCategoryID
             command.CommandText = statement
@@ -149,6 +149,7 @@ Public Class StickyNoteCategory
             End If
             _dirty = False
             Save = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -156,7 +157,7 @@ Public Class StickyNoteCategory
     Public Function Delete(ByRef ErrorMessage As String) As Boolean
         Try
             Dim statement As String = "DELETE FROM StickNoteCategory" & " WHERE StickyNoteCategoryID = " & _StickyNoteCategoryID.ToString
-            Dim command = _database.CreateCommand()
+            Using command = _database.CreateCommand()
             command.Connection = _database
             command.CommandText = statement
             Dim count = command.ExecuteNonQuery()
@@ -167,6 +168,7 @@ Public Class StickyNoteCategory
             End If
             _dirty = False
             Delete = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
