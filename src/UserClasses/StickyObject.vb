@@ -87,7 +87,7 @@ Public Class StickyObject
         _StickyObjectID = ID
         Dim statement As String = "SELECT StickyNoteID,PrimaryDisplayFlag,AttachedObjectID FROM StickyObject WHERE StickyObjectID = " & ID.ToString
         Try
-            Dim cmd = New SQLite.SQLiteCommand(statement, _database)
+            Using cmd = New SQLite.SQLiteCommand(statement, _database)
             Dim adapter = New SQLite.SQLiteDataAdapter()
             Dim data_table = New DataTable()
             adapter.SelectCommand = cmd
@@ -107,6 +107,7 @@ Public Class StickyObject
             ' as saved.
             _dirty = False
             InitWithID = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -115,7 +116,7 @@ Public Class StickyObject
         _database = db
         Dim statement As String = String.Empty
         Try
-            Dim command = _database.CreateCommand()
+            Using command = _database.CreateCommand()
             command.Connection = _database
             ' The FROM clause yields one row per existing row, each holding the same last rowid,
             ' and ExecuteScalar takes the first. The database chooses the new ID and the current
@@ -139,6 +140,7 @@ Public Class StickyObject
             _StickyObjectID = newID
             _dirty = False
             InsertNewRecord = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -147,7 +149,7 @@ Public Class StickyObject
         If _dirty = False Then Return True
         Try
             Dim statement As String = String.Empty
-            Dim command = _database.CreateCommand()
+            Using command = _database.CreateCommand()
             command.Connection = _database
             statement = "UPDATE StickyObject SET StickyNoteID = @StickyNoteID,PrimaryDisplayFlag = @PrimaryDisplayFlag,AttachedObjectID = @AttachedObjectID WHERE StickyObjectID = " & _StickyObjectID
             command.CommandText = statement
@@ -165,6 +167,7 @@ Public Class StickyObject
             End If
             _dirty = False
             Save = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -174,7 +177,7 @@ Public Class StickyObject
             ' This runs whether or not the object is dirty. After a successful delete the object
             ' keeps its ID and values.
             Dim statement As String = "DELETE FROM StickyObject" & " WHERE StickyObjectID = " & _StickyObjectID.ToString
-            Dim command = _database.CreateCommand()
+            Using command = _database.CreateCommand()
             command.Connection = _database
             command.CommandText = statement
             Dim count = command.ExecuteNonQuery()
@@ -185,6 +188,7 @@ Public Class StickyObject
             End If
             _dirty = False
             Delete = True
+            End Using
         Catch ex As Exception
             Throw
         End Try
