@@ -501,7 +501,7 @@ Partial Public Class Utilities
             queryPrefix &= selectionField & " LIKE @Criteria "
             If includeDeletedFlag Then queryPrefix &= "AND DeletedFlag = 0"
         ElseIf criteria.Contains(" ") Then
-            criteriaList = criteria.Split(CChar(" "))
+            criteriaList = criteria.Split(New Char() {CChar(" ")}, StringSplitOptions.RemoveEmptyEntries)
 
             queryPrefix &= "("
 
@@ -518,7 +518,7 @@ Partial Public Class Utilities
 
         ElseIf criteria.Contains("+") Then
 
-            criteriaList = criteria.Split("+"c)
+            criteriaList = criteria.Split(New Char() {"+"c}, StringSplitOptions.RemoveEmptyEntries)
 
             queryPrefix &= "("
 
