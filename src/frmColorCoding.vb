@@ -209,7 +209,7 @@ Public Class frmColorCoding
         Catch ex As Exception
             With frmError
                 .SerialNumber = My.Settings.SerialNumber
-                .FileName = CType(Me.FindForm(), frmMain).Screenplay.Database.ConnectionString
+                .FileName = If(_Screenplay Is Nothing, "Preferences", _Screenplay.Database.ConnectionString)
                 .ErrorMessage = "Error clicking cell in color grid."
                 .ex = ex
                 .ShowDialog()
@@ -258,7 +258,7 @@ Public Class frmColorCoding
         Catch ex As Exception
             With frmError
                 .SerialNumber = My.Settings.SerialNumber
-                .FileName = CType(Me.FindForm(), frmMain).Screenplay.Database.ConnectionString
+                .FileName = If(_Screenplay Is Nothing, "Preferences", _Screenplay.Database.ConnectionString)
                 .ErrorMessage = "Error formatting cell in color grid."
                 .ex = ex
                 .ShowDialog()
@@ -300,7 +300,7 @@ Public Class frmColorCoding
         Catch ex As Exception
             With frmError
                 .SerialNumber = My.Settings.SerialNumber
-                .FileName = CType(Me.FindForm(), frmMain).Screenplay.Database.ConnectionString
+                .FileName = If(_Screenplay Is Nothing, "Preferences", _Screenplay.Database.ConnectionString)
                 .ErrorMessage = "Error getting value for cell in color grid."
                 .ex = ex
                 .ShowDialog()
@@ -382,7 +382,7 @@ Public Class frmColorCoding
         Catch ex As Exception
             With frmError
                 .SerialNumber = My.Settings.SerialNumber
-                .FileName = CType(Me.FindForm(), frmMain).Screenplay.Database.ConnectionString
+                .FileName = If(_Screenplay Is Nothing, "Preferences", _Screenplay.Database.ConnectionString)
                 .ErrorMessage = "Error updating cell in color grid."
                 .ex = ex
                 .ShowDialog()
@@ -444,7 +444,7 @@ Public Class frmColorCoding
                 Catch ex As Exception
                     With frmError
                         .SerialNumber = My.Settings.SerialNumber
-                        .FileName = _Screenplay.Database.ConnectionString
+                        .FileName = "Preferences"
                         .ErrorMessage = "Error saving changes to user color code " & _UserColorInEdit.ColorCodeID & "."
                         .ex = ex
                         .ShowDialog()
@@ -510,7 +510,7 @@ Public Class frmColorCoding
             Catch ex As Exception
                 With frmError
                     .SerialNumber = My.Settings.SerialNumber
-                    .FileName = _Screenplay.Database.ConnectionString
+                    .FileName = "Preferences"
                     .ErrorMessage = "Unable to save new user color code."
                     .ex = ex
                     .ShowDialog()
@@ -583,7 +583,8 @@ Public Class frmColorCoding
                                 If Not Screenplay.FileIsReadOnly Then
                                     oCard.Save(sMessage)
                                 End If
-                                CType(Me.FindForm(), frmMain).RefreshSceneCard(oCard)
+                                Dim oFrmMain As frmMain = FindMainForm()
+                                If Not oFrmMain Is Nothing Then oFrmMain.RefreshSceneCard(oCard)
                             End If
                         Next
 
@@ -617,7 +618,8 @@ Public Class frmColorCoding
                                 If Not Screenplay.FileIsReadOnly Then
                                     oCard.Save(sMessage)
                                 End If
-                                CType(Me.FindForm(), frmMain).RefreshSceneCard(oCard)
+                                Dim oFrmMain As frmMain = FindMainForm()
+                                If Not oFrmMain Is Nothing Then oFrmMain.RefreshSceneCard(oCard)
                             End If
                         Next
                         _Screenplay.ColorCodes.RemoveAt(grdColors.SelectedCells(0).RowIndex)
@@ -649,7 +651,7 @@ Public Class frmColorCoding
                 Catch ex As Exception
                     With frmError
                         .SerialNumber = My.Settings.SerialNumber
-                        .FileName = _Screenplay.Database.ConnectionString
+                        .FileName = "Preferences"
                         .ErrorMessage = "Unable to delete user color code."
                         .ex = ex
                         .ShowDialog()
@@ -703,7 +705,8 @@ Public Class frmColorCoding
                             oCard.Save(sMessage)
                         End If
 
-                        CType(Me.FindForm(), frmMain).RefreshSceneCard(oCard)
+                        Dim oFrmMain As frmMain = FindMainForm()
+                        If Not oFrmMain Is Nothing Then oFrmMain.RefreshSceneCard(oCard)
                     Catch ex As Exception
                         With frmError
                             .SerialNumber = My.Settings.SerialNumber
@@ -726,7 +729,8 @@ Public Class frmColorCoding
                         If Not Screenplay.FileIsReadOnly Then
                             oCard.Save(sMessage)
                         End If
-                        CType(Me.FindForm(), frmMain).RefreshSceneCard(oCard)
+                        Dim oFrmMain As frmMain = FindMainForm()
+                        If Not oFrmMain Is Nothing Then oFrmMain.RefreshSceneCard(oCard)
                     Catch ex As Exception
                         With frmError
                             .SerialNumber = My.Settings.SerialNumber
@@ -813,6 +817,16 @@ Public Class frmColorCoding
             grdColors.RowCount = _UserInformation.ColorCodes.Count
         End If
     End Sub
+
+    Private Function FindMainForm() As frmMain
+        ' Returns the open main window showing this same Screenplay instance, or Nothing.
+        For Each oForm In My.Application.OpenForms
+            If TypeOf oForm Is frmMain AndAlso CType(oForm, frmMain).Screenplay Is _Screenplay Then
+                Return CType(oForm, frmMain)
+            End If
+        Next
+        Return Nothing
+    End Function
 
     Private Sub lblColorCodeTip_Click(sender As Object, e As EventArgs) Handles lblColorCodeTip.Click
         ' The label's Tag, set in the designer, names the help topic.
