@@ -22,11 +22,12 @@ Public Class frmError
         ' at each position.
         Dim Info(9) As String
         Info(0) = SerialNumber
-        Info(1) = _ex.TargetSite.Module.Name              'Module or class within module
-        Info(2) = _ex.TargetSite.ReflectedType.Name       'Class name within module
-        Info(3) = _ex.TargetSite.Name                     'Name of function
-        Info(4) = _ex.StackTrace                          'StackTrace
-        Info(5) = _ex.Message                             'Error message
+        Dim site As System.Reflection.MethodBase = If(_ex Is Nothing, Nothing, _ex.TargetSite)
+        Info(1) = If(site Is Nothing, String.Empty, site.Module.Name)              'Module or class within module
+        Info(2) = If(site Is Nothing, String.Empty, site.ReflectedType.Name)       'Class name within module
+        Info(3) = If(site Is Nothing, String.Empty, site.Name)                     'Name of function
+        Info(4) = If(_ex Is Nothing, String.Empty, _ex.StackTrace)                 'StackTrace
+        Info(5) = If(_ex Is Nothing, String.Empty, _ex.Message)                    'Error message
         Info(6) = FileName
         Info(7) = String.Format("Version {0}.{1}.{2}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor, My.Application.Info.Version.Revision) 'Version
         Info(8) = ErrorMessage
@@ -69,10 +70,15 @@ Public Class frmError
                 sTargetSite &= ex.Message & vbCrLf
             End If
             sTargetSite &= String.Format("Version: {0}.{1}.{2}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor, My.Application.Info.Version.Revision) & vbCrLf
-            sTargetSite &= "File: " & FileName & vbCrLf &
+            sTargetSite &= "File: " & FileName
+            If _ex IsNot Nothing Then
+                If _ex.TargetSite IsNot Nothing Then
+                    sTargetSite &= vbCrLf &
                            "Module/Class: " & ex.TargetSite.ReflectedType.Name & vbCrLf &
-                           "Function: " & ex.TargetSite.Name & vbCrLf &
-                           "Stack Trace: " & ex.StackTrace
+                           "Function: " & ex.TargetSite.Name
+                End If
+                sTargetSite &= vbCrLf & "Stack Trace: " & ex.StackTrace
+            End If
             rtfError.Text = sTargetSite
         End Set
     End Property
