@@ -35,7 +35,8 @@ Public Class frmHelp
             Catch ex As Exception
                 With frmError
                     .SerialNumber = My.Settings.SerialNumber
-                    .FileName = CType(FindForm(), frmMain).Screenplay.Database.ConnectionString
+                    Dim OpenMain As frmMain = Application.OpenForms.OfType(Of frmMain)().FirstOrDefault()
+                    .FileName = If(OpenMain Is Nothing OrElse OpenMain.Screenplay Is Nothing, String.Empty, OpenMain.Screenplay.Database.ConnectionString)
                     .ErrorMessage = "Error loading advice topic."
                     .ex = ex
                     .ShowDialog()
