@@ -19,7 +19,7 @@ Public Class frmLoglines
 
     Private Sub grdLoglines_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles grdLoglines.CellContentClick
         Try
-            If e.RowIndex < _Screenplay.Loglines.Count Then
+            If e.RowIndex >= 0 AndAlso e.RowIndex < _Screenplay.Loglines.Count Then
                 If e.ColumnIndex = 0 Then
                     ' Unchecking the current logline is refused so that one logline always stays
                     ' current. Refresh re-reads the flag through CellValueNeeded, so the box is
@@ -115,7 +115,9 @@ Public Class frmLoglines
 
     Private Sub grdLoglines_SelectionChanged(sender As Object, e As EventArgs) Handles grdLoglines.SelectionChanged
         ' Delete is offered only for rows that are not the current logline.
-        If _Screenplay.Loglines(Me.grdLoglines.SelectedCells(0).RowIndex).CurrentLoglineFlag = 1 Then
+        If Me.grdLoglines.SelectedCells.Count = 0 Then
+            Me.cmdDelete.Visible = False
+        ElseIf _Screenplay.Loglines(Me.grdLoglines.SelectedCells(0).RowIndex).CurrentLoglineFlag = 1 Then
             Me.cmdDelete.Visible = False
         Else
             Me.cmdDelete.Visible = True
