@@ -20,12 +20,13 @@ Partial Public Class frmMain
         'no point in trying to add new cards to a form you aren't allowed to change
         If OKToAddSceneCards() Then
 
+            Dim dlg As frmInitialBeatCards = Nothing
             Try
 
                 ' The dialog is modal. After it closes, only its five checkboxes are read:
                 ' chkSetup, chkDebate, chkFun, chkBadGuys and chkFinale. The fifteen numbered
                 ' cards are added however the dialog was closed.
-                Dim dlg As New frmInitialBeatCards
+                dlg = New frmInitialBeatCards
                 dlg.ShowDialog()
 
                 ' Every insert and the final save are handed this variable. The failure messages
@@ -2620,6 +2621,8 @@ Partial Public Class frmMain
                 err.ex = ex
                 err.ShowDialog()
 
+            Finally
+                If dlg IsNot Nothing Then dlg.Dispose()
             End Try
 
         End If
