@@ -99,8 +99,14 @@ Partial Public Class frmMain
                 If TypeOf l_Control Is Panel Then
                     If DirectCast(l_Control, Panel).Tag = "SceneCardStrip" Then
                         If refreshMiniCards Then
+                            Dim l_OldStripControls(DirectCast(l_Control, Panel).Controls.Count - 1) As Control
+                            DirectCast(l_Control, Panel).Controls.CopyTo(l_OldStripControls, 0)
                             DirectCast(l_Control, Panel).Controls.Clear()
                             pnlBoardContainer.Controls.Remove(DirectCast(l_Control, Control))
+                            For Each l_OldStripControl In l_OldStripControls
+                                l_OldStripControl.Dispose()
+                            Next
+                            DirectCast(l_Control, Panel).Dispose()
                             Exit For
                         Else
                             l_BigSceneStrip = DirectCast(l_Control, Panel)
@@ -253,6 +259,7 @@ Partial Public Class frmMain
             For Each l_Control In pnlBoardContainer.Controls
                 If TypeOf l_Control Is BigSceneCard Then
                     pnlBoardContainer.Controls.Remove(DirectCast(l_Control, Control))
+                    DirectCast(l_Control, Control).Dispose()
                     l_FoundCard = True
                     Exit For
                 ElseIf l_Control.name = "SceneCardStrip" Then
@@ -261,11 +268,13 @@ Partial Public Class frmMain
                         l_FoundSceneCard = False
                         For Each l_StripControl In DirectCast(l_Control, Panel).Controls
                             DirectCast(l_Control, Panel).Controls.Remove(DirectCast(l_StripControl, Control))
+                            DirectCast(l_StripControl, Control).Dispose()
                             l_FoundSceneCard = True
                             Exit For
                         Next
                     End While
                     pnlBoardContainer.Controls.Remove(DirectCast(l_Control, Control))
+                    DirectCast(l_Control, Control).Dispose()
                     l_FoundCard = True
                     Exit For
                 End If
