@@ -114,8 +114,10 @@ Partial Public Class frmMain
                     frm.MessageType = MessageTypes.Ask
                     ' Only an explicit No stops here. Any other result goes on to remove the link.
                     If frm.ShowDialog() = Windows.Forms.DialogResult.No Then
+                        frm.Dispose()
                         Exit Sub
                     End If
+                    frm.Dispose()
                     ' Remove the link
                     Dim PayOffID As Integer = Setup.ScenePayoffID
                     ' The old pay-off ID is kept before clearing because the pay-off's scene card
@@ -140,6 +142,9 @@ Partial Public Class frmMain
                     grdSetups.RowCount = 0
                     grdSetups.RowCount = _Screenplay.SceneSetups.Count * 3
                     grdSetups.Refresh()
+                    grdPayoffs.RowCount = 0
+                    grdPayoffs.RowCount = _Screenplay.ScenePayoffs.Count * 3
+                    grdPayoffs.Refresh()
                     ' The kept PayOffID is used here because the set-up no longer points to the
                     ' pay-off.
                     RefreshSceneCardIndicators(_Screenplay.GetSceneForSceneCardID(_Screenplay.GetPayoffForPayoffID(PayOffID).SceneCardID))
@@ -160,7 +165,7 @@ Partial Public Class frmMain
     Private Sub grdSetups_CellEnter(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdSetups.CellEnter
         ' Column 1 of a heading row holds the scene heading and text. When text is already there,
         ' a simulated Right-arrow key moves on to the next cell.
-        If e.RowIndex Mod 3 = 0 AndAlso e.ColumnIndex = 1 Then
+        If _Screenplay.SceneSetups.Count > 0 AndAlso e.RowIndex Mod 3 = 0 AndAlso e.ColumnIndex = 1 Then
             ' Scene heading--see if there is already text there
             If _Screenplay.SceneSetups(e.RowIndex \ 3).SceneSetup.Length > 0 Then SendKeys.Send("{RIGHT}")    ' Doesnt work to beep, so move to next cell
         End If
@@ -497,7 +502,7 @@ Partial Public Class frmMain
     Private Sub grdPayoffs_CellEnter(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdPayoffs.CellEnter
         ' Same as in the set-up grid: when the pay-off already has text, the caret is moved on to
         ' the next cell.
-        If e.RowIndex Mod 3 = 0 AndAlso e.ColumnIndex = 1 Then
+        If _Screenplay.ScenePayoffs.Count > 0 AndAlso e.RowIndex Mod 3 = 0 AndAlso e.ColumnIndex = 1 Then
             ' Scene heading--see if there is already text there
             If _Screenplay.ScenePayoffs(e.RowIndex \ 3).ScenePayoff.Length > 0 Then SendKeys.Send("{RIGHT}")
         End If
