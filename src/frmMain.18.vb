@@ -41,7 +41,10 @@ Partial Public Class frmMain
 
             End With
 
-            If frm.ShowDialog() = DialogResult.No Then
+            Dim dlgResult As DialogResult = frm.ShowDialog()
+            frm.Dispose()
+
+            If dlgResult = DialogResult.No Then
 
                 Exit Sub
 
@@ -187,6 +190,7 @@ Partial Public Class frmMain
                 Dim AttachedObject As ScreenplayClasses.AttachedObject = CType(e.Data.GetData("RensaVan.ScreenplayClasses.AttachedObject"), ScreenplayClasses.AttachedObject)
                 Dim pt As Point = grdLocations.PointToClient(New Point(e.X, e.Y))
                 Dim h As DataGridView.HitTestInfo = grdLocations.HitTest(pt.X, pt.Y)
+                If h.RowIndex < 0 Then Exit Sub
                 Dim Location As SceneLocation = _Screenplay.SceneLocations(h.RowIndex \ 3)
                 Dim LocationObject As New SceneLocationObject
 
@@ -300,8 +304,8 @@ Partial Public Class frmMain
             ' uses three rows, so there is nothing to drag.
             If grdLocations.RowCount = 1 Then Return
 
-            If (e.Button = MouseButtons.Left) And (e.X - locationLocation.X > 10) Or (e.X - locationLocation.X < -10) And
-               (e.Y - locationLocation.Y > 10) Or (e.Y - locationLocation.Y < -10) Then
+            If (e.Button = MouseButtons.Left) And ((e.X - locationLocation.X > 10) Or (e.X - locationLocation.X < -10) Or
+               (e.Y - locationLocation.Y > 10) Or (e.Y - locationLocation.Y < -10)) Then
 
                 Dim resMgr As System.Resources.ResourceManager = New System.Resources.ResourceManager("RensaVan.Images", GetType(My.Resources.Images).Assembly)
                 Dim img As System.Drawing.Image
@@ -388,6 +392,7 @@ Partial Public Class frmMain
                 Dim AttachedObject As ScreenplayClasses.AttachedObject = CType(e.Data.GetData("RensaVan.ScreenplayClasses.AttachedObject"), ScreenplayClasses.AttachedObject)
                 Dim pt As Point = grdCharacters.PointToClient(New Point(e.X, e.Y))
                 Dim h As DataGridView.HitTestInfo = grdCharacters.HitTest(pt.X, pt.Y)
+                If h.RowIndex < 0 Then Exit Sub
                 Dim Character As Character = _Screenplay.Characters(h.RowIndex \ 3)
                 Dim CharacterObject As New CharacterObject
 
@@ -490,7 +495,7 @@ Partial Public Class frmMain
             ' The backup name is the project name without its extension, then "Backup", then a
             ' timestamp, then ".stcsf"; "MyFilm.stcsf" in "D:\Backups\" becomes
             ' "D:\Backups\MyFilmBackup" followed by the timestamp and ".stcsf".
-            strBFName = strPath & strBFName.Substring(0, strBFName.LastIndexOf(".")) & "Backup" & Format(Now(), "yyyyMMddhhmmss") & ".stcsf"
+            strBFName = strPath & strBFName.Substring(0, strBFName.LastIndexOf(".")) & "Backup" & Format(Now(), "yyyyMMddHHmmss") & ".stcsf"
 
             ' The connection is closed so the project file is not held open while it is copied,
             ' and it is reopened on both the failure and success paths.
@@ -1035,8 +1040,8 @@ Partial Public Class frmMain
             ' As in the locations grid, a single row means the list is empty and no drag starts.
             If grdCharacters.RowCount = 1 Then Return
 
-            If (e.Button = MouseButtons.Left) And (e.X - characterLocation.X > 10) Or (e.X - characterLocation.X < -10) And
-                (e.Y - characterLocation.Y > 10) Or (e.Y - characterLocation.Y < -10) Then
+            If (e.Button = MouseButtons.Left) And ((e.X - characterLocation.X > 10) Or (e.X - characterLocation.X < -10) Or
+                (e.Y - characterLocation.Y > 10) Or (e.Y - characterLocation.Y < -10)) Then
 
                 Dim resMgr As System.Resources.ResourceManager = New System.Resources.ResourceManager("RensaVan.Images", GetType(My.Resources.Images).Assembly)
                 Dim img As System.Drawing.Image
