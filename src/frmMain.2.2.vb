@@ -174,6 +174,7 @@ Partial Public Class frmMain
         .ex = ex
         .ShowDialog()
       End With
+      Exit Sub
     End Try
     Try
       If Not _Screenplay.FileIsReadOnly Then
