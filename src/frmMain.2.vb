@@ -109,6 +109,7 @@ Partial Public Class frmMain
                     ' last window stays as an empty board. Exit Property skips the recent-file
                     ' list and layout.
                     If _Screenplay.LoadScreenplay(_database, ErrMessage) = False Then
+                        _database.Close()
                         _FileName = String.Empty
                         For Each frm In My.Application.OpenForms
                             If TypeOf frm Is frmMain Then
@@ -147,6 +148,7 @@ Partial Public Class frmMain
                         .ex = ex
                         .ShowDialog()
                     End With
+                    If _database IsNot Nothing Then _database.Close()
                     _FileName = String.Empty
                     For Each frm In My.Application.OpenForms
                         If TypeOf frm Is frmMain Then
@@ -413,6 +415,9 @@ Partial Public Class frmMain
                     mnuEMPShowAutoTips.Checked = False
             End Select
         End If
+        command.Dispose()
+        Conn.Close()
+        Conn.Dispose()
     End Sub
 
 
