@@ -27,17 +27,20 @@ Partial Public Class frmMain
             docNode = xmlDoc.SelectSingleNode("FinalDraft")
             If docNode Is Nothing Then
                 ErrorMessage = ScriptFileName & " is not a Final Draft Version 8/9 file."
+                e.Dispose()
                 Return False
             End If
             ' A missing attribute reads as an empty string, which also fails the comparison.
             If docNode.GetAttribute("DocumentType") Is Nothing OrElse docNode.GetAttribute("DocumentType") <> "Script" Then
                 ErrorMessage = "The DocumentType must be identified as a Script."
+                e.Dispose()
                 Return False
             End If
             Dim scriptNode As Xml.XmlElement
             scriptNode = xmlDoc.SelectSingleNode("/FinalDraft/Content")
             If scriptNode Is Nothing Then
                 ErrorMessage = ScriptFileName & " is not a Final Draft Version 8/9 file."
+                e.Dispose()
                 Return False
             End If
             ' Page numbers come only from the locked-page list, so a file without it, or with an
@@ -47,12 +50,14 @@ Partial Public Class frmMain
                 ErrorMessage = "The pages must be locked in Final Draft so ScriptE can identify the page numbers." & vbCrLf _
                     & "Open the script in Final Draft 8/9 and Lock the Pages then Lock the A Pages under the Production menu."
                 xmlDoc = Nothing
+                e.Dispose()
                 Return False
             End If
             If lockedPagesNode.ChildNodes.Count = 0 Then
                 ErrorMessage = "The pages must be locked in Final Draft so ScriptE can identify the page numbers." & vbCrLf _
                     & "Open the script in Final Draft 8/9 and Lock the Pages then Lock the A Pages under the Production menu."
                 xmlDoc = Nothing
+                e.Dispose()
                 Return False
             End If
 
@@ -700,7 +705,7 @@ Partial Public Class frmMain
                     Dialogue = String.Empty
                     CharacterName = SceneElementText.Trim()
                     If CharacterName.IndexOf("(") > 0 Then
-                        CharacterName = CharacterName.Substring(0, CharacterName.IndexOf("(") - 1).Trim()
+                        CharacterName = CharacterName.Substring(0, CharacterName.IndexOf("(")).Trim()
                     End If
                     CharacterName = CharacterName.ToUpper()
                     Dim sceneCharacterFound As Boolean = False
@@ -812,7 +817,7 @@ Partial Public Class frmMain
                                 If RelevantText = 5 Then
                                     LastSortOrder += 1
                                     NewScriptPart = New ScriptPart
-                                    NewScriptPart.ElementTypeID = _Screenplay.ElementForType("DDL-Dialogue").ScriptElementID
+                                    NewScriptPart.ElementTypeID = _Screenplay.ElementForType(If(columnCount = 2, "DDR-Dialogue", "DDL-Dialogue")).ScriptElementID
                                     NewScriptPart.SortOrder = LastSortOrder
                                     NewScriptPart.ScriptText = Dialogue
                                     sceneCard.ScriptParts.Add(NewScriptPart)
@@ -825,7 +830,7 @@ Partial Public Class frmMain
                             Dim ddLineNodes As Xml.XmlNodeList = dualDialogueLineNode.SelectNodes("Text")
                             SceneElementText = String.Empty
                             If ddLineNodes.Count = 0 Then
-                                SceneElementText = SceneElementText & textNode.InnerText
+                                SceneElementText = SceneElementText & dualDialogueLineNode.InnerText
                             Else
                                 For Each ddLineNode As Xml.XmlElement In ddLineNodes
                                     If ddLineNode.GetAttribute("Style") = "AllCaps" Then
@@ -843,7 +848,7 @@ Partial Public Class frmMain
                                 Dialogue = String.Empty
                                 CharacterName = SceneElementText.Trim()
                                 If CharacterName.IndexOf("(") > 0 Then
-                                    CharacterName = CharacterName.Substring(0, CharacterName.IndexOf("(") - 1).Trim()
+                                    CharacterName = CharacterName.Substring(0, CharacterName.IndexOf("(")).Trim()
                                 End If
                                 CharacterName = CharacterName.ToUpper()
                                 Dim ddCharacterFound As Boolean = False
