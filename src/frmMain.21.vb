@@ -85,7 +85,7 @@ Partial Public Class frmMain
             Catch ex As Exception
                 oEx = ex
                 Call ShowMessage("Unable to create the file due to: " & oEx.Message, 1)
-                End
+                Exit Sub
             End Try
 
             'now, populate the defaults in the file
@@ -114,8 +114,8 @@ Partial Public Class frmMain
                 oBeat.Description = "Unknown"
             Next
 
-            ' The import runs only when the chosen name ends in lowercase "fdx".
-            If sFDText.EndsWith("fdx") Then
+            ' The import runs only when the chosen name ends in "fdx", in any letter case.
+            If sFDText.EndsWith("fdx", StringComparison.OrdinalIgnoreCase) Then
                 If Not ImportFromFinalDraftXMLFile(sFDText, sText, _database, _Screenplay) Then
                     'clean up and get out
                     Call ShowMessage(sText, 1)
@@ -174,9 +174,10 @@ Partial Public Class frmMain
         sbr.SmallChange = (pnlBoardContainer.Width / 20)
         sbr.LargeChange = (pnlBoardContainer.Width / 10)
         ' The strip fits inside the bar, so there is nothing to scroll. Maximum is zeroed and the
-        ' strip's position is left as it is.
+        ' strip is moved back to the left edge.
         If (oSSS.Width - sbr.Width) < 0 Then
             sbr.Maximum = 0
+            oSSS.Left = 0
             Exit Sub
         Else
             ' A scrollbar's Value can only reach Maximum minus LargeChange plus one, so
@@ -210,7 +211,7 @@ Partial Public Class frmMain
 
         ' A negative Left slides the strip under the container by exactly the scroll offset.
         ' DoEvents lets it repaint while the thumb is still being dragged.
-        oSSS.Left = sbrBigSceneHorizontal.Value * -1
+        oSSS.Left = e.NewValue * -1
         My.Application.DoEvents()
     End Sub
 
