@@ -575,9 +575,12 @@ Partial Public Class frmMain
             ' Passing Nothing as the encoding makes XmlTextWriter write UTF-8. Indented formatting
             ' puts each element on its own line.
             Dim x3writer As XmlTextWriter = New XmlTextWriter(sescreen, Nothing)
-            x3writer.Formatting = Xml.Formatting.Indented
-            doc.Save(x3writer)
-            x3writer.Close()
+            Try
+                x3writer.Formatting = Xml.Formatting.Indented
+                doc.Save(x3writer)
+            Finally
+                x3writer.Close()
+            End Try
             doc = Nothing
 
             ' The success message is shown only after the document has been saved and the writer
@@ -626,6 +629,7 @@ Partial Public Class frmMain
                 .HelpType = 1
                 .Topic = sBeat
                 .ShowDialog()
+                .Dispose()
             End With
         End If
     End Sub
