@@ -47,10 +47,10 @@ Partial Public Class frmMain
             sXMLerrata &= "<COLORCODE>"
             ' Each 0-255 channel is sent as a fraction of 255. For example, 255 gives 1 and 51
             ' gives 0.2.
-            sXMLerrata &= "<RED>" & (_Screenplay.ColorCodes.Item(icounter - 1).RedValue / 255).ToString & "</RED>"
-            sXMLerrata &= "<GREEN>" & (_Screenplay.ColorCodes.Item(icounter - 1).GreenValue / 255).ToString & "</GREEN>"
-            sXMLerrata &= "<BLUE>" & (_Screenplay.ColorCodes.Item(icounter - 1).BlueValue / 255).ToString & "</BLUE>"
-            sXMLerrata &= "<ALPHA>" & (_Screenplay.ColorCodes.Item(icounter - 1).AlphaValue / 255).ToString & "</ALPHA>"
+            sXMLerrata &= "<RED>" & (_Screenplay.ColorCodes.Item(icounter - 1).RedValue / 255).ToString(Globalization.CultureInfo.InvariantCulture) & "</RED>"
+            sXMLerrata &= "<GREEN>" & (_Screenplay.ColorCodes.Item(icounter - 1).GreenValue / 255).ToString(Globalization.CultureInfo.InvariantCulture) & "</GREEN>"
+            sXMLerrata &= "<BLUE>" & (_Screenplay.ColorCodes.Item(icounter - 1).BlueValue / 255).ToString(Globalization.CultureInfo.InvariantCulture) & "</BLUE>"
+            sXMLerrata &= "<ALPHA>" & (_Screenplay.ColorCodes.Item(icounter - 1).AlphaValue / 255).ToString(Globalization.CultureInfo.InvariantCulture) & "</ALPHA>"
             sXMLerrata &= "</COLORCODE>"
         Next
         sXMLerrata &= "</COLORLEGEND>"
@@ -242,7 +242,16 @@ Partial Public Class frmMain
         Dim iFileData() As Byte = New System.Text.UTF8Encoding().GetBytes(sXMLerrata)
         br.Close()
 
-        Dim iResult As String = TheService.UploadFromWindows(iFileData, sSaveArray)
+        Dim iResult As String
+        Try
+            iResult = TheService.UploadFromWindows(iFileData, sSaveArray)
+        Catch ex As Exception
+            fStream.Close()
+            fStream.Dispose()
+            Cursor.Current = Cursors.Default
+            SaveTheCatMain.ShowMessage("Unable to upload the screenplay due to: " & ex.Message, 1)
+            Exit Sub
+        End Try
 
         fStream.Close()
         fStream.Dispose()
@@ -280,7 +289,7 @@ Partial Public Class frmMain
                 ' it is reopened and the name and last save path are left unchanged.
                 _database.Close()
                 Try
-                    File.Copy(_FileName, sNewFileName)
+                    File.Copy(_FileName, sNewFileName, True)
                     Me.FileName = sNewFileName
                 Catch ex As Exception
                     SaveTheCatMain.ShowMessage("Unable to copy the file due to: " & ex.Message, 1)
