@@ -23,6 +23,20 @@ Partial Public Class frmMain
                 End If
             Next
 
+            ' Labels from an earlier layout are released here, and the fonts made for the white
+            ' section headings with them. Beat labels share the title label's font and spacers use
+            ' the panel's.
+            Dim oldLabels As New List(Of Label)
+            For Each ctl As Control In pnlLitterBox.Controls
+                If TypeOf ctl Is Label Then oldLabels.Add(DirectCast(ctl, Label))
+            Next
+            For Each oldLabel As Label In oldLabels
+                Dim oldFont As Font = oldLabel.Font
+                Dim ownsFont As Boolean = oldLabel.BackColor = Color.White
+                oldLabel.Dispose()
+                If ownsFont Then oldFont.Dispose()
+            Next
+
             ' Clear detaches every child, including the scene card controls. Those are re-added
             ' from _SceneCardControls below, so they must stay undisposed to be reused.
             pnlLitterBox.Controls.Clear()
