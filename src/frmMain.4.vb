@@ -278,9 +278,9 @@ Partial Public Class frmMain
         End With
 
 
+        Dim cnn As SQLiteConnection = Nothing
         Try
 
-            Dim cnn As SQLiteConnection
             cnn = New SQLiteConnection("data source=" & FileName)
             cnn.Open()
 
@@ -711,6 +711,13 @@ Partial Public Class frmMain
             frm.Dispose()
             frm = Nothing
             Return False
+        Finally
+            If cnn IsNot Nothing Then cnn.Close()
+            If frm IsNot Nothing Then
+                frm.Close()
+                frm.Dispose()
+                frm = Nothing
+            End If
         End Try
 
         'Return true, you did well!
@@ -812,7 +819,7 @@ Partial Public Class frmMain
             End If
 
             'Open a file dialog.
-            Dim dlgFile As New OpenFileDialog
+            Using dlgFile As New OpenFileDialog
             If Path <> String.Empty Then
                 dlgFile.InitialDirectory = Path
             Else
@@ -834,6 +841,7 @@ Partial Public Class frmMain
                 OpenScreenplay(FileName)
 
             End If
+            End Using
 
         Catch ex As Exception
             With frmError
