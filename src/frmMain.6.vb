@@ -496,7 +496,7 @@ Partial Public Class frmMain
                 sbrLitterBoxVertical.SmallChange = CInt((splBoard.Panel2.Height - 25) / 20)
                 sbrLitterBoxVertical.LargeChange = CInt((splBoard.Panel2.Height - 25) / 10)
             End If
-            If pnlLitterBox.Height - sbrBoardVertical.Height < 0 Then
+            If pnlLitterBox.Height - sbrLitterBoxVertical.Height < 0 Then
                 sbrLitterBoxVertical.Maximum = 0
                 ' The litter box panel is placed relative to the bar's Top, not 0, in all three
                 ' cases.
