@@ -235,9 +235,9 @@ Partial Public Class frmMain
 
         Dim Count As Integer = 0
         Dim TipType As String = String.Empty
-        ' Random.Next excludes its upper bound, so Popup runs from 1 to PopupTypes - 1. With
-        ' PopupTypes at 1, Next(1, 1) returns 1 and a logline tip is used.
-        Dim Popup As Integer = _Random.Next(1, PopupTypes)
+        ' Random.Next excludes its upper bound, so Popup runs from 1 to PopupTypes. With
+        ' PopupTypes at 1, Next(1, 2) returns 1 and a logline tip is used.
+        Dim Popup As Integer = _Random.Next(1, PopupTypes + 1)
 
         Select Case Popup
             Case 1
