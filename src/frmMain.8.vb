@@ -131,6 +131,7 @@ Partial Public Class frmMain
             End With
             Exit Sub
         End Try
+        _Screenplay.SceneLocations.Add(NewLocation)
         If _BigSceneMode Then
             For Each Card In pnlBoardContainer.Controls
                 If TypeOf (Card) Is BigSceneCard Then
@@ -138,7 +139,6 @@ Partial Public Class frmMain
                 End If
             Next
         End If
-        _Screenplay.SceneLocations.Add(NewLocation)
         ' Dropping to zero first discards all existing rows, so every block is rebuilt, not only
         ' the appended one.
         grdLocations.RowCount = 0
@@ -253,7 +253,7 @@ Partial Public Class frmMain
         Dim Reason As String = String.Empty
         Dim InUse As Boolean
         Dim ConfirmationMessage As String
-        If grdLocations.SelectedCells.Count > 0 Then
+        If grdLocations.SelectedCells.Count > 0 AndAlso grdLocations.SelectedCells(0).RowIndex \ 3 < _Screenplay.SceneLocations.Count Then
             ' Integer division maps any of a location's three grid rows back to its list index.
             LocationToDelete = _Screenplay.SceneLocations(grdLocations.SelectedCells(0).RowIndex \ 3)
             InUse = False
