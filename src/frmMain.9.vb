@@ -134,6 +134,7 @@ Partial Public Class frmMain
                                             File.WriteAllText(tfn, "Something")
                                             Dim ic As Icon = Icon.ExtractAssociatedIcon(tfn)
                                             e.Value = ic.ToBitmap
+                                            ic.Dispose()
                                             File.Delete(tfn)
                                         Catch ex As Exception
                                             With frmError
@@ -422,6 +423,7 @@ Partial Public Class frmMain
 
         Try
             If splBeats.Height >= 730 Then
+                sbrCharacterVertical.Visible = False
                 pnlCharacter.Top = 23
                 pnlCharacter.Width = splBeats.SplitterDistance - 5
                 pnlCharacter.Height = splBeats.Height - 5 - pnlCharacter.Top
