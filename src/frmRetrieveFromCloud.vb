@@ -38,7 +38,7 @@ Public Class frmRetrieveFromCloud
     Private Sub grdFiles_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdFiles.CellContentClick
         ' The grid is read-only, so a tick is kept in _isChecked and Refresh asks for the values
         ' again.
-        If e.ColumnIndex = 0 Then
+        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
             If _isChecked(e.RowIndex) = True Then
                 _isChecked(e.RowIndex) = False
             Else
