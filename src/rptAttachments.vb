@@ -68,12 +68,12 @@ Public Class rptAttachments
                         Me.picPhoto.SizeMode = DataDynamics.ActiveReports.SizeModes.Zoom
                     Case 2 'Any other file
                         ' An empty temp file with the attachment's extension lets the shell supply
-                        ' that type's icon. The file name must contain a dot, or Substring gets -1
-                        ' and throws.
-                        Dim fn As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & CType(_CurrentAttachment, ScreenplayClasses.AttachedObject).FileName.Substring(CType(_CurrentAttachment, ScreenplayClasses.AttachedObject).FileName.LastIndexOf("."))
+                        ' that type's icon.
+                        Dim fn As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & IO.Path.GetExtension(CType(_CurrentAttachment, ScreenplayClasses.AttachedObject).FileName)
                         System.IO.File.WriteAllText(fn, "Something")
                         Dim __ico As Icon = Icon.ExtractAssociatedIcon(fn)
                         Me.picPhoto.Image = __ico.ToBitmap
+                        __ico.Dispose()
                         File.Delete(fn)
                         Me.picPhoto.SizeMode = DataDynamics.ActiveReports.SizeModes.Clip
                 End Select
