@@ -29,8 +29,10 @@ Public Class rptBeatSheet
         If _RowCounter > 15 Then
             eArgs.EOF = True
         Else
+            lblBeat.Text = BoardSections.BeatLabelForBeat(CShort(_RowCounter))
+            txtBeat.Text = String.Empty
             For Each BeatItem As ScreenplayClasses.Beat In Me.Screenplay.Beats
-                ' With no beat for this number, the previous row's label and text stay.
+                ' With no beat for this number, the row keeps its label and an empty description.
                 If BeatItem.BeatNumber = _RowCounter Then
                     lblBeat.Text = BoardSections.BeatLabelForBeat(CShort(_RowCounter))
                     txtBeat.Text = BeatItem.Description
