@@ -76,13 +76,14 @@ Public Class rptCharacterBiographies
                                 Me.picPhoto.SizeMode = SizeModes.Stretch
                             Case 2
                                 ' The temporary file only needs the attachment's extension so
-                                ' Windows returns its associated icon. FileName must contain a
-                                ' dot.
-                                Dim path As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "Test" & objAttach.FileName.Substring(objAttach.FileName.LastIndexOf("."))
+                                ' Windows returns its associated icon. A FileName without an
+                                ' extension gives the default icon.
+                                Dim path As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "Test" & System.IO.Path.GetExtension(objAttach.FileName)
                                 System.IO.File.WriteAllText(path, "Something")
 
                                 Dim fileIcon As Icon = Icon.ExtractAssociatedIcon(path)
                                 Me.picPhoto.Image = fileIcon.ToBitmap
+                                fileIcon.Dispose()
                                 System.IO.File.Delete(path)
 
                                 Me.picPhoto.SizeMode = SizeModes.Clip
