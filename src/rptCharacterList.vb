@@ -53,10 +53,11 @@ Public Class rptCharacterList
                             Case AttachmentType.Document
                                 ' The file's text is a placeholder; only its extension matters, so
                                 ' the shell returns the icon associated with that file type.
-                                Dim tempFileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "Test" & attachedObject.FileName.Substring(attachedObject.FileName.LastIndexOf("."))
+                                Dim tempFileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "Test" & IO.Path.GetExtension(attachedObject.FileName)
                                 IO.File.WriteAllText(tempFileName, "Something")
                                 Dim iconImage As Icon = Icon.ExtractAssociatedIcon(tempFileName)
                                 Me.picPhoto.Image = iconImage.ToBitmap()
+                                iconImage.Dispose()
                                 IO.File.Delete(tempFileName)
                         End Select
 
