@@ -76,14 +76,18 @@ Partial Public Class rptLocationDetails
 
                             Case 2
                                 ' convert icon to image before making it visible
-                                Dim TempPath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & co.FileName.Substring(co.FileName.LastIndexOf("."))     'full path to file in temp directory
+                                Dim TempPath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & Path.GetExtension(co.FileName)     'full path to file in temp directory
                                 ' ExtractAssociatedIcon needs an existing file, so a placeholder
                                 ' with the attachment's extension is written to get that file
                                 ' type's icon, then deleted.
                                 File.WriteAllText(TempPath, "Something")
-                                Dim myIcon As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(TempPath)
-                                picPhoto.Image = myIcon.ToBitmap
-                                File.Delete(TempPath)
+                                Try
+                                    Using myIcon As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(TempPath)
+                                        picPhoto.Image = myIcon.ToBitmap
+                                    End Using
+                                Finally
+                                    File.Delete(TempPath)
+                                End Try
                         End Select
                         bFoundAttachments = True
                         Exit For
