@@ -69,11 +69,12 @@ Public Class rptLocationList
               Case 2
                 ' The temp file borrows only the attachment's extension so that file type's
                 ' associated icon is returned; its contents do not matter.
-                Dim TempFile As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & attachedObject.FileName.Substring(attachedObject.FileName.LastIndexOf("."))
+                Dim TempFile As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & IO.Path.GetExtension(attachedObject.FileName)
                 IO.File.WriteAllText(TempFile, "Something")
 
                 Dim TempIcon As Icon = Icon.ExtractAssociatedIcon(TempFile)
                 Me.picPhoto.Image = TempIcon.ToBitmap
+                TempIcon.Dispose()
 
                 IO.File.Delete(TempFile)
             End Select
