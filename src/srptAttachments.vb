@@ -178,11 +178,12 @@ Public Class srptAttachments
                 ' A file shows the icon Windows associates with its extension. A temporary file
                 ' with that extension is written only so the icon can be read, and is then
                 ' deleted.
-                Dim TempPath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & wrkAttachedObject.FileName.Substring(wrkAttachedObject.FileName.LastIndexOf("."))
+                Dim TempPath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & IO.Path.GetExtension(wrkAttachedObject.FileName)
                 IO.File.WriteAllText(TempPath, "Something")
 
                 Dim ExtractedIcon As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(TempPath)
                 Dim ExtractedBitmap As System.Drawing.Bitmap = ExtractedIcon.ToBitmap
+                ExtractedIcon.Dispose()
 
                 IO.File.Delete(TempPath)
 
