@@ -73,11 +73,12 @@ Public Class srptSceneCharacters
                                 picPhoto.Image = ExtractedImage
                                 picPhoto.SizeMode = DataDynamics.ActiveReports.SizeModes.Stretch
                             Case AttachmentTypes.FILE
-                                Dim TempPath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & AttachedObject.FileName.Substring(AttachedObject.FileName.LastIndexOf("."))
+                                Dim TempPath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & IO.Path.GetExtension(AttachedObject.FileName)
                                 IO.File.WriteAllText(TempPath, "Something")
 
                                 Dim ExtractedIcon As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(TempPath)
                                 Dim ExtractedBitmap As System.Drawing.Bitmap = ExtractedIcon.ToBitmap
+                                ExtractedIcon.Dispose()
 
                                 IO.File.Delete(TempPath)
 
