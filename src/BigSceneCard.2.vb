@@ -367,7 +367,7 @@ Partial Public Class BigSceneCard
 
         ' Column 0 toggles membership. ID 0 means the character is not in the scene yet, so a
         ' click adds it; any other ID removes it.
-        If e.ColumnIndex = 0 Then
+        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
             'check
             If _Characters(e.RowIndex).SceneCardCharacterID = 0 Then
                 Try

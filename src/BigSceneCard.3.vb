@@ -346,7 +346,7 @@ Partial Public Class BigSceneCard
     End Sub
     Private Sub grdAttachments_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles grdAttachments.CellContentClick
         Dim msg As String = String.Empty
-        If e.ColumnIndex = 0 Then
+        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
             ' Attach/De-Attach
             If _Attachments(e.RowIndex).SceneCardObjectID = 0 Then
                 ' Attach
@@ -447,7 +447,7 @@ Partial Public Class BigSceneCard
         End If
     End Sub
     Private Sub grdAttachments_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles grdAttachments.CellDoubleClick
-        If e.ColumnIndex = 1 Then
+        If e.ColumnIndex = 1 AndAlso e.RowIndex >= 0 Then
             Dim msg As String = String.Empty
             Dim oSceneCardObj As SceneCardObject = _Attachments(e.RowIndex)
             Dim oAttachedObj As ScreenplayClasses.AttachedObject = _Screenplay.GetAttachedObjectForAttachedObjectID(oSceneCardObj.AttachedObjectID)

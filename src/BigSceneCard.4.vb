@@ -63,7 +63,8 @@ Partial Public Class BigSceneCard
         Dim MyMessage As frmMessage
 
         ' Column 0 is the included-in-scene checkbox, which grdSetups_CellContentClick handles.
-        If e.ColumnIndex = 0 Then Exit Sub
+        ' A header click has no row.
+        If e.ColumnIndex = 0 OrElse e.RowIndex < 0 Then Exit Sub
 
         Try
             'get the pay-off corresponding to the row that has been clicked
@@ -220,7 +221,7 @@ Partial Public Class BigSceneCard
         Dim TheMessage As String = String.Empty
         Dim MySetup As SceneSetup
 
-        If e.ColumnIndex = 0 Then
+        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
             MySetup = _Setups.Item(e.RowIndex)
             Try
                 'make the change in the setup object. this determines whether the setup is in (1) or out (0) of this scene
@@ -603,8 +604,8 @@ Partial Public Class BigSceneCard
         Dim MyMessage As frmMessage
 
         Try
-            ' Column 0 is handled elsewhere, so clicks on it are ignored here.
-            If e.ColumnIndex = 0 Then Exit Sub
+            ' Column 0 is handled elsewhere, so clicks on it are ignored here, as are header clicks.
+            If e.ColumnIndex = 0 OrElse e.RowIndex < 0 Then Exit Sub
 
             'get the pay-off corresponding to the row that has been clicked
             ThisPayoff = _Payoffs.Item(e.RowIndex)

@@ -3,7 +3,7 @@ Partial Public Class BigSceneCard
 
     Private Sub grdPayoffs_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdPayoffs.CellContentClick
         Dim FileName As String = String.Empty
-        If e.ColumnIndex = 0 Then
+        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
             'The user checked or un-checked the Pay-off.
             Dim scp As ScreenplayClasses.ScenePayoff = Me._Payoffs(e.RowIndex)
             Try
