@@ -503,7 +503,7 @@ Partial Public Class BigSceneCard
                                                 ' Substring throw, which lands in the catch below
                                                 ' and shows the generic image.
                                                 Dim NewFilePath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" &
-                                                    "Test" & Obj.FileName.Substring(Obj.FileName.LastIndexOf("."))
+                                                    "Test" & IO.Path.GetExtension(Obj.FileName)
                                                 System.IO.File.WriteAllText(NewFilePath, "Something")
                                                 Dim wrkIcon As Icon = Icon.ExtractAssociatedIcon(NewFilePath)
                                                 e.Value = wrkIcon.ToBitmap

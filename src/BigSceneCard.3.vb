@@ -511,14 +511,14 @@ Partial Public Class BigSceneCard
                             Case 2 'document
                                 ' A throwaway file with the attachment's extension is written so
                                 ' the shell can report the icon associated with that type. It is
-                                ' deleted once the icon is read. A name without a dot makes
-                                ' Substring throw, which lands in the Catch below.
-                                Dim sThumbFilePath = My.Computer.FileSystem.SpecialDirectories.Temp + "\Test" + oAttachedObj.FileName.Substring(oAttachedObj.FileName.LastIndexOf("."))
+                                ' deleted once the icon is read.
+                                Dim sThumbFilePath = My.Computer.FileSystem.SpecialDirectories.Temp + "\Test" + IO.Path.GetExtension(oAttachedObj.FileName)
                                 System.IO.File.WriteAllText(sThumbFilePath, "Something")
 
                                 Dim oIcon As Icon
                                 oIcon = Icon.ExtractAssociatedIcon(sThumbFilePath)
                                 e.Value = oIcon.ToBitmap()
+                                oIcon.Dispose()
 
                                 System.IO.File.Delete(sThumbFilePath)
                         End Select

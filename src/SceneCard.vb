@@ -479,16 +479,15 @@ Public Class SceneCard
                                             ' A non-image file has no picture of its own. A dummy
                                             ' file with the same extension is written to the temp
                                             ' folder so the icon registered for that extension can
-                                            ' be read, then deleted. A file name without a dot
-                                            ' makes Substring throw, which ends in the Catch
-                                            ' below.
-                                            Dim strTempFileLocation As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "Test" & objAttached.FileName.Substring(objAttached.FileName.LastIndexOf("."))
+                                            ' be read, then deleted.
+                                            Dim strTempFileLocation As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "Test" & IO.Path.GetExtension(objAttached.FileName)
 
                                             System.IO.File.WriteAllText(strTempFileLocation, "Something")
 
                                             Dim i As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(strTempFileLocation)
 
                                             _Thumbnail = i.ToBitmap
+                                            i.Dispose()
 
                                             System.IO.File.Delete(strTempFileLocation)
 
@@ -803,13 +802,14 @@ Public Class SceneCard
 
                                     Case Is = 2 ' Other file
 
-                                        Dim strTempFileLocation As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "Test" & objAttached.FileName.Substring(objAttached.FileName.LastIndexOf("."))
+                                        Dim strTempFileLocation As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "Test" & IO.Path.GetExtension(objAttached.FileName)
 
                                         System.IO.File.WriteAllText(strTempFileLocation, "Something")
 
                                         Dim i As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(strTempFileLocation)
 
                                         _Thumbnail = i.ToBitmap
+                                        i.Dispose()
 
                                         System.IO.File.Delete(strTempFileLocation)
 

@@ -34,14 +34,13 @@ Partial Public Class frmMain
                     'https://stackoverflow.com/questions/2163436/how-to-get-the-icon-associated-with-a-given-file-in-c
                     Try
                       ' A throwaway temp file with the attachment's extension lets the shell
-                      ' report the icon registered for that file type. A name without a dot makes
-                      ' LastIndexOf return -1, so Substring throws and the error dialog below is
-                      ' shown.
-                      Dim TestFileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar & "Test" & OneObject.FileName.Substring(OneObject.FileName.LastIndexOf("."))
+                      ' report the icon registered for that file type.
+                      Dim TestFileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar & "Test" & IO.Path.GetExtension(OneObject.FileName)
                       'See if there is a file for this extension
                       System.IO.File.WriteAllText(TestFileName, "Something")
                       Dim ic As Icon = Icon.ExtractAssociatedIcon(TestFileName)
                       e.Value = ic.ToBitmap
+                      ic.Dispose()
                       System.IO.File.Delete(TestFileName)
                     Catch ex As Exception
                       With frmError

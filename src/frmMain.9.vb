@@ -127,10 +127,8 @@ Partial Public Class frmMain
                                         Try
                                             ' The icon comes from a throwaway temp file with the
                                             ' same extension, because ExtractAssociatedIcon needs
-                                            ' a file that exists. A name with no dot makes
-                                            ' Substring(-1) throw, and the inner Catch reports
-                                            ' that.
-                                            Dim tfn As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar & "Test" & ato.FileName.Substring(ato.FileName.LastIndexOf("."))
+                                            ' a file that exists.
+                                            Dim tfn As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar & "Test" & IO.Path.GetExtension(ato.FileName)
                                             File.WriteAllText(tfn, "Something")
                                             Dim ic As Icon = Icon.ExtractAssociatedIcon(tfn)
                                             e.Value = ic.ToBitmap
