@@ -2200,6 +2200,7 @@ Public Class SceneCard
                         CType(Me.FindForm(), frmMain).SceneCardCursor = New Cursor(handle)
 
                         objBitMap.Dispose()
+                        objNewSceneCard.Dispose()
 
                         ' DoDragDrop blocks until the drop ends, so the lines below run after the
                         ' drop has been handled.
@@ -2530,6 +2531,7 @@ Public Class SceneCard
                 CType(Me.FindForm(), frmMain).SceneCardCursor = New Cursor(handle)
 
                 objBitMap.Dispose()
+                objNewSceneCard.Dispose()
 
                 Dim objResourceManager As New ResourceManager("RensaVan.Images", GetType(My.Resources.Images).Assembly)
 
@@ -2568,6 +2570,7 @@ Public Class SceneCard
                 CType(Me.FindForm(), frmMain).SceneCardCursor = New Cursor(handle)
 
                 objBitMap.Dispose()
+                objNewSceneCard.Dispose()
 
                 Me.DoDragDrop(_SceneCard, DragDropEffects.Move)
 
