@@ -484,10 +484,9 @@ Partial Public Class frmMain
             fs.Close()
             fs.Dispose()
         Catch ex As Exception
-            ' After this message, End stops the whole application, closing every open screenplay
-            ' window.
+            ' After this message only the new story is given up; every open window stays.
             ShowMessage("Unable to create the file due to: " & ex.Message, 1)
-            End
+            Exit Sub
         End Try
 
         ' The folder part of the chosen path becomes the next starting folder.

@@ -156,11 +156,10 @@ Partial Public Class frmMain
                             outFile.Close()
                             outFile.Dispose()
                         Catch ex As Exception
-                            ' The End statement below stops the whole application, not just this
-                            ' import.
+                            ' Only this import stops; the application and its windows stay.
                             Cursor.Current = Cursors.Default
                             ShowMessage("Unable to create the file due to: " & ex.Message, 1)
-                            End
+                            Exit Sub
                         End Try
                         '
                         PopulateDefaultsInFile(strFilePath)
