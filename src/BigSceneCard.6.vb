@@ -880,11 +880,11 @@ Partial Public Class BigSceneCard
     ''' The page scrolls by moving it against the container by the bar's value.
     ''' </summary>
     Private Sub sbrScriptPageV_Scroll(sender As Object, e As ScrollEventArgs) Handles sbrScriptPageV.Scroll
-        pnlScriptPage.Top = sbrScriptPageV.Value * -1
+        pnlScriptPage.Top = e.NewValue * -1
     End Sub
 
     Private Sub sbrScriptPageH_Scroll(sender As Object, e As ScrollEventArgs) Handles sbrScriptPageH.Scroll
-        pnlScriptPage.Left = sbrScriptPageH.Value * -1
+        pnlScriptPage.Left = e.NewValue * -1
     End Sub
 
     ''' <summary>

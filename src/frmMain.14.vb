@@ -264,7 +264,7 @@ Partial Public Class frmMain
 
     Private Sub sbrListViewVertical_Scroll(sender As Object, e As ScrollEventArgs) Handles sbrListViewVertical.Scroll
 
-        pnlBoardListView.Top = sbrListViewVertical.Value * -1 + sbrListViewVertical.Top
+        pnlBoardListView.Top = e.NewValue * -1 + sbrListViewVertical.Top
 
     End Sub
 

@@ -545,7 +545,7 @@ Partial Public Class frmMain
     Private Sub sbrGeneralNotesVertical_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles sbrGeneralNotesVertical.Scroll
         ' The notes panel is moved up by the scroll value; DoEvents repaints it while the thumb is
         ' being dragged.
-        pnlGeneralNotes.Top = sbrGeneralNotesVertical.Value * -1
+        pnlGeneralNotes.Top = e.NewValue * -1
         Application.DoEvents()
     End Sub
 #End Region

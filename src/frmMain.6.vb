@@ -133,7 +133,7 @@ Partial Public Class frmMain
         End If
     End Sub
     Private Sub sbrBoardHorizontal_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs) Handles sbrBoardHorizontal.Scroll
-        pnlBoard.Left = sbrBoardHorizontal.Value * -1
+        pnlBoard.Left = e.NewValue * -1
         ' DoEvents repaints the board while the thumb is dragged. It can also run other queued
         ' handlers before this one returns.
         My.Application.DoEvents()
@@ -160,7 +160,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub sbrBoardVertical_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs) Handles sbrBoardVertical.Scroll
-        pnlBoard.Top = sbrBoardVertical.Value * -1
+        pnlBoard.Top = e.NewValue * -1
         My.Application.DoEvents()
     End Sub
 
@@ -480,7 +480,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub sbrLitterBoxHorizontal_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs) Handles sbrLitterBoxHorizontal.Scroll
-        pnlLitterBox.Left = sbrLitterBoxHorizontal.Value * -1
+        pnlLitterBox.Left = e.NewValue * -1
     End Sub
 
     Private Sub sbrLitterBoxVertical_Resize(sender As Object, e As System.EventArgs) Handles sbrLitterBoxVertical.Resize
@@ -516,7 +516,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub sbrLitterBoxVertical_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs) Handles sbrLitterBoxVertical.Scroll
-        pnlLitterBox.Top = (sbrLitterBoxVertical.Value * -1) + sbrLitterBoxVertical.Top
+        pnlLitterBox.Top = (e.NewValue * -1) + sbrLitterBoxVertical.Top
     End Sub
     Private Sub grdCharacters_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles grdCharacters.CellClick
         Dim ErrorMessage As String = String.Empty

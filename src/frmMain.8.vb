@@ -646,7 +646,7 @@ Partial Public Class frmMain
 
 
     Private Sub sbrGeneralNoteHorizontal_Scroll(sender As Object, e As ScrollEventArgs) Handles sbrGeneralNoteHorizontal.Scroll
-        pnlGeneralNotes.Left = sbrGeneralNoteHorizontal.Value * -1
+        pnlGeneralNotes.Left = e.NewValue * -1
         ' Processes pending messages so the panel repaints while the thumb is being dragged.
         My.Application.DoEvents()
     End Sub

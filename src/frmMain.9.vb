@@ -512,11 +512,11 @@ Partial Public Class frmMain
     ''' Uses the same offset rule as the resize code.
     ''' </summary>
     Private Sub sbrCharacterVertical_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles sbrCharacterVertical.Scroll
-        pnlCharacter.Top = sbrCharacterVertical.Value * -1 + sbrCharacterVertical.Top
+        pnlCharacter.Top = e.NewValue * -1 + sbrCharacterVertical.Top
     End Sub
 
     Private Sub sbrLocationVertical_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles sbrLocationVertical.Scroll
-        pnlLocation.Top = sbrLocationVertical.Value * -1 + sbrLocationVertical.Top
+        pnlLocation.Top = e.NewValue * -1 + sbrLocationVertical.Top
     End Sub
 
     ''' <summary>
