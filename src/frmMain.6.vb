@@ -115,6 +115,7 @@ Partial Public Class frmMain
         sbrBoardHorizontal.LargeChange = CInt(pnlBoardContainer.Width / 10)
         If pnlBoard.Width - sbrBoardHorizontal.Width < 0 Then
             sbrBoardHorizontal.Maximum = 0
+            pnlBoard.Left = 0
         Else
             ' A WinForms scroll bar only reaches Maximum - LargeChange + 1. LargeChange is
             ' therefore added back so the far edge of the board can be reached. For example, a
@@ -469,6 +470,7 @@ Partial Public Class frmMain
     Private Sub sbrLitterBoxHorizontal_Resize(sender As Object, e As System.EventArgs) Handles sbrLitterBoxHorizontal.Resize
         If pnlLitterBox.Width - sbrLitterBoxHorizontal.Width < 0 Then
             sbrLitterBoxHorizontal.Maximum = 0
+            pnlLitterBox.Left = 0
         Else
             sbrLitterBoxHorizontal.Maximum = pnlLitterBox.Width - sbrLitterBoxHorizontal.Width
             If sbrLitterBoxHorizontal.Value = 0 Then

@@ -621,6 +621,7 @@ Partial Public Class frmMain
         ' Content narrower than the bar has nothing to scroll.
         If pnlGeneralNotes.Width - sbrGeneralNoteHorizontal.Width < 0 Then
             sbrGeneralNoteHorizontal.Maximum = 0
+            pnlGeneralNotes.Left = 0
         Else
             ' A WinForms scroll bar lets the user reach only Maximum − LargeChange + 1, so
             ' LargeChange is added to reach the panel's right edge. Example: a 2000-wide panel, an
