@@ -316,6 +316,26 @@ Public Class BigSceneCardTests
         Assert.True(ScriptBoxes(card)(0).Focused)
     End Sub
 
+    ' Dual dialogue on a speaker whose dialogue runs on: the speaker and the first line go to the
+    ' left column, and the exchange ends at the next line.
+    <Fact>
+    Public Sub DualDialogueEndsAtASpeakersSecondLine()
+        Dim story As String = NewStory(Sub(db, scrn)
+                                           Dim vault As ScreenplayClasses.SceneCard = AddCard(db, scrn, "INT. VAULT", 1)
+                                           Dim order As Short = 1
+                                           For Each p In {({"Character", "ANN"}), ({"Dialogue", "Wait."}), ({"Dialogue", "Listen."}), ({"Character", "BOB"}), ({"Dialogue", "No."})}
+                                               Assert.True(New ScriptPart With {.SceneCardID = vault.SceneCardID, .SortOrder = order, .ElementTypeID = scrn.ElementForType(p(0)).ScriptElementID, .ScriptText = p(1)}.InsertNewRecord(db, ""))
+                                               order += 1S
+                                           Next
+                                       End Sub)
+        Dim frm As frmMain = Open(story)
+        Dim card As BigSceneCard = OpenBig(frm, "INT. VAULT")
+        card.optScript.Checked = True
+        Raise(ScriptBoxes(card)(0), "OnGotFocus", EventArgs.Empty)
+        card.cmdDualDialog.PerformClick()
+        Assert.Equal({"DDL-Character:ANN", "DDL-Dialogue:Wait.", "Dialogue:Listen.", "Character:BOB", "Dialogue:No."}, Script(story, frm.Screenplay))
+    End Sub
+
     <Fact>
     Public Sub ACutLineIsInsertedAfterAnotherThroughThePopUps()
         Dim story As String = NewStory(Sub(db, scrn)

@@ -204,6 +204,24 @@ Public Class CharactersTests
         Assert.Equal(villain.ColorCodeID, Reload(story).SceneCards(0).ColorLegend2ID)
     End Sub
 
+    ' A story colour that a card wears is deleted after the question: the card loses it.
+    <Fact>
+    Public Sub StoryColourWornByACardIsDeletedFromTheCard()
+        Dim story As String = NewStory(Sub(db, s)
+                                           Dim err As String = ""
+                                           Assert.True(New ScreenplayClasses.SceneCard With {.ScreenplayID = s.ScreenplayID, .OnBoard = 1, .CurrentBeatSection = 1, .PageNumber = "1", .Heading = "VAULT", .ColorLegend1ID = s.ColorCodes(2).ColorCodeID}.InsertNewRecord(s.Database, err))
+                                       End Sub)
+        Dim frm As frmMain = Open(story)
+        Dim count As Integer = frm.Screenplay.ColorCodes.Count
+        frm.mnuEPPColorCoding.PerformClick()
+        Dim codes As frmColorCoding = Application.OpenForms.OfType(Of frmColorCoding)().Single()
+        codes.grdColors.CurrentCell = codes.grdColors.Rows(2).Cells(1)
+        codes.cmdDelete.PerformClick()
+        Assert.Single(_questions)
+        Assert.Equal(count - 1, frm.Screenplay.ColorCodes.Count)
+        Assert.Equal(0, Reload(story).SceneCards(0).ColorLegend1ID)
+    End Sub
+
     <Fact>
     Public Sub MasterColourMeaningTypedIsKeptAndACodeIsDeletedAfterTheQuestion()
         Dim story As String = NewStory()

@@ -23,11 +23,11 @@ Public Class ImportExportTests
     End Function
 
     ' A Final Draft 8/9 script: two scenes on locked pages 1 and 2, each Position counting the
-    ' paragraphs before it, their text plus one.
-    Private Function WriteFdx() As String
+    ' paragraphs before it, their text plus one. Bob's cue and the file's name may be given.
+    Private Function WriteFdx(Optional bob As String = "BOB (V.O.)", Optional name As String = "Night Visit.fdx") As String
         Dim paras = {({"Scene Heading", "INT. HOUSE - NIGHT", "1"}), ({"Action", "Rain hits the window.", ""}),
                      ({"Character", "ANN", ""}), ({"Dialogue", "Who's there?", ""}),
-                     ({"Scene Heading", "EXT. GARDEN - DAY", "2"}), ({"Character", "BOB (V.O.)", ""}),
+                     ({"Scene Heading", "EXT. GARDEN - DAY", "2"}), ({"Character", bob, ""}),
                      ({"Parenthetical", "(whispering)", ""}), ({"Dialogue", "Only me.", ""})}
         Dim content As New System.Text.StringBuilder, locked As New System.Text.StringBuilder
         Dim position As Integer = 0
@@ -40,7 +40,7 @@ Public Class ImportExportTests
             content.AppendFormat("<Paragraph Type=""{0}"">{1}<Text>{2}</Text></Paragraph>", p(0), props, Security.SecurityElement.Escape(p(1)))
             position += p(1).Length + 1
         Next
-        Dim file As String = Path.Combine(_dir, "Night Visit.fdx")
+        Dim file As String = Path.Combine(_dir, name)
         IO.File.WriteAllText(file, "<FinalDraft DocumentType=""Script"" Version=""1""><Content>" & content.ToString() &
             "</Content><LockedPages>" & locked.ToString() & "</LockedPages><SmartType>" &
             "<Characters><Character>ANN</Character><Character>BOB</Character></Characters>" &
@@ -98,6 +98,14 @@ Public Class ImportExportTests
         Raise(frm.txtTitle, "OnValidated", EventArgs.Empty)
         Assert.Equal("Kept", Reload(story).ScreenplayTitle)
         Assert.Equal("Night Visit", Reload(second).ScreenplayTitle)
+    End Sub
+
+    ' A file named in capitals is imported, and a cue with no space before its extension names the
+    ' character.
+    <Fact>
+    Public Sub FinalDraftFileInCapitalsImportsACueWithoutASpace()
+        Dim scrn As Screenplay = ImportFdx(WriteFdx("BOB(V.O.)", "NIGHT VISIT.FDX"), Path.Combine(_dir, "caps.stcsf"))
+        Assert.Equal({"ANN", "BOB"}, scrn.Characters.Select(Function(c) c.CharacterName).OrderBy(Function(n) n).ToArray())
     End Sub
 
     <Fact>

@@ -124,6 +124,26 @@ Public Class ReportTests
         Assert.DoesNotContain("Old idea", oneColour)
     End Sub
 
+    ' A document whose file name has no extension: the general notes and the character reports show
+    ' it with the icon of no type.
+    <Fact>
+    Public Sub ADocumentWithoutAnExtensionIsReported()
+        Dim readme As String = Path.Combine(_dir, "README")
+        File.WriteAllText(readme, "Read me.")
+        Dim icon As String = NewPicture("icon.png")
+        Dim frm As frmMain = Open(NewStory(Sub(db, scrn)
+                                               Dim err As String = ""
+                                               Dim plan As New ScreenplayClasses.AttachedObject With {.ScreenplayID = scrn.ScreenplayID, .Title = "Plan", .ObjectType = 2, .FileName = readme, .Color = 2}
+                                               Assert.True(plan.InsertNewRecord(db, err) AndAlso plan.SaveThumbnail(New MemoryStream(File.ReadAllBytes(icon)), err), err)
+                                               Dim bob As New Character With {.ScreenplayID = scrn.ScreenplayID, .CharacterName = "BOB"}
+                                               Assert.True(bob.InsertNewRecord(db, err), err)
+                                               Assert.True(New CharacterObject With {.CharacterID = bob.CharacterID, .AttachedObjectID = plan.AttachedObjectID, .PrimaryDisplayFlag = 1}.InsertNewRecord(db, err), err)
+                                           End Sub))
+        AssertHolds(PagesText(Report(frm, frm.mnuRGSortedByColor)), "Plan")
+        AssertHolds(PagesText(Report(frm, frm.mnuRCList)), "BOB")
+        AssertHolds(PagesText(Report(frm, frm.mnuRCBiography)), "BOB", "Plan")
+    End Sub
+
     <Fact>
     Public Sub CardOptionsLeaveOutNotesAndCharacters()
         Dim frm As frmMain = OpenStory()
