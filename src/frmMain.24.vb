@@ -271,11 +271,14 @@ Partial Public Class frmMain
             End If
             Dim _Command As New SQLiteCommand(_CommandString, _Connect)
             _Command.ExecuteNonQuery()
+            _Command.Dispose()
 
 
         Catch ex As Exception
 
         End Try
+        _Connect.Close()
+        _Connect.Dispose()
     End Sub
 
 #Region "Help Menu"

@@ -347,30 +347,31 @@ Public Class AttachedObject
         Dim sql As String = String.Empty
         Try
             ' create a new SQLiteCommand
-            Dim command As SQLiteCommand = _database.CreateCommand
-            command.Connection = _database
-            ' command text for an insert
-            sql = "INSERT INTO AttachedObject (ScreenplayID,Title,Description,TextDescription,ObjectType,FileName,PositionLeft,PositionTop,PercentageHorizontal,PercentageVertical,SizeHeight,SizeWidth,Color,CurrentView,LastFullImageWidth,LastFullImageHeight) VALUES (@ScreenplayID,@Title,@Description,@TextDescription,@ObjectType,@FileName,@PositionLeft,@PositionTop,@PercentageHorizontal,@PercentageVertical,@SizeHeight,@SizeWidth,@Color,@CurrentView,@LastFullImageWidth,@LastFullImageHeight);SELECT last_insert_rowid() from AttachedObject"
-            ' The second statement returns last_insert_rowid() for this connection. The FROM
-            ' clause repeats that value once per table row. The new row is in the table, so at
-            ' least one row comes back, and ExecuteScalar takes the first.
-            command.CommandText = sql
-            ' add parameters
-            If AddParameters(command) = False Then
-                ErrorMessage += "Unable to insert the new row in AttachedObject." + vbCrLf
-                Return False
-            End If
-            ' execute the query and get back the key
-            Dim key As Integer = CType(command.ExecuteScalar, Integer)
-            ' SQLite hands out automatic rowids from 1 upward, so 0 is treated as a failed insert.
-            If key = 0 Then
-                ErrorMessage += "Unable to insert the new row in AttachedObject." + vbCrLf
-                Return False
-            End If
-            ' set class level ID property
-            _AttachedObjectID = key
-            _dirty = False
-            Return True
+            Using command As SQLiteCommand = _database.CreateCommand
+                command.Connection = _database
+                ' command text for an insert
+                sql = "INSERT INTO AttachedObject (ScreenplayID,Title,Description,TextDescription,ObjectType,FileName,PositionLeft,PositionTop,PercentageHorizontal,PercentageVertical,SizeHeight,SizeWidth,Color,CurrentView,LastFullImageWidth,LastFullImageHeight) VALUES (@ScreenplayID,@Title,@Description,@TextDescription,@ObjectType,@FileName,@PositionLeft,@PositionTop,@PercentageHorizontal,@PercentageVertical,@SizeHeight,@SizeWidth,@Color,@CurrentView,@LastFullImageWidth,@LastFullImageHeight);SELECT last_insert_rowid() from AttachedObject"
+                ' The second statement returns last_insert_rowid() for this connection. The FROM
+                ' clause repeats that value once per table row. The new row is in the table, so at
+                ' least one row comes back, and ExecuteScalar takes the first.
+                command.CommandText = sql
+                ' add parameters
+                If AddParameters(command) = False Then
+                    ErrorMessage += "Unable to insert the new row in AttachedObject." + vbCrLf
+                    Return False
+                End If
+                ' execute the query and get back the key
+                Dim key As Integer = CType(command.ExecuteScalar, Integer)
+                ' SQLite hands out automatic rowids from 1 upward, so 0 is treated as a failed insert.
+                If key = 0 Then
+                    ErrorMessage += "Unable to insert the new row in AttachedObject." + vbCrLf
+                    Return False
+                End If
+                ' set class level ID property
+                _AttachedObjectID = key
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -389,41 +390,42 @@ Public Class AttachedObject
             ' initialize variables
             Dim sql As String = String.Empty
             ' create new SQLiteCommand
-            Dim command As SQLiteCommand = _database.CreateCommand
-            command.Connection = _database
-            ' configure the SQLiteCommand Object
-            sql = "UPDATE AttachedObject SET " & _
-            "ScreenplayID = @ScreenplayID," & _
-            "Title = @Title," & _
-            "Description = @Description," & _
-            "TextDescription = @TextDescription," & _
-            "ObjectType = @ObjectType," & _
-            "FileName = @FileName," & _
-            "PositionLeft = @PositionLeft," & _
-            "PositionTop = @PositionTop," & _
-            "PercentageHorizontal = @PercentageHorizontal," & _
-            "PercentageVertical = @PercentageVertical," & _
-            "SizeHeight = @SizeHeight," & _
-            "SizeWidth = @SizeWidth," & _
-            "Color = @Color," & _
-            "CurrentView = @CurrentView," & _
-            "LastFullImageWidth = @LastFullImageWidth, " & _
-            "LastFullImageHeight = @LastFullImageHeight " & _
-            "WHERE AttachedObjectID = " & _AttachedObjectID
-            ' The @names here, in the INSERT and in AddParameters must stay in step. Adding a
-            ' column means changing all three and the SELECT in InitWithID.
-            command.CommandText = sql
-            If AddParameters(command) = False Then
-                ErrorMessage += "Unable to update AttachedObject." + vbCrLf
-                Return False
-            End If
-            ' execute query; any records affected?
-            If command.ExecuteNonQuery() = 0 Then
-                ErrorMessage += "Unable to update AttachedObject." + vbCrLf
-                Return False
-            End If
-            _dirty = False
-            Return True
+            Using command As SQLiteCommand = _database.CreateCommand
+                command.Connection = _database
+                ' configure the SQLiteCommand Object
+                sql = "UPDATE AttachedObject SET " & _
+                "ScreenplayID = @ScreenplayID," & _
+                "Title = @Title," & _
+                "Description = @Description," & _
+                "TextDescription = @TextDescription," & _
+                "ObjectType = @ObjectType," & _
+                "FileName = @FileName," & _
+                "PositionLeft = @PositionLeft," & _
+                "PositionTop = @PositionTop," & _
+                "PercentageHorizontal = @PercentageHorizontal," & _
+                "PercentageVertical = @PercentageVertical," & _
+                "SizeHeight = @SizeHeight," & _
+                "SizeWidth = @SizeWidth," & _
+                "Color = @Color," & _
+                "CurrentView = @CurrentView," & _
+                "LastFullImageWidth = @LastFullImageWidth, " & _
+                "LastFullImageHeight = @LastFullImageHeight " & _
+                "WHERE AttachedObjectID = " & _AttachedObjectID
+                ' The @names here, in the INSERT and in AddParameters must stay in step. Adding a
+                ' column means changing all three and the SELECT in InitWithID.
+                command.CommandText = sql
+                If AddParameters(command) = False Then
+                    ErrorMessage += "Unable to update AttachedObject." + vbCrLf
+                    Return False
+                End If
+                ' execute query; any records affected?
+                If command.ExecuteNonQuery() = 0 Then
+                    ErrorMessage += "Unable to update AttachedObject." + vbCrLf
+                    Return False
+                End If
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -533,19 +535,20 @@ Public Class AttachedObject
             ' initialize variables
             Dim sql As String = "DELETE FROM AttachedObject WHERE AttachedObjectID = " & _AttachedObjectID.ToString
             ' create new SQLiteCommand
-            Dim command As SQLiteCommand = _database.CreateCommand
-            command.Connection = _database
-            ' configure the SQLiteCommand Object
-            command.CommandText = sql
-            ' execute query; any records affected?
-            If command.ExecuteNonQuery() = 0 Then
-                ErrorMessage += "Unable to delete from AttachedObject." + vbCrLf
-                Return False
-            End If
-            ' With dirty cleared, a following Save returns True without a query. Once a property
-            ' changes, Save finds no row and returns False.
-            _dirty = False
-            Return True
+            Using command As SQLiteCommand = _database.CreateCommand
+                command.Connection = _database
+                ' configure the SQLiteCommand Object
+                command.CommandText = sql
+                ' execute query; any records affected?
+                If command.ExecuteNonQuery() = 0 Then
+                    ErrorMessage += "Unable to delete from AttachedObject." + vbCrLf
+                    Return False
+                End If
+                ' With dirty cleared, a following Save returns True without a query. Once a property
+                ' changes, Save finds no row and returns False.
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try

@@ -133,32 +133,32 @@ Public Class CharacterObject
                 & " WHERE CharacterObjectID = " & ID.ToString
 
         Try
-            Dim command As SQLite.SQLiteCommand = New SQLite.SQLiteCommand(query, _database)
-            Dim dataAdapter As System.Data.SQLite.SQLiteDataAdapter = New System.Data.SQLite.SQLiteDataAdapter
-            Dim dt As New DataTable
+            Using command As SQLite.SQLiteCommand = New SQLite.SQLiteCommand(query, _database), dataAdapter As System.Data.SQLite.SQLiteDataAdapter = New System.Data.SQLite.SQLiteDataAdapter
+                Dim dt As New DataTable
 
-            dataAdapter.SelectCommand = command
-            dataAdapter.Fill(dt)
+                dataAdapter.SelectCommand = command
+                dataAdapter.Fill(dt)
 
-            If dt.Rows.Count = 0 Then
-                ErrorMessage = ErrorMessage & "Record with ID = " & ID.ToString & " doesn't exist in CharacterObject." & vbNewLine
-                Return False
-            End If
+                If dt.Rows.Count = 0 Then
+                    ErrorMessage = ErrorMessage & "Record with ID = " & ID.ToString & " doesn't exist in CharacterObject." & vbNewLine
+                    Return False
+                End If
 
-            Dim dr As DataRow = dt.Rows(0)
+                Dim dr As DataRow = dt.Rows(0)
 
-            ' Fields are assigned directly, so loading does not mark the record dirty.
-            _CharacterID = dr("CharacterID")
-            _AttachedObjectID = dr("AttachedObjectID")
-            _Description = dr("Description")
-            ' The value is converted to Short, so a stored flag outside -32,768 to 32,767 throws
-            ' OverflowException.
-            _PrimaryDisplayFlag = dr("PrimaryDisplayFlag")
+                ' Fields are assigned directly, so loading does not mark the record dirty.
+                _CharacterID = dr("CharacterID")
+                _AttachedObjectID = dr("AttachedObjectID")
+                _Description = dr("Description")
+                ' The value is converted to Short, so a stored flag outside -32,768 to 32,767 throws
+                ' OverflowException.
+                _PrimaryDisplayFlag = dr("PrimaryDisplayFlag")
 
-            ' everything loaded correctly so we can set the dirty flag to false
-            _dirty = False
+                ' everything loaded correctly so we can set the dirty flag to false
+                _dirty = False
 
-            Return True
+                Return True
+            End Using
 
         Catch ex As Exception
 
@@ -175,47 +175,48 @@ Public Class CharacterObject
         ' create the insert command
         Try
 
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
 
-            command.Connection = _database
+                command.Connection = _database
 
-            ' insert the new record and then retrieve the RecordID
-            query = "INSERT INTO CharacterObject" _
-                & " (CharacterID,AttachedObjectID,Description,PrimaryDisplayFlag)" _
-                & " VALUES (@CharacterID,@AttachedObjectID,@Description,@PrimaryDisplayFlag);" _
-                & "SELECT last_insert_rowid() from CharacterObject"
+                ' insert the new record and then retrieve the RecordID
+                query = "INSERT INTO CharacterObject" _
+                    & " (CharacterID,AttachedObjectID,Description,PrimaryDisplayFlag)" _
+                    & " VALUES (@CharacterID,@AttachedObjectID,@Description,@PrimaryDisplayFlag);" _
+                    & "SELECT last_insert_rowid() from CharacterObject"
 
-            ' The INSERT returns no rows, so ExecuteScalar yields the rowid from the SELECT. That
-            ' SELECT repeats it once per table row.
-            command.CommandText = query
+                ' The INSERT returns no rows, so ExecuteScalar yields the rowid from the SELECT. That
+                ' SELECT repeats it once per table row.
+                command.CommandText = query
 
-            If AddParameters(command) = False Then
+                If AddParameters(command) = False Then
 
-                ' command has failed
-                ErrorMessage = ErrorMessage & "Unable to insert the new row in CharacterObject." & vbNewLine
-                Return False
+                    ' command has failed
+                    ErrorMessage = ErrorMessage & "Unable to insert the new row in CharacterObject." & vbNewLine
+                    Return False
 
-            End If
+                End If
 
-            Dim id As Integer
-            ' The 64-bit rowid throws OverflowException here above 2,147,483,647. A result of 0
-            ' below counts as a failed insert.
-            id = command.ExecuteScalar()
+                Dim id As Integer
+                ' The 64-bit rowid throws OverflowException here above 2,147,483,647. A result of 0
+                ' below counts as a failed insert.
+                id = command.ExecuteScalar()
 
-            If id = 0 Then
+                If id = 0 Then
 
-                ' insert failed
-                ErrorMessage = ErrorMessage & "Unable to insert the new row in CharacterObject." & vbNewLine
-                Return False
+                    ' insert failed
+                    ErrorMessage = ErrorMessage & "Unable to insert the new row in CharacterObject." & vbNewLine
+                    Return False
 
-            End If
-            ' set the new CharacterObjectID
-            _CharacterObjectID = id
+                End If
+                ' set the new CharacterObjectID
+                _CharacterObjectID = id
 
-            ' set dirty flag to false now that the record has been inserted
-            _dirty = False
+                ' set dirty flag to false now that the record has been inserted
+                _dirty = False
 
-            Return True
+                Return True
+            End Using
 
         Catch ex As Exception
 
@@ -238,42 +239,43 @@ Public Class CharacterObject
         Try
 
             Dim query As String = String.Empty
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
 
-            command.Connection = _database
+                command.Connection = _database
 
-            query = "UPDATE CharacterObject SET CharacterID = @CharacterID,AttachedObjectID = @AttachedObjectID,Description = @Description, PrimaryDisplayFlag = @PrimaryDisplayFlag" _
-                    & " WHERE CharacterObjectID = " & _CharacterObjectID
+                query = "UPDATE CharacterObject SET CharacterID = @CharacterID,AttachedObjectID = @AttachedObjectID,Description = @Description, PrimaryDisplayFlag = @PrimaryDisplayFlag" _
+                        & " WHERE CharacterObjectID = " & _CharacterObjectID
 
-            command.CommandText = query
+                command.CommandText = query
 
-            ' add the parameters for the update query
-            If AddParameters(command) = False Then
+                ' add the parameters for the update query
+                If AddParameters(command) = False Then
 
-                ' command has failed
-                ErrorMessage = ErrorMessage & "Unable to update CharacterObject." & vbNewLine
-                Return False
+                    ' command has failed
+                    ErrorMessage = ErrorMessage & "Unable to update CharacterObject." & vbNewLine
+                    Return False
 
-            End If
+                End If
 
-            Dim rowCount As Integer
+                Dim rowCount As Integer
 
-            rowCount = command.ExecuteNonQuery()
+                rowCount = command.ExecuteNonQuery()
 
-            ' No row with this CharacterObjectID gives 0 here, and the record stays dirty for a
-            ' later attempt.
-            If rowCount = 0 Then
+                ' No row with this CharacterObjectID gives 0 here, and the record stays dirty for a
+                ' later attempt.
+                If rowCount = 0 Then
 
-                ' update failed
-                ErrorMessage = ErrorMessage & "Unable to update CharacterObject." & vbNewLine
-                Return False
+                    ' update failed
+                    ErrorMessage = ErrorMessage & "Unable to update CharacterObject." & vbNewLine
+                    Return False
 
-            End If
+                End If
 
-            ' set dirty flag to false now that the record has been updated
-            _dirty = False
+                ' set dirty flag to false now that the record has been updated
+                _dirty = False
 
-            Return True
+                Return True
+            End Using
 
         Catch ex As Exception
 
@@ -290,27 +292,28 @@ Public Class CharacterObject
             ' The object keeps its ID after deletion, so a later Save of changes matches no row
             ' and returns False.
             Dim query As String = "DELETE FROM CharacterObject WHERE CharacterObjectID = " & _CharacterObjectID.ToString
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
 
-            command.Connection = _database
+                command.Connection = _database
 
-            ' delete the record
-            command.CommandText = query
-            Dim rowCount As Integer
-            rowCount = command.ExecuteNonQuery()
+                ' delete the record
+                command.CommandText = query
+                Dim rowCount As Integer
+                rowCount = command.ExecuteNonQuery()
 
-            If rowCount = 0 Then
+                If rowCount = 0 Then
 
-                ' delete failed
-                ErrorMessage = ErrorMessage & "Unable to delete from CharacterObject." & vbNewLine
-                Return False
+                    ' delete failed
+                    ErrorMessage = ErrorMessage & "Unable to delete from CharacterObject." & vbNewLine
+                    Return False
 
-            End If
+                End If
 
-            ' set dirty flag to false now that the record has been deleted
-            _dirty = False
+                ' set dirty flag to false now that the record has been deleted
+                _dirty = False
 
-            Return True
+                Return True
+            End Using
 
         Catch ex As Exception
 

@@ -130,29 +130,29 @@ Public Class ColorCode
         _ColorCodeID = ID
         Dim query As String = "SELECT ScreenplayID,Description,RedValue,GreenValue,BlueValue,AlphaValue FROM ColorCode WHERE ColorCodeID = " & ID.ToString
         Try
-            Dim command As New SQLite.SQLiteCommand(query, _database)
-            Dim adapter As New SQLite.SQLiteDataAdapter()
-            Dim dt As New DataTable
-            adapter.SelectCommand = command
-            adapter.Fill(dt)
-            If dt.Rows.Count = 0 Then
-                ' Messages are appended, not replaced, so one string can collect errors from
-                ' several calls.
-                ErrorMessage = ErrorMessage & "Record with ID = " & ID.ToString & " doesn't exist in ColorCode." & vbCrLf
-                Return False
-            End If
-            Dim aRow As DataRow
-            aRow = dt.Rows(0)
-            ' Implicit conversion from the row. A NULL column cannot convert and throws instead of
-            ' returning False.
-            _ScreenplayID = aRow("ScreenplayID")
-            _Description = aRow("Description")
-            _RedValue = aRow("RedValue")
-            _GreenValue = aRow("GreenValue")
-            _BlueValue = aRow("BlueValue")
-            _AlphaValue = aRow("AlphaValue")
-            _dirty = False
-            Return True
+            Using command As New SQLite.SQLiteCommand(query, _database), adapter As New SQLite.SQLiteDataAdapter()
+                Dim dt As New DataTable
+                adapter.SelectCommand = command
+                adapter.Fill(dt)
+                If dt.Rows.Count = 0 Then
+                    ' Messages are appended, not replaced, so one string can collect errors from
+                    ' several calls.
+                    ErrorMessage = ErrorMessage & "Record with ID = " & ID.ToString & " doesn't exist in ColorCode." & vbCrLf
+                    Return False
+                End If
+                Dim aRow As DataRow
+                aRow = dt.Rows(0)
+                ' Implicit conversion from the row. A NULL column cannot convert and throws instead of
+                ' returning False.
+                _ScreenplayID = aRow("ScreenplayID")
+                _Description = aRow("Description")
+                _RedValue = aRow("RedValue")
+                _GreenValue = aRow("GreenValue")
+                _BlueValue = aRow("BlueValue")
+                _AlphaValue = aRow("AlphaValue")
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             ' Database errors are rethrown, so False only means a missing row or a zero count.
             Throw
@@ -163,37 +163,38 @@ Public Class ColorCode
         _database = db
         Dim query As String = String.Empty
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
-            command.Connection = _database
-            query = "INSERT INTO ColorCode ("
-            ' The column list and the value list must agree. Both include the ID only when it is
-            ' above zero, otherwise SQLite picks the key.
-            If _ColorCodeID > 0 Then
-                query = query & "ColorCodeID,"
-            End If
-            query = query & "ScreenplayID,Description,RedValue,GreenValue,BlueValue,AlphaValue)" &
-                " VALUES ("
-            If ColorCodeID > 0 Then
-                query = query & ColorCodeID.ToString & ","
-            End If
-            query = query & "@ScreenplayID,@Description,@RedValue,@GreenValue,@BlueValue,@AlphaValue)" &
-                ";SELECT last_insert_rowid() from ColorCode"
-            command.CommandText = query
-            If AddParameters(command) = False Then
-                ErrorMessage = ErrorMessage & "Unable to insert the new row in ColorCode." & vbCrLf
-                Return False
-            End If
-            ' The rowid comes back as a 64-bit value. The narrowing to Integer throws
-            ' OverflowException past 2147483647.
-            Dim newID As Integer = command.ExecuteScalar
-            ' A returned rowid of 0 is treated as a failed insert.
-            If newID = 0 Then
-                ErrorMessage = ErrorMessage & "Unable to insert the new row in ColorCode." & vbCrLf
-                Return False
-            End If
-            _ColorCodeID = newID
-            _dirty = False
-            Return True
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
+                command.Connection = _database
+                query = "INSERT INTO ColorCode ("
+                ' The column list and the value list must agree. Both include the ID only when it is
+                ' above zero, otherwise SQLite picks the key.
+                If _ColorCodeID > 0 Then
+                    query = query & "ColorCodeID,"
+                End If
+                query = query & "ScreenplayID,Description,RedValue,GreenValue,BlueValue,AlphaValue)" &
+                    " VALUES ("
+                If ColorCodeID > 0 Then
+                    query = query & ColorCodeID.ToString & ","
+                End If
+                query = query & "@ScreenplayID,@Description,@RedValue,@GreenValue,@BlueValue,@AlphaValue)" &
+                    ";SELECT last_insert_rowid() from ColorCode"
+                command.CommandText = query
+                If AddParameters(command) = False Then
+                    ErrorMessage = ErrorMessage & "Unable to insert the new row in ColorCode." & vbCrLf
+                    Return False
+                End If
+                ' The rowid comes back as a 64-bit value. The narrowing to Integer throws
+                ' OverflowException past 2147483647.
+                Dim newID As Integer = command.ExecuteScalar
+                ' A returned rowid of 0 is treated as a failed insert.
+                If newID = 0 Then
+                    ErrorMessage = ErrorMessage & "Unable to insert the new row in ColorCode." & vbCrLf
+                    Return False
+                End If
+                _ColorCodeID = newID
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -208,26 +209,27 @@ Public Class ColorCode
         End If
         Try
             Dim query As String = String.Empty
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
-            command.Connection = _database
-            query = "UPDATE ColorCode SET ScreenplayID = @ScreenplayID,Description = @Description," &
-                "RedValue = @RedValue,GreenValue = @GreenValue,BlueValue = @BlueValue,AlphaValue = @AlphaValue" &
-                " WHERE ColorCodeID = " & _ColorCodeID
-            command.CommandText = query
-            If AddParameters(command) = False Then
-                ErrorMessage = ErrorMessage & "Unable to update ColorCode." & vbCrLf
-                Return False
-            End If
-            Dim count As Integer
-            count = command.ExecuteNonQuery
-            ' Zero rows means no row has this ID. The dirty flag stays set, so a later Save tries
-            ' again.
-            If count = 0 Then
-                ErrorMessage = ErrorMessage & "Unable to update ColorCode." & vbCrLf
-                Return False
-            End If
-            _dirty = False
-            Return True
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
+                command.Connection = _database
+                query = "UPDATE ColorCode SET ScreenplayID = @ScreenplayID,Description = @Description," &
+                    "RedValue = @RedValue,GreenValue = @GreenValue,BlueValue = @BlueValue,AlphaValue = @AlphaValue" &
+                    " WHERE ColorCodeID = " & _ColorCodeID
+                command.CommandText = query
+                If AddParameters(command) = False Then
+                    ErrorMessage = ErrorMessage & "Unable to update ColorCode." & vbCrLf
+                    Return False
+                End If
+                Dim count As Integer
+                count = command.ExecuteNonQuery
+                ' Zero rows means no row has this ID. The dirty flag stays set, so a later Save tries
+                ' again.
+                If count = 0 Then
+                    ErrorMessage = ErrorMessage & "Unable to update ColorCode." & vbCrLf
+                    Return False
+                End If
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -236,19 +238,20 @@ Public Class ColorCode
         Try
             Dim query As String = "DELETE FROM ColorCode WHERE ColorCodeID = "
             query = query & _ColorCodeID.ToString
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
-            command.Connection = _database
-            command.CommandText = query
-            Dim count As Integer
-            count = command.ExecuteNonQuery
-            If count = 0 Then
-                ErrorMessage = ErrorMessage & "Unable to delete from ColorCode." & vbCrLf
-                Return False
-            End If
-            ' The ID is kept after deleting. Clearing the flag means a later Save returns True
-            ' without writing.
-            _dirty = False
-            Return True
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
+                command.Connection = _database
+                command.CommandText = query
+                Dim count As Integer
+                count = command.ExecuteNonQuery
+                If count = 0 Then
+                    ErrorMessage = ErrorMessage & "Unable to delete from ColorCode." & vbCrLf
+                    Return False
+                End If
+                ' The ID is kept after deleting. Clearing the flag means a later Save returns True
+                ' without writing.
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try

@@ -90,29 +90,31 @@ Public Class Logline
       Dim SQLCommand As String
       SQLCommand = "SELECT ScreenplayID,Logline,CurrentLoglineFlag FROM Logline WHERE LoglineID = @LoglineID"
       Try
-         Dim command As New SQLite.SQLiteCommand(SQLCommand, _database)
-         command.Parameters.Add("@LoglineID", DbType.Int32)
-         command.Parameters("@LoglineID").Value = ID
-         Dim adapter As New SQLite.SQLiteDataAdapter
-         Dim DT As New DataTable
-         adapter.SelectCommand = command
-         adapter.Fill(DT)
-         ' A missing row returns False and appends to ErrorMessage, so one string can collect
-         ' messages from several calls. Database errors are rethrown instead.
-         If DT.Rows.Count = 0 Then
-            ' No rows in the table with the passed-in ID
-            ErrorMessage = ErrorMessage & "Record with ID = " & ID.ToString & " doesn't exist in Logline." & vbCrLf
-            Return False
-         Else
-            Dim row As DataRow = DT.Rows(0) ' there should be only one row
-            ' Fields are set directly so that loading does not mark the object dirty. A NULL
-            ' column cannot convert and throws here.
-            _ScreenplayID = row.Item("ScreenplayID")
-            _Logline = row.Item("Logline")
-            _CurrentLoglineFlag = row.Item("CurrentLoglineFlag")
-            _dirty = False
-            Return True
-         End If
+         Using command As New SQLite.SQLiteCommand(SQLCommand, _database)
+            command.Parameters.Add("@LoglineID", DbType.Int32)
+            command.Parameters("@LoglineID").Value = ID
+            Using adapter As New SQLite.SQLiteDataAdapter
+               Dim DT As New DataTable
+               adapter.SelectCommand = command
+               adapter.Fill(DT)
+               ' A missing row returns False and appends to ErrorMessage, so one string can collect
+               ' messages from several calls. Database errors are rethrown instead.
+               If DT.Rows.Count = 0 Then
+                  ' No rows in the table with the passed-in ID
+                  ErrorMessage = ErrorMessage & "Record with ID = " & ID.ToString & " doesn't exist in Logline." & vbCrLf
+                  Return False
+               Else
+                  Dim row As DataRow = DT.Rows(0) ' there should be only one row
+                  ' Fields are set directly so that loading does not mark the object dirty. A NULL
+                  ' column cannot convert and throws here.
+                  _ScreenplayID = row.Item("ScreenplayID")
+                  _Logline = row.Item("Logline")
+                  _CurrentLoglineFlag = row.Item("CurrentLoglineFlag")
+                  _dirty = False
+                  Return True
+               End If
+            End Using
+         End Using
       Catch ex As Exception
          Throw
       End Try
@@ -122,27 +124,28 @@ Public Class Logline
       Dim SQLCommand As String = String.Empty
       Try
          ' Let's do the insert
-         Dim command As SQLite.SQLiteCommand = _database.CreateCommand
-         command.Connection = _database
-         ' The SELECT runs in the same command, so ExecuteScalar returns the new row's ID.
-         ' LoglineID is assigned by the database, not inserted.
-         SQLCommand = "INSERT INTO Logline (ScreenplayID,Logline,CurrentLoglineFlag) " & _
-            "VALUES (@ScreenplayID,@Logline,@CurrentLoglineFlag);SELECT last_insert_rowid() from Logline"
-         command.CommandText = SQLCommand
-         If AddParameters(command) = False Then
-            ErrorMessage = ErrorMessage & "Unable to insert the new row in Logline." & vbCrLf
-            Return False
-         End If
-         ' The Long result converts implicitly, so an ID above Integer.MaxValue throws
-         ' OverflowException.
-         Dim AutoID As Integer = command.ExecuteScalar
-         If AutoID = 0 Then
-            ErrorMessage = ErrorMessage & "Unable to insert the new row in Logline." & vbCrLf
-            Return False
-         End If
-         _LoglineID = AutoID
-         _dirty = False
-         Return True
+         Using command As SQLite.SQLiteCommand = _database.CreateCommand
+            command.Connection = _database
+            ' The SELECT runs in the same command, so ExecuteScalar returns the new row's ID.
+            ' LoglineID is assigned by the database, not inserted.
+            SQLCommand = "INSERT INTO Logline (ScreenplayID,Logline,CurrentLoglineFlag) " & _
+               "VALUES (@ScreenplayID,@Logline,@CurrentLoglineFlag);SELECT last_insert_rowid() from Logline"
+            command.CommandText = SQLCommand
+            If AddParameters(command) = False Then
+               ErrorMessage = ErrorMessage & "Unable to insert the new row in Logline." & vbCrLf
+               Return False
+            End If
+            ' The Long result converts implicitly, so an ID above Integer.MaxValue throws
+            ' OverflowException.
+            Dim AutoID As Integer = command.ExecuteScalar
+            If AutoID = 0 Then
+               ErrorMessage = ErrorMessage & "Unable to insert the new row in Logline." & vbCrLf
+               Return False
+            End If
+            _LoglineID = AutoID
+            _dirty = False
+            Return True
+         End Using
       Catch ex As Exception
          Throw
       End Try
@@ -153,30 +156,31 @@ Public Class Logline
       If _dirty = False Then Return True
       Try
          Dim SQLCommand As String = String.Empty
-         Dim command As SQLite.SQLiteCommand = _database.CreateCommand
-         command.Connection = _database
-         SQLCommand = "UPDATE Logline "
-         SQLCommand = SQLCommand & "SET ScreenplayID = @ScreenplayID,Logline = @Logline,CurrentLoglineFlag = @CurrentLoglineFlag "
-         SQLCommand = SQLCommand & "WHERE LoglineID = @LoglineID"
-         command.CommandText = SQLCommand
-         ' The UPDATE is keyed on the current LoglineID, so changing that property first redirects
-         ' the write to the row with the new ID.
-         command.Parameters.Add("@LoglineID", DbType.Int32)
-         command.Parameters("@LoglineID").Value = _LoglineID
-         If AddParameters(command) = False Then
-            ErrorMessage = ErrorMessage & "Unable to update Logline." & vbCrLf
-            Return False
-         End If
-         ' Let's do the update
-         Dim RowCount As Integer
-         RowCount = command.ExecuteNonQuery()
-         ' Zero rows means no record has this ID.
-         If RowCount = 0 Then
-            ErrorMessage = ErrorMessage & "Unable to update Logline." & vbCrLf
-            Return False
-         End If
-         _dirty = False
-         Return True
+         Using command As SQLite.SQLiteCommand = _database.CreateCommand
+            command.Connection = _database
+            SQLCommand = "UPDATE Logline "
+            SQLCommand = SQLCommand & "SET ScreenplayID = @ScreenplayID,Logline = @Logline,CurrentLoglineFlag = @CurrentLoglineFlag "
+            SQLCommand = SQLCommand & "WHERE LoglineID = @LoglineID"
+            command.CommandText = SQLCommand
+            ' The UPDATE is keyed on the current LoglineID, so changing that property first redirects
+            ' the write to the row with the new ID.
+            command.Parameters.Add("@LoglineID", DbType.Int32)
+            command.Parameters("@LoglineID").Value = _LoglineID
+            If AddParameters(command) = False Then
+               ErrorMessage = ErrorMessage & "Unable to update Logline." & vbCrLf
+               Return False
+            End If
+            ' Let's do the update
+            Dim RowCount As Integer
+            RowCount = command.ExecuteNonQuery()
+            ' Zero rows means no record has this ID.
+            If RowCount = 0 Then
+               ErrorMessage = ErrorMessage & "Unable to update Logline." & vbCrLf
+               Return False
+            End If
+            _dirty = False
+            Return True
+         End Using
       Catch ex As Exception
          Throw
       End Try
@@ -186,22 +190,22 @@ Public Class Logline
          ' Let's do the delete
          Dim SQLCommand As String
          SQLCommand = "DELETE FROM Logline WHERE LoglineID = @LoglineID"
-         Dim command As SQLite.SQLiteCommand
-         command = _database.CreateCommand
-         command.Connection = _database
-         command.CommandText = SQLCommand
-         command.Parameters.Add("@LoglineID", DbType.Int32)
-         command.Parameters("@LoglineID").Value = _LoglineID
-         Dim RowCount As Integer
-         RowCount = command.ExecuteNonQuery()
-         If RowCount = 0 Then
-            ErrorMessage = ErrorMessage & "Unable to delete from Logline." & vbCrLf
-            Return False
-         End If
-         ' The ID is left unchanged, and clearing dirty makes a later Save do nothing until a
-         ' property changes.
-         _dirty = False
-         Return True
+         Using command As SQLite.SQLiteCommand = _database.CreateCommand
+            command.Connection = _database
+            command.CommandText = SQLCommand
+            command.Parameters.Add("@LoglineID", DbType.Int32)
+            command.Parameters("@LoglineID").Value = _LoglineID
+            Dim RowCount As Integer
+            RowCount = command.ExecuteNonQuery()
+            If RowCount = 0 Then
+               ErrorMessage = ErrorMessage & "Unable to delete from Logline." & vbCrLf
+               Return False
+            End If
+            ' The ID is left unchanged, and clearing dirty makes a later Save do nothing until a
+            ' property changes.
+            _dirty = False
+            Return True
+         End Using
       Catch ex As Exception
          Throw
       End Try

@@ -104,28 +104,28 @@ Public Class SceneCardCharacter
         Dim sql As String = "SELECT SceneCardID,CharacterID,Description FROM SceneCardCharacter WHERE SceneCardCharacterID = " + ID.ToString()
 
         Try
-            Dim command As New SQLite.SQLiteCommand(sql, _database)
-            Dim dataAdapter As New SQLite.SQLiteDataAdapter()
-            Dim dataTable As New DataTable()
+            Using command As New SQLite.SQLiteCommand(sql, _database), dataAdapter As New SQLite.SQLiteDataAdapter()
+                Dim dataTable As New DataTable()
 
-            dataAdapter.SelectCommand = command
-            dataAdapter.Fill(dataTable)
+                dataAdapter.SelectCommand = command
+                dataAdapter.Fill(dataTable)
 
-            If dataTable.Rows.Count = 0 Then
-                ErrorMessage += "Record with ID = " + ID.ToString() + " doesn't exist in SceneCardCharacter." + vbCrLf
-                Return False
-            End If
+                If dataTable.Rows.Count = 0 Then
+                    ErrorMessage += "Record with ID = " + ID.ToString() + " doesn't exist in SceneCardCharacter." + vbCrLf
+                    Return False
+                End If
 
-            Dim row As DataRow = dataTable.Rows(0)
+                Dim row As DataRow = dataTable.Rows(0)
 
-            ' A NULL in any column fails these implicit conversions and throws to the caller,
-            ' since every catch here only rethrows.
-            _SceneCardID = row("SceneCardID")
-            _CharacterID = row("CharacterID")
-            _Description = row("Description")
+                ' A NULL in any column fails these implicit conversions and throws to the caller,
+                ' since every catch here only rethrows.
+                _SceneCardID = row("SceneCardID")
+                _CharacterID = row("CharacterID")
+                _Description = row("Description")
 
-            _dirty = False
-            Return True
+                _dirty = False
+                Return True
+            End Using
 
         Catch ex As Exception
             Throw
@@ -143,32 +143,33 @@ Public Class SceneCardCharacter
 
         Dim sql As String = String.Empty
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-            command.Connection = _database
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                command.Connection = _database
 
-            ' This SELECT returns one identical row per table row. ExecuteScalar keeps the first.
-            sql = "INSERT INTO SceneCardCharacter (SceneCardID,CharacterID,Description) VALUES (@SceneCardID,@CharacterID,@Description);" +
-                    "SELECT last_insert_rowid() from SceneCardCharacter"
-            command.CommandText = sql
+                ' This SELECT returns one identical row per table row. ExecuteScalar keeps the first.
+                sql = "INSERT INTO SceneCardCharacter (SceneCardID,CharacterID,Description) VALUES (@SceneCardID,@CharacterID,@Description);" +
+                        "SELECT last_insert_rowid() from SceneCardCharacter"
+                command.CommandText = sql
 
-            If Not AddParameters(command) Then
-                ErrorMessage += "Unable to insert the new row in SceneCardCharacter." + vbCrLf
-                Return False
-            End If
+                If Not AddParameters(command) Then
+                    ErrorMessage += "Unable to insert the new row in SceneCardCharacter." + vbCrLf
+                    Return False
+                End If
 
-            ' The rowid arrives as a 64-bit value. One above 2,147,483,647 overflows this Integer
-            ' and throws.
-            Dim NewSceneCardCharacterID As Integer = command.ExecuteScalar()
+                ' The rowid arrives as a 64-bit value. One above 2,147,483,647 overflows this Integer
+                ' and throws.
+                Dim NewSceneCardCharacterID As Integer = command.ExecuteScalar()
 
-            If NewSceneCardCharacterID = 0 Then
-                ErrorMessage += "Unable to insert the new row in SceneCardCharacter." + vbCrLf
-                Return False
-            End If
+                If NewSceneCardCharacterID = 0 Then
+                    ErrorMessage += "Unable to insert the new row in SceneCardCharacter." + vbCrLf
+                    Return False
+                End If
 
-            _SceneCardCharacterID = NewSceneCardCharacterID
-            _dirty = False
+                _SceneCardCharacterID = NewSceneCardCharacterID
+                _dirty = False
 
-            Return True
+                Return True
+            End Using
 
         Catch ex As Exception
             Throw
@@ -185,33 +186,34 @@ Public Class SceneCardCharacter
 
         Try
             Dim sql As String = String.Empty
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-            command.Connection = _database
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                command.Connection = _database
 
-            sql = "UPDATE SceneCardCharacter SET " +
-                  "SceneCardID = @SceneCardID," +
-                  "CharacterID = @CharacterID, " +
-                  "Description = @Description " +
-                  "WHERE SceneCardCharacterID = " + CStr(_SceneCardCharacterID)
+                sql = "UPDATE SceneCardCharacter SET " +
+                      "SceneCardID = @SceneCardID," +
+                      "CharacterID = @CharacterID, " +
+                      "Description = @Description " +
+                      "WHERE SceneCardCharacterID = " + CStr(_SceneCardCharacterID)
 
 
-            command.CommandText = sql
-            If Not AddParameters(command) Then
-                ErrorMessage += "Unable to update SceneCardCharacter." + vbCrLf
-                Return False
-            End If
+                command.CommandText = sql
+                If Not AddParameters(command) Then
+                    ErrorMessage += "Unable to update SceneCardCharacter." + vbCrLf
+                    Return False
+                End If
 
-            Dim Result = command.ExecuteNonQuery()
+                Dim Result = command.ExecuteNonQuery()
 
-            ' A count of 0 means no row has this ID, for example when the object was never
-            ' inserted and its ID is still 0. The object then stays dirty.
-            If Result = 0 Then
-                ErrorMessage += "Unable to update SceneCardCharacter." + vbCrLf
-                Return False
-            Else
-                _dirty = False
-                Return True
-            End If
+                ' A count of 0 means no row has this ID, for example when the object was never
+                ' inserted and its ID is still 0. The object then stays dirty.
+                If Result = 0 Then
+                    ErrorMessage += "Unable to update SceneCardCharacter." + vbCrLf
+                    Return False
+                Else
+                    _dirty = False
+                    Return True
+                End If
+            End Using
 
         Catch ex As Exception
             Throw
@@ -226,19 +228,20 @@ Public Class SceneCardCharacter
 
         Dim sql = "DELETE FROM SceneCardCharacter WHERE SceneCardCharacterID = " + _SceneCardCharacterID.ToString()
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-            command.Connection = _database
-            command.CommandText = sql
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                command.Connection = _database
+                command.CommandText = sql
 
-            Dim Result = command.ExecuteNonQuery()
+                Dim Result = command.ExecuteNonQuery()
 
-            If Result = 0 Then
-                ErrorMessage += "Unable to delete from SceneCardCharacter." + vbCrLf
-                Return False
-            Else
-                _dirty = False
-                Return True
-            End If
+                If Result = 0 Then
+                    ErrorMessage += "Unable to delete from SceneCardCharacter." + vbCrLf
+                    Return False
+                Else
+                    _dirty = False
+                    Return True
+                End If
+            End Using
 
         Catch ex As Exception
             Throw

@@ -142,28 +142,29 @@ Public Class SceneCardObject
         Dim sql As String = String.Empty
         Try
             ' create a new SQLiteCommand
-            Dim command As SQLiteCommand = _database.CreateCommand
-            command.Connection = _database
-            ' command text for an insert
-            sql = "INSERT INTO SceneCardObject (SceneCardID,AttachedObjectID,Description,PrimaryDisplayFlag) VALUES (@SceneCardID,@AttachedObjectID,@Description,@PrimaryDisplayFlag);SELECT last_insert_rowid() from SceneCardObject"
-            ' last_insert_rowid() is repeated once per table row and ExecuteScalar keeps the
-            ' first. Automatic rowids start at 1, so 0 below means a failed insert.
-            command.CommandText = sql
-            ' add parameters
-            If AddParameters(command) = False Then
-                ErrorMessage += "Unable to insert the new row in SceneCardObject." + vbCrLf
-                Return False
-            End If
-            ' execute the query and get back the key
-            Dim key As Integer = CType(command.ExecuteScalar, Integer)
-            If key = 0 Then
-                ErrorMessage += "Unable to insert the new row in SceneCardObject." + vbCrLf
-                Return False
-            End If
-            ' set class level ID property
-            _SceneCardObjectID = key
-            _dirty = False
-            Return True
+            Using command As SQLiteCommand = _database.CreateCommand
+                command.Connection = _database
+                ' command text for an insert
+                sql = "INSERT INTO SceneCardObject (SceneCardID,AttachedObjectID,Description,PrimaryDisplayFlag) VALUES (@SceneCardID,@AttachedObjectID,@Description,@PrimaryDisplayFlag);SELECT last_insert_rowid() from SceneCardObject"
+                ' last_insert_rowid() is repeated once per table row and ExecuteScalar keeps the
+                ' first. Automatic rowids start at 1, so 0 below means a failed insert.
+                command.CommandText = sql
+                ' add parameters
+                If AddParameters(command) = False Then
+                    ErrorMessage += "Unable to insert the new row in SceneCardObject." + vbCrLf
+                    Return False
+                End If
+                ' execute the query and get back the key
+                Dim key As Integer = CType(command.ExecuteScalar, Integer)
+                If key = 0 Then
+                    ErrorMessage += "Unable to insert the new row in SceneCardObject." + vbCrLf
+                    Return False
+                End If
+                ' set class level ID property
+                _SceneCardObjectID = key
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -181,22 +182,23 @@ Public Class SceneCardObject
             ' initialize variables
             Dim sql As String = String.Empty
             ' create new SQLiteCommand
-            Dim command As SQLiteCommand = _database.CreateCommand
-            command.Connection = _database
-            ' configure the SQLiteCommand Object
-            sql = "UPDATE SceneCardObject SET SceneCardID = @SceneCardID,AttachedObjectID = @AttachedObjectID,Description = @Description,PrimaryDisplayFlag = @PrimaryDisplayFlag WHERE SceneCardObjectID = " & _SceneCardObjectID
-            command.CommandText = sql
-            If AddParameters(command) = False Then
-                ErrorMessage += "Unable to update SceneCardObject." + vbCrLf
-                Return False
-            End If
-            ' execute query; any records affected?
-            If command.ExecuteNonQuery() = 0 Then
-                ErrorMessage += "Unable to update SceneCardObject." + vbCrLf
-                Return False
-            End If
-            _dirty = False
-            Return True
+            Using command As SQLiteCommand = _database.CreateCommand
+                command.Connection = _database
+                ' configure the SQLiteCommand Object
+                sql = "UPDATE SceneCardObject SET SceneCardID = @SceneCardID,AttachedObjectID = @AttachedObjectID,Description = @Description,PrimaryDisplayFlag = @PrimaryDisplayFlag WHERE SceneCardObjectID = " & _SceneCardObjectID
+                command.CommandText = sql
+                If AddParameters(command) = False Then
+                    ErrorMessage += "Unable to update SceneCardObject." + vbCrLf
+                    Return False
+                End If
+                ' execute query; any records affected?
+                If command.ExecuteNonQuery() = 0 Then
+                    ErrorMessage += "Unable to update SceneCardObject." + vbCrLf
+                    Return False
+                End If
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -210,17 +212,18 @@ Public Class SceneCardObject
             ' initialize variables
             Dim sql As String = "DELETE FROM SceneCardObject WHERE SceneCardObjectID = " & _SceneCardObjectID.ToString
             ' create new SQLiteCommand
-            Dim command As SQLiteCommand = _database.CreateCommand
-            command.Connection = _database
-            ' configure the SQLiteCommand Object
-            command.CommandText = sql
-            ' execute query; any records affected?
-            If command.ExecuteNonQuery() = 0 Then
-                ErrorMessage += "Unable to delete from SceneCardObject." + vbCrLf
-                Return False
-            End If
-            _dirty = False
-            Return True
+            Using command As SQLiteCommand = _database.CreateCommand
+                command.Connection = _database
+                ' configure the SQLiteCommand Object
+                command.CommandText = sql
+                ' execute query; any records affected?
+                If command.ExecuteNonQuery() = 0 Then
+                    ErrorMessage += "Unable to delete from SceneCardObject." + vbCrLf
+                    Return False
+                End If
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try

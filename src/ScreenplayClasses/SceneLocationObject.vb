@@ -165,30 +165,30 @@ Namespace ScreenplayClasses
                                  "WHERE SceneLocationObjectID = " & ID.ToString
 
             Try
-                Dim command As New SQLite.SQLiteCommand(sql, _database)
-                Dim adapter As New SQLite.SQLiteDataAdapter With {
+                Using command As New SQLite.SQLiteCommand(sql, _database), adapter As New SQLite.SQLiteDataAdapter With {
                     .SelectCommand = command
                 }
-                Dim datatable As New DataTable
+                    Dim datatable As New DataTable
 
-                adapter.Fill(datatable)
+                    adapter.Fill(datatable)
 
-                If datatable.Rows.Count = 0 Then
-                    ErrorMessage &= "Record with ID = " & ID.ToString() & " doesn't exist in SceneLocationObject." & vbCrLf
-                    Return False
-                End If
+                    If datatable.Rows.Count = 0 Then
+                        ErrorMessage &= "Record with ID = " & ID.ToString() & " doesn't exist in SceneLocationObject." & vbCrLf
+                        Return False
+                    End If
 
-                Dim r As DataRow = datatable.Rows(0)
+                    Dim r As DataRow = datatable.Rows(0)
 
-                ' CType throws InvalidCastException on a NULL column and OverflowException when
-                ' PrimaryDisplayFlag is outside -32768 to 32767.
-                _SceneLocationID = CType(r("SceneLocationID"), Integer)
-                _AttachedObjectID = CType(r("AttachedObjectID"), Integer)
-                _Description = CType(r("Description"), String)
-                _PrimaryDisplayFlag = CType(r("PrimaryDisplayFlag"), Int16)
-                _dirty = False
+                    ' CType throws InvalidCastException on a NULL column and OverflowException when
+                    ' PrimaryDisplayFlag is outside -32768 to 32767.
+                    _SceneLocationID = CType(r("SceneLocationID"), Integer)
+                    _AttachedObjectID = CType(r("AttachedObjectID"), Integer)
+                    _Description = CType(r("Description"), String)
+                    _PrimaryDisplayFlag = CType(r("PrimaryDisplayFlag"), Int16)
+                    _dirty = False
 
-                Return True
+                    Return True
+                End Using
 
             Catch ex As Exception
 
@@ -204,32 +204,33 @@ Namespace ScreenplayClasses
             Dim sql As String = String.Empty
 
             Try
-                Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-                command.Connection = _database
+                Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                    command.Connection = _database
 
-                ' SQLite assigns SceneLocationObjectID. The trailing SELECT in the same command
-                ' returns last_insert_rowid() for this connection.
-                sql = "INSERT INTO SceneLocationObject (SceneLocationID,AttachedObjectID,Description,PrimaryDisplayFlag) " & _
-                       "VALUES (@SceneLocationID,@AttachedObjectID,@Description,@PrimaryDisplayFlag)" & _
-                       ";SELECT last_insert_rowid() from SceneLocationObject"
+                    ' SQLite assigns SceneLocationObjectID. The trailing SELECT in the same command
+                    ' returns last_insert_rowid() for this connection.
+                    sql = "INSERT INTO SceneLocationObject (SceneLocationID,AttachedObjectID,Description,PrimaryDisplayFlag) " & _
+                           "VALUES (@SceneLocationID,@AttachedObjectID,@Description,@PrimaryDisplayFlag)" & _
+                           ";SELECT last_insert_rowid() from SceneLocationObject"
 
-                command.CommandText = sql
-                If AddParameters(command) = False Then
-                    ErrorMessage &= "Unable to insert the new row in SceneLocationObject." & vbCrLf
-                    Return False
-                End If
+                    command.CommandText = sql
+                    If AddParameters(command) = False Then
+                        ErrorMessage &= "Unable to insert the new row in SceneLocationObject." & vbCrLf
+                        Return False
+                    End If
 
-                ' A key above 2,147,483,647 throws OverflowException here, and a key of 0 is
-                ' treated as a failed insert.
-                Dim IDX As Integer = CType(command.ExecuteScalar, Integer)
-                If IDX = 0 Then
-                    ErrorMessage &= "Unable to insert the new row in SceneLocationObject." & vbCrLf
-                    Return False
-                End If
+                    ' A key above 2,147,483,647 throws OverflowException here, and a key of 0 is
+                    ' treated as a failed insert.
+                    Dim IDX As Integer = CType(command.ExecuteScalar, Integer)
+                    If IDX = 0 Then
+                        ErrorMessage &= "Unable to insert the new row in SceneLocationObject." & vbCrLf
+                        Return False
+                    End If
 
-                _SceneLocationObjectID = IDX
-                _dirty = False
-                Return True
+                    _SceneLocationObjectID = IDX
+                    _dirty = False
+                    Return True
+                End Using
 
             Catch ex As Exception
 
@@ -246,30 +247,31 @@ Namespace ScreenplayClasses
 
             Try
                 Dim sql As String = String.Empty
-                Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-                command.Connection = _database
+                Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                    command.Connection = _database
 
-                ' The key is concatenated rather than passed as a parameter, so the same
-                ' AddParameters set serves both this UPDATE and the INSERT.
-                sql = "UPDATE SceneLocationObject SET SceneLocationID = @SceneLocationID,AttachedObjectID = @AttachedObjectID,Description = @Description,PrimaryDisplayFlag = @PrimaryDisplayFlag " & _
-                       "WHERE SceneLocationObjectID = " & _SceneLocationObjectID
+                    ' The key is concatenated rather than passed as a parameter, so the same
+                    ' AddParameters set serves both this UPDATE and the INSERT.
+                    sql = "UPDATE SceneLocationObject SET SceneLocationID = @SceneLocationID,AttachedObjectID = @AttachedObjectID,Description = @Description,PrimaryDisplayFlag = @PrimaryDisplayFlag " & _
+                           "WHERE SceneLocationObjectID = " & _SceneLocationObjectID
 
-                command.CommandText = sql
-                If AddParameters(command) = False Then
-                    ErrorMessage &= "Unable to update SceneLocationObject." & vbCrLf
-                    Return False
-                End If
+                    command.CommandText = sql
+                    If AddParameters(command) = False Then
+                        ErrorMessage &= "Unable to update SceneLocationObject." & vbCrLf
+                        Return False
+                    End If
 
-                Dim n As Integer = command.ExecuteNonQuery
-                ' Zero rows means no object has this ID, for example one still at 0, and the
-                ' object stays dirty.
-                If n = 0 Then
-                    ErrorMessage &= "Unable to update SceneLocationObject." & vbCrLf
-                    Return False
-                End If
+                    Dim n As Integer = command.ExecuteNonQuery
+                    ' Zero rows means no object has this ID, for example one still at 0, and the
+                    ' object stays dirty.
+                    If n = 0 Then
+                        ErrorMessage &= "Unable to update SceneLocationObject." & vbCrLf
+                        Return False
+                    End If
 
-                _dirty = False
-                Return True
+                    _dirty = False
+                    Return True
+                End Using
 
             Catch ex As Exception
                 Throw
@@ -281,20 +283,21 @@ Namespace ScreenplayClasses
 
             Try
                 Dim sql As String = "DELETE FROM SceneLocationObject WHERE SceneLocationObjectID = " & _SceneLocationObjectID.ToString
-                Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-                command.Connection = _database
-                command.CommandText = sql
+                Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                    command.Connection = _database
+                    command.CommandText = sql
 
-                Dim n As Integer = command.ExecuteNonQuery
-                If n = 0 Then
-                    ErrorMessage &= "Unable to delete from SceneLocationObject." & vbCrLf
-                    Return False
-                End If
+                    Dim n As Integer = command.ExecuteNonQuery
+                    If n = 0 Then
+                        ErrorMessage &= "Unable to delete from SceneLocationObject." & vbCrLf
+                        Return False
+                    End If
 
-                ' The fields and ID remain after the row is gone. With Dirty cleared, a later Save
-                ' returns True without writing.
-                _dirty = False
-                Return True
+                    ' The fields and ID remain after the row is gone. With Dirty cleared, a later Save
+                    ' returns True without writing.
+                    _dirty = False
+                    Return True
+                End Using
 
             Catch ex As Exception
                 Throw

@@ -86,26 +86,26 @@ Public Class ScenePayoff
         Dim sql As String = "SELECT SceneCardID,ScenePayoff FROM ScenePayoff WHERE ScenePayoffID = " + ID.ToString()
 
         Try
-            Dim command As New SQLite.SQLiteCommand(sql, _database)
-            Dim dataAdapter As New SQLite.SQLiteDataAdapter()
-            Dim dataTable As New DataTable()
+            Using command As New SQLite.SQLiteCommand(sql, _database), dataAdapter As New SQLite.SQLiteDataAdapter()
+                Dim dataTable As New DataTable()
 
-            dataAdapter.SelectCommand = command
-            dataAdapter.Fill(dataTable)
+                dataAdapter.SelectCommand = command
+                dataAdapter.Fill(dataTable)
 
-            If dataTable.Rows.Count = 0 Then
-                ErrorMessage += "Record with ID = " + ID.ToString() + " doesn't exist in ScenePayoff." + vbCrLf
-                Return False
-            End If
+                If dataTable.Rows.Count = 0 Then
+                    ErrorMessage += "Record with ID = " + ID.ToString() + " doesn't exist in ScenePayoff." + vbCrLf
+                    Return False
+                End If
 
-            Dim row As DataRow = dataTable.Rows(0)
+                Dim row As DataRow = dataTable.Rows(0)
 
-            ' A NULL column value cannot convert here and throws to the caller.
-            _SceneCardID = row("SceneCardID")
-            _ScenePayoff = row("ScenePayoff")
+                ' A NULL column value cannot convert here and throws to the caller.
+                _SceneCardID = row("SceneCardID")
+                _ScenePayoff = row("ScenePayoff")
 
-            _dirty = False
-            Return True
+                _dirty = False
+                Return True
+            End Using
 
         Catch ex As Exception
             Throw
@@ -122,31 +122,32 @@ Public Class ScenePayoff
 
         Dim sql As String = String.Empty
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-            command.Connection = _database
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                command.Connection = _database
 
-            sql = "INSERT INTO ScenePayoff (SceneCardID,ScenePayoff) VALUES (@SceneCardID,@ScenePayoff);" +
-                     "SELECT last_insert_rowid() from ScenePayoff"
-            command.CommandText = sql
+                sql = "INSERT INTO ScenePayoff (SceneCardID,ScenePayoff) VALUES (@SceneCardID,@ScenePayoff);" +
+                         "SELECT last_insert_rowid() from ScenePayoff"
+                command.CommandText = sql
 
-            If Not AddParameters(command) Then
-                ErrorMessage += "Unable to insert the new row in ScenePayoff." + vbCrLf
-                Return False
-            End If
+                If Not AddParameters(command) Then
+                    ErrorMessage += "Unable to insert the new row in ScenePayoff." + vbCrLf
+                    Return False
+                End If
 
-            ' The SELECT yields one identical row per table row, and ExecuteScalar keeps the
-            ' first. A rowid beyond the Integer range overflows and throws.
-            Dim NewScenePayoffID As Integer = command.ExecuteScalar()
+                ' The SELECT yields one identical row per table row, and ExecuteScalar keeps the
+                ' first. A rowid beyond the Integer range overflows and throws.
+                Dim NewScenePayoffID As Integer = command.ExecuteScalar()
 
-            If NewScenePayoffID = 0 Then
-                ErrorMessage += "Unable to insert the new row in ScenePayoff." + vbCrLf
-                Return False
-            End If
+                If NewScenePayoffID = 0 Then
+                    ErrorMessage += "Unable to insert the new row in ScenePayoff." + vbCrLf
+                    Return False
+                End If
 
-            _ScenePayoffID = NewScenePayoffID
-            _dirty = False
+                _ScenePayoffID = NewScenePayoffID
+                _dirty = False
 
-            Return True
+                Return True
+            End Using
 
         Catch ex As Exception
             Throw
@@ -166,26 +167,27 @@ Public Class ScenePayoff
         Dim sql As String = String.Empty
 
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-            command.Connection = _database
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                command.Connection = _database
 
-            sql = "INSERT INTO ScenePayoff (ScenePayoffID,SceneCardID,ScenePayoff)" +
-                  " VALUES (" + CStr(PayoffID) + ",@SceneCardID,@ScenePayoff)"
-            command.CommandText = sql
+                sql = "INSERT INTO ScenePayoff (ScenePayoffID,SceneCardID,ScenePayoff)" +
+                      " VALUES (" + CStr(PayoffID) + ",@SceneCardID,@ScenePayoff)"
+                command.CommandText = sql
 
-            If Not AddParameters(command) Then
-                ErrorMessage += "Unable to insert the new row in ScenePayoff." + vbCrLf
-                Return False
-            End If
+                If Not AddParameters(command) Then
+                    ErrorMessage += "Unable to insert the new row in ScenePayoff." + vbCrLf
+                    Return False
+                End If
 
-            If command.ExecuteNonQuery() = 0 Then
-                ErrorMessage += "Unable to insert the new row in ScenePayoff." + vbCrLf
-                Return False
-            End If
+                If command.ExecuteNonQuery() = 0 Then
+                    ErrorMessage += "Unable to insert the new row in ScenePayoff." + vbCrLf
+                    Return False
+                End If
 
-            _dirty = False
+                _dirty = False
 
-            Return True
+                Return True
+            End Using
 
         Catch ex As Exception
             Throw
@@ -202,30 +204,31 @@ Public Class ScenePayoff
 
         Try
             Dim sql As String = String.Empty
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-            command.Connection = _database
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                command.Connection = _database
 
-            sql = "UPDATE ScenePayoff SET " +
-                  "SceneCardID = @SceneCardID," +
-                  "ScenePayoff = @ScenePayoff" +
-                  " WHERE ScenePayoffID = " + CStr(_ScenePayoffID)
+                sql = "UPDATE ScenePayoff SET " +
+                      "SceneCardID = @SceneCardID," +
+                      "ScenePayoff = @ScenePayoff" +
+                      " WHERE ScenePayoffID = " + CStr(_ScenePayoffID)
 
-            command.CommandText = sql
-            If Not AddParameters(command) Then
-                ErrorMessage += "Unable to update ScenePayoff." + vbCrLf
-                Return False
-            End If
+                command.CommandText = sql
+                If Not AddParameters(command) Then
+                    ErrorMessage += "Unable to update ScenePayoff." + vbCrLf
+                    Return False
+                End If
 
-            Dim Result = command.ExecuteNonQuery()
+                Dim Result = command.ExecuteNonQuery()
 
-            ' A count of 0 means no row has this ID, and the object stays dirty.
-            If Result = 0 Then
-                ErrorMessage += "Unable to update ScenePayoff." + vbCrLf
-                Return False
-            Else
-                _dirty = False
-                Return True
-            End If
+                ' A count of 0 means no row has this ID, and the object stays dirty.
+                If Result = 0 Then
+                    ErrorMessage += "Unable to update ScenePayoff." + vbCrLf
+                    Return False
+                Else
+                    _dirty = False
+                    Return True
+                End If
+            End Using
 
         Catch ex As Exception
             Throw
@@ -241,19 +244,20 @@ Public Class ScenePayoff
 
         Dim sql = "DELETE FROM ScenePayoff WHERE ScenePayoffID = " + _ScenePayoffID.ToString()
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-            command.Connection = _database
-            command.CommandText = sql
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                command.Connection = _database
+                command.CommandText = sql
 
-            Dim Result = command.ExecuteNonQuery()
+                Dim Result = command.ExecuteNonQuery()
 
-            If Result = 0 Then
-                ErrorMessage += "Unable to delete from ScenePayoff." + vbCrLf
-                Return False
-            Else
-                _dirty = False
-                Return True
-            End If
+                If Result = 0 Then
+                    ErrorMessage += "Unable to delete from ScenePayoff." + vbCrLf
+                    Return False
+                Else
+                    _dirty = False
+                    Return True
+                End If
+            End Using
 
         Catch ex As Exception
             Throw

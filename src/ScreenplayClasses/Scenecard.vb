@@ -596,50 +596,50 @@ Public Class SceneCard
 
       Dim sql As String = String.Empty
       Try
-         Dim command As SQLiteCommand
-         command = _database.CreateCommand
-         command.Connection = _database
+         Using command As SQLiteCommand = _database.CreateCommand
+            command.Connection = _database
 
-         ' The trailing SELECT returns last_insert_rowid() once for every row in SceneCard.
-         ' ExecuteScalar reads only the first, and the table is never empty right after the
-         ' insert.
-         sql = "INSERT INTO SceneCard " +
-               "(ScreenplayID,Heading,SceneLocationID,Description," +
-               "Notes,Script,EmotionalChange,EmotionalChangeType," +
-               "Conflict,BeatCardNumber,PageNumber," +
-               "PositionLeft,PositionTop,PercentageHorizontal," +
-               "PercentageVertical,OnBoard,SortOrder," +
-               "StartDateTime,EndDateTime," +
-               "ColorLegend1ID,ColorLegend2ID,ColorLegend3ID," +
-               "ColorLegend4ID,ColorLegend5ID,ColorLegend6ID,SceneNumber,CurrentBeatSection)" +
-               " VALUES (@ScreenplayID,@Heading,@SceneLocationID," +
-               "@Description,@Notes,@Script,@EmotionalChange," +
-               "@EmotionalChangeType,@Conflict,@BeatCardNumber," +
-               "@PageNumber,@PositionLeft,@PositionTop,@PercentageHorizontal," +
-               "@PercentageVertical,@OnBoard,@SortOrder," +
-               "@StartDateTime,@EndDateTime," +
-               "@ColorLegend1ID,@ColorLegend2ID,@ColorLegend3ID," +
-               "@ColorLegend4ID,@ColorLegend5ID,@ColorLegend6ID,@SceneNumber,@CurrentBeatSection);" +
-               "SELECT last_insert_rowid() from SceneCard"
-         command.CommandText = sql
+            ' The trailing SELECT returns last_insert_rowid() once for every row in SceneCard.
+            ' ExecuteScalar reads only the first, and the table is never empty right after the
+            ' insert.
+            sql = "INSERT INTO SceneCard " +
+                  "(ScreenplayID,Heading,SceneLocationID,Description," +
+                  "Notes,Script,EmotionalChange,EmotionalChangeType," +
+                  "Conflict,BeatCardNumber,PageNumber," +
+                  "PositionLeft,PositionTop,PercentageHorizontal," +
+                  "PercentageVertical,OnBoard,SortOrder," +
+                  "StartDateTime,EndDateTime," +
+                  "ColorLegend1ID,ColorLegend2ID,ColorLegend3ID," +
+                  "ColorLegend4ID,ColorLegend5ID,ColorLegend6ID,SceneNumber,CurrentBeatSection)" +
+                  " VALUES (@ScreenplayID,@Heading,@SceneLocationID," +
+                  "@Description,@Notes,@Script,@EmotionalChange," +
+                  "@EmotionalChangeType,@Conflict,@BeatCardNumber," +
+                  "@PageNumber,@PositionLeft,@PositionTop,@PercentageHorizontal," +
+                  "@PercentageVertical,@OnBoard,@SortOrder," +
+                  "@StartDateTime,@EndDateTime," +
+                  "@ColorLegend1ID,@ColorLegend2ID,@ColorLegend3ID," +
+                  "@ColorLegend4ID,@ColorLegend5ID,@ColorLegend6ID,@SceneNumber,@CurrentBeatSection);" +
+                  "SELECT last_insert_rowid() from SceneCard"
+            command.CommandText = sql
 
-         If Not AddParameters(command) Then
-            ErrorMessage += "Unable to insert the new row in SceneCard." + vbCrLf
-            Return False
-         End If
+            If Not AddParameters(command) Then
+               ErrorMessage += "Unable to insert the new row in SceneCard." + vbCrLf
+               Return False
+            End If
 
-         ' The scalar is converted implicitly to Integer.
-         Dim LastID As Integer = command.ExecuteScalar()
-         ' A 0 result is treated as a failed insert. The card's ID is then left unchanged.
-         If LastID = 0 Then
-            ErrorMessage += "Unable to insert the new row in SceneCard." + vbCrLf
-            Return False
-         Else
-            _SceneCardID = LastID
-         End If
+            ' The scalar is converted implicitly to Integer.
+            Dim LastID As Integer = command.ExecuteScalar()
+            ' A 0 result is treated as a failed insert. The card's ID is then left unchanged.
+            If LastID = 0 Then
+               ErrorMessage += "Unable to insert the new row in SceneCard." + vbCrLf
+               Return False
+            Else
+               _SceneCardID = LastID
+            End If
 
-         _dirty = False
-         Return True
+            _dirty = False
+            Return True
+         End Using
       Catch ex As Exception
          Throw
       End Try
@@ -661,46 +661,46 @@ Public Class SceneCard
 
       Dim sql As String = String.Empty
       Try
-         Dim command As SQLiteCommand
-         command = _database.CreateCommand
-         command.Connection = _database
+         Using command As SQLiteCommand = _database.CreateCommand
+            command.Connection = _database
 
-         ' The ID goes into the SQL as text while the other values are parameters. AddParameters
-         ' has no @SceneCardID.
-         sql = "INSERT INTO SceneCard " +
-               "(SceneCardID,ScreenplayID,Heading,SceneLocationID,Description," +
-               "Notes,Script,EmotionalChange,EmotionalChangeType," +
-               "Conflict,BeatCardNumber,PageNumber,PositionLeft,PositionTop," +
-               "PercentageHorizontal,PercentageVertical,OnBoard," +
-               "SortOrder,StartDateTime,EndDateTime," +
-               "ColorLegend1ID,ColorLegend2ID,ColorLegend3ID," +
-               "ColorLegend4ID,ColorLegend5ID," +
-               "ColorLegend6ID,SceneNumber,CurrentBeatSection) VALUES (" +
-               CStr(SceneCardID) + ",@ScreenplayID,@Heading,@SceneLocationID," +
-               "@Description,@Notes,@Script,@EmotionalChange," +
-               "@EmotionalChangeType,@Conflict,@BeatCardNumber," +
-               "@PageNumber,@PositionLeft,@PositionTop,@PercentageHorizontal," +
-               "@PercentageVertical,@OnBoard,@SortOrder,@StartDateTime," +
-               "@EndDateTime,@ColorLegend1ID,@ColorLegend2ID," +
-               "@ColorLegend3ID,@ColorLegend4ID,@ColorLegend5ID," +
-               "@ColorLegend6ID,@SceneNumber,@CurrentBeatSection)"
-         command.CommandText = sql
+            ' The ID goes into the SQL as text while the other values are parameters. AddParameters
+            ' has no @SceneCardID.
+            sql = "INSERT INTO SceneCard " +
+                  "(SceneCardID,ScreenplayID,Heading,SceneLocationID,Description," +
+                  "Notes,Script,EmotionalChange,EmotionalChangeType," +
+                  "Conflict,BeatCardNumber,PageNumber,PositionLeft,PositionTop," +
+                  "PercentageHorizontal,PercentageVertical,OnBoard," +
+                  "SortOrder,StartDateTime,EndDateTime," +
+                  "ColorLegend1ID,ColorLegend2ID,ColorLegend3ID," +
+                  "ColorLegend4ID,ColorLegend5ID," +
+                  "ColorLegend6ID,SceneNumber,CurrentBeatSection) VALUES (" +
+                  CStr(SceneCardID) + ",@ScreenplayID,@Heading,@SceneLocationID," +
+                  "@Description,@Notes,@Script,@EmotionalChange," +
+                  "@EmotionalChangeType,@Conflict,@BeatCardNumber," +
+                  "@PageNumber,@PositionLeft,@PositionTop,@PercentageHorizontal," +
+                  "@PercentageVertical,@OnBoard,@SortOrder,@StartDateTime," +
+                  "@EndDateTime,@ColorLegend1ID,@ColorLegend2ID," +
+                  "@ColorLegend3ID,@ColorLegend4ID,@ColorLegend5ID," +
+                  "@ColorLegend6ID,@SceneNumber,@CurrentBeatSection)"
+            command.CommandText = sql
 
-         If Not AddParameters(command) Then
-            ErrorMessage += "Unable to insert the new row in SceneCard." +
-               vbCrLf
-            Return False
-         End If
+            If Not AddParameters(command) Then
+               ErrorMessage += "Unable to insert the new row in SceneCard." +
+                  vbCrLf
+               Return False
+            End If
 
-         ' A count of 0 means no row was inserted.
-         If command.ExecuteNonQuery = 0 Then
-            ErrorMessage += "Unable to insert the new row in SceneCard." +
-               vbCrLf
-            Return False
-         End If
+            ' A count of 0 means no row was inserted.
+            If command.ExecuteNonQuery = 0 Then
+               ErrorMessage += "Unable to insert the new row in SceneCard." +
+                  vbCrLf
+               Return False
+            End If
 
-         _dirty = False
-         Return True
+            _dirty = False
+            Return True
+         End Using
       Catch ex As Exception
          Throw
       End Try
@@ -714,56 +714,56 @@ Public Class SceneCard
 
       Try
          Dim sql As String = String.Empty
-         Dim command As SQLiteCommand
-         command = _database.CreateCommand
-         command.Connection = _database
+         Using command As SQLiteCommand = _database.CreateCommand
+            command.Connection = _database
 
-         ' The WHERE clause uses the current _SceneCardID. The card must already exist under that
-         ' ID, either from a load or an insert.
-         sql = "UPDATE SceneCard SET " +
-               "ScreenplayID = @ScreenplayID," +
-               "Heading = @Heading," +
-               "SceneLocationID = @SceneLocationID," +
-               "Description = @Description," +
-               "Notes = @Notes," +
-               "Script = @Script," +
-               "EmotionalChange = @EmotionalChange," +
-               "EmotionalChangeType = @EmotionalChangeType," +
-               "Conflict = @Conflict," +
-               "BeatCardNumber = @BeatCardNumber," +
-               "PageNumber = @PageNumber," +
-               "PositionLeft = @PositionLeft," +
-               "PositionTop = @PositionTop," +
-               "PercentageHorizontal = @PercentageHorizontal," +
-               "PercentageVertical = @PercentageVertical," +
-               "OnBoard = @OnBoard," +
-               "SortOrder = @SortOrder," +
-               "StartDateTime = @StartDateTime," +
-               "EndDateTime = @EndDateTime," +
-               "ColorLegend1ID = @ColorLegend1ID," +
-               "ColorLegend2ID = @ColorLegend2ID," +
-               "ColorLegend3ID = @ColorLegend3ID," +
-               "ColorLegend4ID = @ColorLegend4ID," +
-               "ColorLegend5ID = @ColorLegend5ID," +
-               "ColorLegend6ID = @ColorLegend6ID," +
-               "SceneNumber = @SceneNumber, " +
-               "CurrentBeatSection = @CurrentBeatSection " +
-               "WHERE SceneCardID = " + CStr(Me._SceneCardID)
-         command.CommandText = sql
+            ' The WHERE clause uses the current _SceneCardID. The card must already exist under that
+            ' ID, either from a load or an insert.
+            sql = "UPDATE SceneCard SET " +
+                  "ScreenplayID = @ScreenplayID," +
+                  "Heading = @Heading," +
+                  "SceneLocationID = @SceneLocationID," +
+                  "Description = @Description," +
+                  "Notes = @Notes," +
+                  "Script = @Script," +
+                  "EmotionalChange = @EmotionalChange," +
+                  "EmotionalChangeType = @EmotionalChangeType," +
+                  "Conflict = @Conflict," +
+                  "BeatCardNumber = @BeatCardNumber," +
+                  "PageNumber = @PageNumber," +
+                  "PositionLeft = @PositionLeft," +
+                  "PositionTop = @PositionTop," +
+                  "PercentageHorizontal = @PercentageHorizontal," +
+                  "PercentageVertical = @PercentageVertical," +
+                  "OnBoard = @OnBoard," +
+                  "SortOrder = @SortOrder," +
+                  "StartDateTime = @StartDateTime," +
+                  "EndDateTime = @EndDateTime," +
+                  "ColorLegend1ID = @ColorLegend1ID," +
+                  "ColorLegend2ID = @ColorLegend2ID," +
+                  "ColorLegend3ID = @ColorLegend3ID," +
+                  "ColorLegend4ID = @ColorLegend4ID," +
+                  "ColorLegend5ID = @ColorLegend5ID," +
+                  "ColorLegend6ID = @ColorLegend6ID," +
+                  "SceneNumber = @SceneNumber, " +
+                  "CurrentBeatSection = @CurrentBeatSection " +
+                  "WHERE SceneCardID = " + CStr(Me._SceneCardID)
+            command.CommandText = sql
 
-         If Not AddParameters(command) Then
-            ErrorMessage += "Unable to update SceneCard." + vbCrLf
-            Return False
-         End If
+            If Not AddParameters(command) Then
+               ErrorMessage += "Unable to update SceneCard." + vbCrLf
+               Return False
+            End If
 
-         ' No row had this ID, so nothing was written. The dirty flag stays set.
-         If command.ExecuteNonQuery = 0 Then
-            ErrorMessage += "Unable to update SceneCard." + vbCrLf
-            Return False
-         End If
+            ' No row had this ID, so nothing was written. The dirty flag stays set.
+            If command.ExecuteNonQuery = 0 Then
+               ErrorMessage += "Unable to update SceneCard." + vbCrLf
+               Return False
+            End If
 
-         _dirty = False
-         Return True
+            _dirty = False
+            Return True
+         End Using
       Catch ex As Exception
          Throw
       End Try
@@ -777,20 +777,20 @@ Public Class SceneCard
       Try
          Dim sql As String = "DELETE FROM SceneCard WHERE " +
                              "SceneCardID = " + Me._SceneCardID.ToString
-         Dim command As SQLiteCommand
-         command = _database.CreateCommand
-         command.Connection = _database
-         command.CommandText = sql
-         If command.ExecuteNonQuery = 0 Then
-            ErrorMessage += "Unable to delete from SceneCard." +
-               vbCrLf
-            Return False
-         End If
+         Using command As SQLiteCommand = _database.CreateCommand
+            command.Connection = _database
+            command.CommandText = sql
+            If command.ExecuteNonQuery = 0 Then
+               ErrorMessage += "Unable to delete from SceneCard." +
+                  vbCrLf
+               Return False
+            End If
 
-         ' Clears pending changes, so an immediate Save returns True without writing. A later
-         ' property change makes Save update 0 rows and return False.
-         _dirty = False
-         Return True
+            ' Clears pending changes, so an immediate Save returns True without writing. A later
+            ' property change makes Save update 0 rows and return False.
+            _dirty = False
+            Return True
+         End Using
       Catch ex As Exception
          Throw
       End Try

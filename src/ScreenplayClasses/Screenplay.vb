@@ -624,47 +624,49 @@ Public Class Screenplay
     Public Function LoadScreenplay(ByRef db As SQLite.SQLiteConnection, ByRef ErrorMessage As String) As Boolean
         _database = db
         Try
-            Dim command As New SQLite.SQLiteCommand("SELECT ScreenplayID," & String.Join(",", Columns) &
+            Using command As New SQLite.SQLiteCommand("SELECT ScreenplayID," & String.Join(",", Columns) &
                 " FROM Screenplay ORDER BY ScreenplayID LIMIT 1", _database)
-            Dim adapter As New SQLite.SQLiteDataAdapter(command)
-            Dim dt As New DataTable
-            adapter.Fill(dt)
-            If dt.Rows.Count = 0 Then
-                ErrorMessage = ErrorMessage & "The file holds no screenplay." & vbCrLf
-                Return False
-            End If
-            Dim aRow As DataRow = dt.Rows(0)
-            _ScreenplayID = aRow("ScreenplayID")
-            _ScreenplayTitle = aRow("ScreenplayTitle")
-            _Genre = aRow("Genre")
-            _CreateDate = aRow("CreateDate")
-            _PageCount = aRow("PageCount")
-            _OwnerFirstName = aRow("OwnerFirstName")
-            _OwnerLastName = aRow("OwnerLastName")
-            _OwnerSerialNumber = aRow("OwnerSerialNumber")
-            _ScreenplayGUID = aRow("ScreenplayGUID")
-            _WindowState = aRow("WindowState")
-            _ParentWindowWidth = aRow("ParentWindowWidth")
-            _ParentWindowHeight = aRow("ParentWindowHeight")
-            _LogLineSplitterDistance = aRow("LogLineSplitterDistance")
-            _GeneralNotesSplitterDistance = aRow("GeneralNotesSplitterDistance")
-            _BeatsSplitterDistance = aRow("BeatsSplitterDistance")
-            _BoardSplitterDistance = aRow("BoardSplitterDistance")
-            _BoardWidth = aRow("BoardWidth")
-            _BoardHeight = aRow("BoardHeight")
-            _BoardZoomFactor = aRow("BoardZoomFactor")
-            _StandardFontSetting = aRow("StandardFontSetting")
-            _BoardView = aRow("BoardView")
-            _BigSceneView = aRow("BigSceneView")
-            _BigSceneSceneCardID = aRow("BigSceneSceneCardID")
-            _BeatSectionShowing = aRow("BeatSectionShowing")
-            _BeatSectionCharacterID = aRow("BeatSectionCharacterID")
-            _BoardListSortMethod = aRow("BoardListSortMethod")
-            _BoardListFilterColorID = aRow("BoardListFilterColorID")
-            _BoardListFilterCharacterID = aRow("BoardListFilterCharacterID")
-            _BoardListFilterLocationID = aRow("BoardListFilterLocationID")
-            _GeneralNotesWidth = aRow("GeneralNotesWidth")
-            _GeneralNotesHeight = aRow("GeneralNotesHeight")
+                Using adapter As New SQLite.SQLiteDataAdapter(command)
+                    Dim dt As New DataTable
+                    adapter.Fill(dt)
+                    If dt.Rows.Count = 0 Then
+                        ErrorMessage = ErrorMessage & "The file holds no screenplay." & vbCrLf
+                        Return False
+                    End If
+                    Dim aRow As DataRow = dt.Rows(0)
+                    _ScreenplayID = aRow("ScreenplayID")
+                    _ScreenplayTitle = aRow("ScreenplayTitle")
+                    _Genre = aRow("Genre")
+                    _CreateDate = aRow("CreateDate")
+                    _PageCount = aRow("PageCount")
+                    _OwnerFirstName = aRow("OwnerFirstName")
+                    _OwnerLastName = aRow("OwnerLastName")
+                    _OwnerSerialNumber = aRow("OwnerSerialNumber")
+                    _ScreenplayGUID = aRow("ScreenplayGUID")
+                    _WindowState = aRow("WindowState")
+                    _ParentWindowWidth = aRow("ParentWindowWidth")
+                    _ParentWindowHeight = aRow("ParentWindowHeight")
+                    _LogLineSplitterDistance = aRow("LogLineSplitterDistance")
+                    _GeneralNotesSplitterDistance = aRow("GeneralNotesSplitterDistance")
+                    _BeatsSplitterDistance = aRow("BeatsSplitterDistance")
+                    _BoardSplitterDistance = aRow("BoardSplitterDistance")
+                    _BoardWidth = aRow("BoardWidth")
+                    _BoardHeight = aRow("BoardHeight")
+                    _BoardZoomFactor = aRow("BoardZoomFactor")
+                    _StandardFontSetting = aRow("StandardFontSetting")
+                    _BoardView = aRow("BoardView")
+                    _BigSceneView = aRow("BigSceneView")
+                    _BigSceneSceneCardID = aRow("BigSceneSceneCardID")
+                    _BeatSectionShowing = aRow("BeatSectionShowing")
+                    _BeatSectionCharacterID = aRow("BeatSectionCharacterID")
+                    _BoardListSortMethod = aRow("BoardListSortMethod")
+                    _BoardListFilterColorID = aRow("BoardListFilterColorID")
+                    _BoardListFilterCharacterID = aRow("BoardListFilterCharacterID")
+                    _BoardListFilterLocationID = aRow("BoardListFilterLocationID")
+                    _GeneralNotesWidth = aRow("GeneralNotesWidth")
+                    _GeneralNotesHeight = aRow("GeneralNotesHeight")
+                End Using
+            End Using
 
             Dim cards As New List(Of SceneCard)
             If Not LoadList("SELECT BeatID FROM Beat WHERE ScreenplayID = @ScreenplayID ORDER BY BeatNumber", _Beats, ErrorMessage) OrElse
@@ -738,18 +740,19 @@ Public Class Screenplay
     Public Function InsertNewRecord(ByRef db As SQLite.SQLiteConnection, ByRef ErrorMessage As String) As Boolean
         _database = db
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand
-            command.CommandText = "INSERT INTO Screenplay (" & String.Join(",", Columns) & ") VALUES (@" &
-                String.Join(",@", Columns) & ");SELECT last_insert_rowid() from Screenplay"
-            AddParameters(command)
-            Dim newID As Integer = command.ExecuteScalar
-            If newID = 0 Then
-                ErrorMessage = ErrorMessage & "Unable to insert the new row in Screenplay." & vbCrLf
-                Return False
-            End If
-            _ScreenplayID = newID
-            _dirty = False
-            Return True
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand
+                command.CommandText = "INSERT INTO Screenplay (" & String.Join(",", Columns) & ") VALUES (@" &
+                    String.Join(",@", Columns) & ");SELECT last_insert_rowid() from Screenplay"
+                AddParameters(command)
+                Dim newID As Integer = command.ExecuteScalar
+                If newID = 0 Then
+                    ErrorMessage = ErrorMessage & "Unable to insert the new row in Screenplay." & vbCrLf
+                    Return False
+                End If
+                _ScreenplayID = newID
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -761,16 +764,17 @@ Public Class Screenplay
     Public Function Save(ByRef ErrorMessage As String) As Boolean
         Try
             If _dirty Then
-                Dim command As SQLite.SQLiteCommand = _database.CreateCommand
-                command.CommandText = "UPDATE Screenplay SET " &
-                    String.Join(",", Columns.Select(Function(c) c & " = @" & c)) & " WHERE ScreenplayID = @ScreenplayID"
-                AddParameters(command)
-                command.Parameters.AddWithValue("@ScreenplayID", _ScreenplayID)
-                If command.ExecuteNonQuery = 0 Then
-                    ErrorMessage = ErrorMessage & "Unable to update Screenplay." & vbCrLf
-                    Return False
-                End If
-                _dirty = False
+                Using command As SQLite.SQLiteCommand = _database.CreateCommand
+                    command.CommandText = "UPDATE Screenplay SET " &
+                        String.Join(",", Columns.Select(Function(c) c & " = @" & c)) & " WHERE ScreenplayID = @ScreenplayID"
+                    AddParameters(command)
+                    command.Parameters.AddWithValue("@ScreenplayID", _ScreenplayID)
+                    If command.ExecuteNonQuery = 0 Then
+                        ErrorMessage = ErrorMessage & "Unable to update Screenplay." & vbCrLf
+                        Return False
+                    End If
+                    _dirty = False
+                End Using
             End If
             Dim result As Boolean = True
             For Each children As IEnumerable In New IEnumerable() {_Beats, _Loglines, _Characters, _SceneLocations, _StickyNotes,
@@ -793,8 +797,9 @@ Public Class Screenplay
         ' no connection to set.
         If _database Is Nothing Then Exit Sub
         ' A PRAGMA takes no bound parameter; Level is an Integer, so only its digits reach the text.
-        Dim command As New SQLite.SQLiteCommand("PRAGMA synchronous = " & Level.ToString, _database)
-        command.ExecuteNonQuery()
+        Using command As New SQLite.SQLiteCommand("PRAGMA synchronous = " & Level.ToString, _database)
+            command.ExecuteNonQuery()
+        End Using
     End Sub
     ''' <summary>
     ''' Numbers the board's cards 1, 2, ... in their list order, after callers sort SceneCards.
@@ -866,13 +871,15 @@ Public Class Screenplay
     End Function
     Private Function RowIDs(ByVal sql As String) As List(Of Long)
         Dim IDs As New List(Of Long)
-        Dim command As New SQLite.SQLiteCommand(sql, _database)
-        command.Parameters.AddWithValue("@ScreenplayID", _ScreenplayID)
-        Dim reader As SQLite.SQLiteDataReader = command.ExecuteReader
-        While reader.Read
-            IDs.Add(reader.GetInt64(0))
-        End While
-        reader.Close()
+        Using command As New SQLite.SQLiteCommand(sql, _database)
+            command.Parameters.AddWithValue("@ScreenplayID", _ScreenplayID)
+            Using reader As SQLite.SQLiteDataReader = command.ExecuteReader
+                While reader.Read
+                    IDs.Add(reader.GetInt64(0))
+                End While
+                reader.Close()
+            End Using
+        End Using
         Return IDs
     End Function
     Private Sub AddParameters(ByRef command As SQLite.SQLiteCommand)

@@ -156,32 +156,33 @@ Public Class ScriptElement
 
         Dim sql As String = String.Empty
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-            command.Connection = _database
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                command.Connection = _database
 
-            sql = "INSERT INTO ScriptElement" +
-                  " (ElementType,LeftIndent,RightIndent,Alignment)" +
-                  " VALUES" +
-                  " (@ElementType,@LeftIndent,@RightIndent,@Alignment);" +
-                  "SELECT last_insert_rowid() from ScriptElement"
+                sql = "INSERT INTO ScriptElement" +
+                      " (ElementType,LeftIndent,RightIndent,Alignment)" +
+                      " VALUES" +
+                      " (@ElementType,@LeftIndent,@RightIndent,@Alignment);" +
+                      "SELECT last_insert_rowid() from ScriptElement"
 
-            command.CommandText = sql
+                command.CommandText = sql
 
-            If Not AddParameters(command) Then
-                ErrorMessage = "Unable to insert the new row in ElementType,LeftIndent,RightIndent,Alignment."
-                Return False
-            End If
+                If Not AddParameters(command) Then
+                    ErrorMessage = "Unable to insert the new row in ElementType,LeftIndent,RightIndent,Alignment."
+                    Return False
+                End If
 
-            Dim NewScriptElementID As Long = command.ExecuteScalar()
+                Dim NewScriptElementID As Long = command.ExecuteScalar()
 
-            If NewScriptElementID = 0L Then
-                ErrorMessage = "Unable to insert the new row in ElementType,LeftIndent,RightIndent,Alignment."
-                Return False
-            End If
+                If NewScriptElementID = 0L Then
+                    ErrorMessage = "Unable to insert the new row in ElementType,LeftIndent,RightIndent,Alignment."
+                    Return False
+                End If
 
-            _ScriptElementID = NewScriptElementID
-            _dirty = False
-            Return True
+                _ScriptElementID = NewScriptElementID
+                _dirty = False
+                Return True
+            End Using
 
         Catch ex As Exception
             Throw
@@ -198,28 +199,29 @@ Public Class ScriptElement
 
         Dim sql As String = String.Empty
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-            command.Connection = _database
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                command.Connection = _database
 
-            sql = "UPDATE ScriptElement SET " +
-                  "ElementType = @ElementType," +
-                  "LeftIndent = @LeftIndent," +
-                  "RightIndent = @RightIndent," +
-                  "Alignment = @Alignment" +
-                  " WHERE ScriptElementID = " + CStr(_ScriptElementID)
+                sql = "UPDATE ScriptElement SET " +
+                      "ElementType = @ElementType," +
+                      "LeftIndent = @LeftIndent," +
+                      "RightIndent = @RightIndent," +
+                      "Alignment = @Alignment" +
+                      " WHERE ScriptElementID = " + CStr(_ScriptElementID)
 
-            command.CommandText = sql
-            If Not AddParameters(command) Then
-                ErrorMessage = "Unable to update ScriptElement."
-                Return False
-            End If
+                command.CommandText = sql
+                If Not AddParameters(command) Then
+                    ErrorMessage = "Unable to update ScriptElement."
+                    Return False
+                End If
 
-            ' A count of 0 means no row has this ID, so the element stays dirty. The flag is
-            ' cleared only after a successful update.
-            If command.ExecuteNonQuery() = 0 Then
-                ErrorMessage = "Unable to update ScriptElement."
-                Return False
-            End If
+                ' A count of 0 means no row has this ID, so the element stays dirty. The flag is
+                ' cleared only after a successful update.
+                If command.ExecuteNonQuery() = 0 Then
+                    ErrorMessage = "Unable to update ScriptElement."
+                    Return False
+                End If
+            End Using
 
         Catch ex As Exception
             Throw
@@ -237,17 +239,18 @@ Public Class ScriptElement
 
         Dim sql As String = "DELETE FROM ScriptElement WHERE ScriptElementID = " + _ScriptElementID.ToString()
         Try
-            Dim command As SQLite.SQLiteCommand = _database.CreateCommand()
-            command.Connection = _database
-            command.CommandText = sql
+            Using command As SQLite.SQLiteCommand = _database.CreateCommand()
+                command.Connection = _database
+                command.CommandText = sql
 
-            If command.ExecuteNonQuery() = 0 Then
-                ErrorMessage = "Unable to delete from ScriptElement."
-                Return False
-            End If
+                If command.ExecuteNonQuery() = 0 Then
+                    ErrorMessage = "Unable to delete from ScriptElement."
+                    Return False
+                End If
 
-            _dirty = False
-            Return True
+                _dirty = False
+                Return True
+            End Using
 
         Catch ex As Exception
             Throw

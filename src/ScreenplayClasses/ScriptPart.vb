@@ -98,24 +98,24 @@ Public Class ScriptPart
         _ScriptPartID = ID
         Dim sSQL As String = "SELECT SceneCardID,SortOrder,ElementTypeID,ScriptText FROM ScriptPart WHERE ScriptPartID = " & ID.ToString
         Try
-            Dim command As New System.Data.SQLite.SQLiteCommand(sSQL, _database)
-            Dim adapter As New System.Data.SQLite.SQLiteDataAdapter
-            Dim table As New DataTable
-            adapter.SelectCommand = command
-            adapter.Fill(table)
-            If table.Rows.Count = 0 Then
-                ErrorMessage += "Record with ID = " & ID.ToString & " doesn't exist in ScriptPart." & vbCrLf
-                Return False
-            End If
-            Dim row As DataRow = table.Rows(0)
-            _SceneCardID = CInt(row.Item("SceneCardID"))
-            ' CShort throws if the stored value falls outside -32768..32767.
-            _SortOrder = CShort(row.Item("SortOrder"))
-            _ElementTypeID = CInt(row.Item("ElementTypeID"))
-            ' A NULL in any of these columns makes its cast throw.
-            _ScriptText = CStr(row.Item("ScriptText"))
-            _dirty = False
-            Return True
+            Using command As New System.Data.SQLite.SQLiteCommand(sSQL, _database), adapter As New System.Data.SQLite.SQLiteDataAdapter
+                Dim table As New DataTable
+                adapter.SelectCommand = command
+                adapter.Fill(table)
+                If table.Rows.Count = 0 Then
+                    ErrorMessage += "Record with ID = " & ID.ToString & " doesn't exist in ScriptPart." & vbCrLf
+                    Return False
+                End If
+                Dim row As DataRow = table.Rows(0)
+                _SceneCardID = CInt(row.Item("SceneCardID"))
+                ' CShort throws if the stored value falls outside -32768..32767.
+                _SortOrder = CShort(row.Item("SortOrder"))
+                _ElementTypeID = CInt(row.Item("ElementTypeID"))
+                ' A NULL in any of these columns makes its cast throw.
+                _ScriptText = CStr(row.Item("ScriptText"))
+                _dirty = False
+                Return True
+            End Using
         Catch ex As Exception
             Throw
         End Try

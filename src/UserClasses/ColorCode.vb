@@ -160,41 +160,41 @@ Namespace UserClasses
             Try
 
                 ' Now try to load the record into a recordset
-                Dim command As New SQLiteCommand(sql, _database)
-                Dim da As New SQLiteDataAdapter
-                Dim dr As DataRow
-                Dim dt As New DataTable
-                da.SelectCommand = command
-                ' Fill opens a closed connection and closes it again, so loading works on a closed
-                ' connection. Insert, Save and Delete run their commands directly and need it
-                ' open.
-                da.Fill(dt)
+                Using command As New SQLiteCommand(sql, _database), da As New SQLiteDataAdapter
+                    Dim dr As DataRow
+                    Dim dt As New DataTable
+                    da.SelectCommand = command
+                    ' Fill opens a closed connection and closes it again, so loading works on a closed
+                    ' connection. Insert, Save and Delete run their commands directly and need it
+                    ' open.
+                    da.Fill(dt)
 
-                ' This should return a single record
-                If dt.Rows.Count = 0 Then
-                    ' Ooops...record with that ID doesn't exist. Error
-                    ErrorMessage &= "Record with ID = " & ID.ToString & " doesn't exist in ColorCode." & vbCrLf
-                    ' On this path the ID already holds the requested value, the other fields keep
-                    ' what they held before, and Dirty is left unchanged.
-                    Return False
-                End If
+                    ' This should return a single record
+                    If dt.Rows.Count = 0 Then
+                        ' Ooops...record with that ID doesn't exist. Error
+                        ErrorMessage &= "Record with ID = " & ID.ToString & " doesn't exist in ColorCode." & vbCrLf
+                        ' On this path the ID already holds the requested value, the other fields keep
+                        ' what they held before, and Dirty is left unchanged.
+                        Return False
+                    End If
 
-                ' Use this
-                dr = dt.Rows(0)
+                    ' Use this
+                    dr = dt.Rows(0)
 
-                ' Load values
-                _Description = dr.Item("Description")
-                ' Only the first row is read. Each value is converted implicitly to the field's
-                ' type.
-                _RedValue = dr.Item("RedValue")
-                _GreenValue = dr.Item("GreenValue")
-                _BlueValue = dr.Item("BlueValue")
-                _AlphaValue = dr.Item("AlphaValue")
+                    ' Load values
+                    _Description = dr.Item("Description")
+                    ' Only the first row is read. Each value is converted implicitly to the field's
+                    ' type.
+                    _RedValue = dr.Item("RedValue")
+                    _GreenValue = dr.Item("GreenValue")
+                    _BlueValue = dr.Item("BlueValue")
+                    _AlphaValue = dr.Item("AlphaValue")
 
-                ' This flag should be false since we've got fresh data
-                _dirty = False
+                    ' This flag should be false since we've got fresh data
+                    _dirty = False
 
-                Return True
+                    Return True
+                End Using
 
             Catch ex As Exception
                 ' Throw an error 

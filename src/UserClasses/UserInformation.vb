@@ -84,21 +84,22 @@ Namespace UserClasses
         Public Function InsertNewRecord(ByRef db As SQLiteConnection, ByRef ErrorMessage As String) As Boolean
             _database = db
             Try
-                Dim command As SQLiteCommand = _database.CreateCommand
-                command.CommandText = "INSERT INTO UserInformation (SerialNumber,FirstName,LastName,EmailAddress)" &
-                    " VALUES (@SerialNumber,@FirstName,@LastName,@EmailAddress);SELECT last_insert_rowid() from UserInformation"
-                command.Parameters.AddWithValue("@SerialNumber", _SerialNumber)
-                command.Parameters.AddWithValue("@FirstName", _FirstName)
-                command.Parameters.AddWithValue("@LastName", _LastName)
-                command.Parameters.AddWithValue("@EmailAddress", _EmailAddress)
-                Dim newID As Integer = CType(command.ExecuteScalar, Integer)
-                If newID = 0 Then
-                    ErrorMessage &= "Unable to insert the new row in UserInformation." & vbCrLf
-                    Return False
-                End If
-                _UserInformationID = newID
-                _dirty = False
-                Return True
+                Using command As SQLiteCommand = _database.CreateCommand
+                    command.CommandText = "INSERT INTO UserInformation (SerialNumber,FirstName,LastName,EmailAddress)" &
+                        " VALUES (@SerialNumber,@FirstName,@LastName,@EmailAddress);SELECT last_insert_rowid() from UserInformation"
+                    command.Parameters.AddWithValue("@SerialNumber", _SerialNumber)
+                    command.Parameters.AddWithValue("@FirstName", _FirstName)
+                    command.Parameters.AddWithValue("@LastName", _LastName)
+                    command.Parameters.AddWithValue("@EmailAddress", _EmailAddress)
+                    Dim newID As Integer = CType(command.ExecuteScalar, Integer)
+                    If newID = 0 Then
+                        ErrorMessage &= "Unable to insert the new row in UserInformation." & vbCrLf
+                        Return False
+                    End If
+                    _UserInformationID = newID
+                    _dirty = False
+                    Return True
+                End Using
             Catch ex As Exception
                 Throw
             End Try
@@ -109,23 +110,25 @@ Namespace UserClasses
         Public Function Init(ByRef db As SQLiteConnection, ByRef ErrorMessage As String) As Boolean
             _database = db
             Try
-                Dim command As New SQLiteCommand("SELECT UserInformationID,SerialNumber,FirstName,LastName,EmailAddress" &
+                Using command As New SQLiteCommand("SELECT UserInformationID,SerialNumber,FirstName,LastName,EmailAddress" &
                     " FROM UserInformation ORDER BY UserInformationID LIMIT 1", _database)
-                Dim adapter As New SQLiteDataAdapter(command)
-                Dim dt As New DataTable
-                adapter.Fill(dt)
-                If dt.Rows.Count = 0 Then
-                    ErrorMessage &= "The master file holds no user information." & vbCrLf
-                    Return False
-                End If
-                Dim dr As DataRow = dt.Rows(0)
-                _UserInformationID = CType(dr.Item("UserInformationID"), Integer)
-                _SerialNumber = CType(dr.Item("SerialNumber"), String)
-                _FirstName = CType(dr.Item("FirstName"), String)
-                _LastName = CType(dr.Item("LastName"), String)
-                _EmailAddress = CType(dr.Item("EmailAddress"), String)
-                _dirty = False
-                Return True
+                    Using adapter As New SQLiteDataAdapter(command)
+                        Dim dt As New DataTable
+                        adapter.Fill(dt)
+                        If dt.Rows.Count = 0 Then
+                            ErrorMessage &= "The master file holds no user information." & vbCrLf
+                            Return False
+                        End If
+                        Dim dr As DataRow = dt.Rows(0)
+                        _UserInformationID = CType(dr.Item("UserInformationID"), Integer)
+                        _SerialNumber = CType(dr.Item("SerialNumber"), String)
+                        _FirstName = CType(dr.Item("FirstName"), String)
+                        _LastName = CType(dr.Item("LastName"), String)
+                        _EmailAddress = CType(dr.Item("EmailAddress"), String)
+                        _dirty = False
+                        Return True
+                    End Using
+                End Using
             Catch ex As Exception
                 Throw
             End Try
@@ -135,17 +138,17 @@ Namespace UserClasses
         ''' </summary>
         Public Function LoadColorCodes(ByRef ErrorMessage As String) As Boolean
             Try
-                Dim command As New SQLiteCommand("SELECT ColorCodeID FROM ColorCode ORDER BY ColorCodeID", _database)
-                Dim adapter As New SQLiteDataAdapter(command)
-                Dim dt As New DataTable
-                adapter.Fill(dt)
-                _ColorCodes.Clear()
-                For Each dr As DataRow In dt.Rows
-                    Dim code As New ColorCode
-                    If code.InitWithID(CType(dr.Item("ColorCodeID"), Integer), _database, ErrorMessage) = False Then Return False
-                    _ColorCodes.Add(code)
-                Next
-                Return True
+                Using command As New SQLiteCommand("SELECT ColorCodeID FROM ColorCode ORDER BY ColorCodeID", _database), adapter As New SQLiteDataAdapter(command)
+                    Dim dt As New DataTable
+                    adapter.Fill(dt)
+                    _ColorCodes.Clear()
+                    For Each dr As DataRow In dt.Rows
+                        Dim code As New ColorCode
+                        If code.InitWithID(CType(dr.Item("ColorCodeID"), Integer), _database, ErrorMessage) = False Then Return False
+                        _ColorCodes.Add(code)
+                    Next
+                    Return True
+                End Using
             Catch ex As Exception
                 Throw
             End Try
