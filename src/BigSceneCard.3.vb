@@ -291,7 +291,7 @@ Partial Public Class BigSceneCard
         Dim msg As String = String.Empty
 
         ' (0) Attached, (1) Image, (2) Primary Display, (3) Title, (4) Description
-        If (e.ColumnIndex = 2 And Not (e.ColumnIndex = 2 And _Attachments(e.RowIndex).SceneCardObjectID = 0)) Then
+        If (e.ColumnIndex = 2 AndAlso e.RowIndex >= 0 AndAlso Not (e.ColumnIndex = 2 And _Attachments(e.RowIndex).SceneCardObjectID = 0)) Then
             ' This only acts when the clicked row is not already primary, so clicking the primary
             ' row again changes nothing.
             If _Attachments(e.RowIndex).PrimaryDisplayFlag = 0 Then
@@ -346,7 +346,7 @@ Partial Public Class BigSceneCard
     End Sub
     Private Sub grdAttachments_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles grdAttachments.CellContentClick
         Dim msg As String = String.Empty
-        If e.ColumnIndex = 0 Then
+        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
             ' Attach/De-Attach
             If _Attachments(e.RowIndex).SceneCardObjectID = 0 Then
                 ' Attach
@@ -447,7 +447,7 @@ Partial Public Class BigSceneCard
         End If
     End Sub
     Private Sub grdAttachments_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles grdAttachments.CellDoubleClick
-        If e.ColumnIndex = 1 Then
+        If e.ColumnIndex = 1 AndAlso e.RowIndex >= 0 Then
             Dim msg As String = String.Empty
             Dim oSceneCardObj As SceneCardObject = _Attachments(e.RowIndex)
             Dim oAttachedObj As ScreenplayClasses.AttachedObject = _Screenplay.GetAttachedObjectForAttachedObjectID(oSceneCardObj.AttachedObjectID)
@@ -511,14 +511,14 @@ Partial Public Class BigSceneCard
                             Case 2 'document
                                 ' A throwaway file with the attachment's extension is written so
                                 ' the shell can report the icon associated with that type. It is
-                                ' deleted once the icon is read. A name without a dot makes
-                                ' Substring throw, which lands in the Catch below.
-                                Dim sThumbFilePath = My.Computer.FileSystem.SpecialDirectories.Temp + "\Test" + oAttachedObj.FileName.Substring(oAttachedObj.FileName.LastIndexOf("."))
+                                ' deleted once the icon is read.
+                                Dim sThumbFilePath = My.Computer.FileSystem.SpecialDirectories.Temp + "\Test" + IO.Path.GetExtension(oAttachedObj.FileName)
                                 System.IO.File.WriteAllText(sThumbFilePath, "Something")
 
                                 Dim oIcon As Icon
                                 oIcon = Icon.ExtractAssociatedIcon(sThumbFilePath)
                                 e.Value = oIcon.ToBitmap()
+                                oIcon.Dispose()
 
                                 System.IO.File.Delete(sThumbFilePath)
                         End Select
@@ -631,6 +631,8 @@ Partial Public Class BigSceneCard
             Try
                 If Screenplay.FileIsReadOnly OrElse _AttachmentInEdit.Save(msg) Then
                     _AttachmentInEdit.Copy(_Attachments(e.RowIndex))
+                Else
+                    SaveTheCatMain.ShowMessage("Unable to save the attachment due to: " & msg, 1)
                 End If
             Catch ex As Exception
                 Dim frmE = frmError

@@ -3,7 +3,7 @@ Partial Public Class BigSceneCard
 
     Private Sub grdPayoffs_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdPayoffs.CellContentClick
         Dim FileName As String = String.Empty
-        If e.ColumnIndex = 0 Then
+        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
             'The user checked or un-checked the Pay-off.
             Dim scp As ScreenplayClasses.ScenePayoff = Me._Payoffs(e.RowIndex)
             Try
@@ -378,6 +378,7 @@ Partial Public Class BigSceneCard
             SC.lblDeleteCard.DrawToBitmap(BM, New Rectangle(SC.lblDeleteCard.Left, SC.lblDeleteCard.Top + SC.Height - 10, SC.lblDeleteCard.Width, SC.lblDeleteCard.Height))
 
             Me.Controls.Remove(SC)
+            SC.Dispose()
             Dim BMD As IntPtr = BM.GetHicon
             Dim frmMain As RensaVan.frmMain = CType(Me.FindForm, RensaVan.frmMain)
             CType(Me.FindForm, RensaVan.frmMain).SceneCardCursor = New Cursor(BMD)

@@ -115,6 +115,7 @@ Partial Public Class frmMain
         sbrBoardHorizontal.LargeChange = CInt(pnlBoardContainer.Width / 10)
         If pnlBoard.Width - sbrBoardHorizontal.Width < 0 Then
             sbrBoardHorizontal.Maximum = 0
+            pnlBoard.Left = 0
         Else
             ' A WinForms scroll bar only reaches Maximum - LargeChange + 1. LargeChange is
             ' therefore added back so the far edge of the board can be reached. For example, a
@@ -133,7 +134,7 @@ Partial Public Class frmMain
         End If
     End Sub
     Private Sub sbrBoardHorizontal_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs) Handles sbrBoardHorizontal.Scroll
-        pnlBoard.Left = sbrBoardHorizontal.Value * -1
+        pnlBoard.Left = e.NewValue * -1
         ' DoEvents repaints the board while the thumb is dragged. It can also run other queued
         ' handlers before this one returns.
         My.Application.DoEvents()
@@ -160,7 +161,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub sbrBoardVertical_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs) Handles sbrBoardVertical.Scroll
-        pnlBoard.Top = sbrBoardVertical.Value * -1
+        pnlBoard.Top = e.NewValue * -1
         My.Application.DoEvents()
     End Sub
 
@@ -469,6 +470,7 @@ Partial Public Class frmMain
     Private Sub sbrLitterBoxHorizontal_Resize(sender As Object, e As System.EventArgs) Handles sbrLitterBoxHorizontal.Resize
         If pnlLitterBox.Width - sbrLitterBoxHorizontal.Width < 0 Then
             sbrLitterBoxHorizontal.Maximum = 0
+            pnlLitterBox.Left = 0
         Else
             sbrLitterBoxHorizontal.Maximum = pnlLitterBox.Width - sbrLitterBoxHorizontal.Width
             If sbrLitterBoxHorizontal.Value = 0 Then
@@ -480,7 +482,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub sbrLitterBoxHorizontal_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs) Handles sbrLitterBoxHorizontal.Scroll
-        pnlLitterBox.Left = sbrLitterBoxHorizontal.Value * -1
+        pnlLitterBox.Left = e.NewValue * -1
     End Sub
 
     Private Sub sbrLitterBoxVertical_Resize(sender As Object, e As System.EventArgs) Handles sbrLitterBoxVertical.Resize
@@ -496,7 +498,7 @@ Partial Public Class frmMain
                 sbrLitterBoxVertical.SmallChange = CInt((splBoard.Panel2.Height - 25) / 20)
                 sbrLitterBoxVertical.LargeChange = CInt((splBoard.Panel2.Height - 25) / 10)
             End If
-            If pnlLitterBox.Height - sbrBoardVertical.Height < 0 Then
+            If pnlLitterBox.Height - sbrLitterBoxVertical.Height < 0 Then
                 sbrLitterBoxVertical.Maximum = 0
                 ' The litter box panel is placed relative to the bar's Top, not 0, in all three
                 ' cases.
@@ -516,7 +518,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub sbrLitterBoxVertical_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs) Handles sbrLitterBoxVertical.Scroll
-        pnlLitterBox.Top = (sbrLitterBoxVertical.Value * -1) + sbrLitterBoxVertical.Top
+        pnlLitterBox.Top = (e.NewValue * -1) + sbrLitterBoxVertical.Top
     End Sub
     Private Sub grdCharacters_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles grdCharacters.CellClick
         Dim ErrorMessage As String = String.Empty

@@ -127,13 +127,12 @@ Partial Public Class frmMain
                                         Try
                                             ' The icon comes from a throwaway temp file with the
                                             ' same extension, because ExtractAssociatedIcon needs
-                                            ' a file that exists. A name with no dot makes
-                                            ' Substring(-1) throw, and the inner Catch reports
-                                            ' that.
-                                            Dim tfn As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar & "Test" & ato.FileName.Substring(ato.FileName.LastIndexOf("."))
+                                            ' a file that exists.
+                                            Dim tfn As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar & "Test" & IO.Path.GetExtension(ato.FileName)
                                             File.WriteAllText(tfn, "Something")
                                             Dim ic As Icon = Icon.ExtractAssociatedIcon(tfn)
                                             e.Value = ic.ToBitmap
+                                            ic.Dispose()
                                             File.Delete(tfn)
                                         Catch ex As Exception
                                             With frmError
@@ -422,6 +421,7 @@ Partial Public Class frmMain
 
         Try
             If splBeats.Height >= 730 Then
+                sbrCharacterVertical.Visible = False
                 pnlCharacter.Top = 23
                 pnlCharacter.Width = splBeats.SplitterDistance - 5
                 pnlCharacter.Height = splBeats.Height - 5 - pnlCharacter.Top
@@ -512,11 +512,11 @@ Partial Public Class frmMain
     ''' Uses the same offset rule as the resize code.
     ''' </summary>
     Private Sub sbrCharacterVertical_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles sbrCharacterVertical.Scroll
-        pnlCharacter.Top = sbrCharacterVertical.Value * -1 + sbrCharacterVertical.Top
+        pnlCharacter.Top = e.NewValue * -1 + sbrCharacterVertical.Top
     End Sub
 
     Private Sub sbrLocationVertical_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles sbrLocationVertical.Scroll
-        pnlLocation.Top = sbrLocationVertical.Value * -1 + sbrLocationVertical.Top
+        pnlLocation.Top = e.NewValue * -1 + sbrLocationVertical.Top
     End Sub
 
     ''' <summary>

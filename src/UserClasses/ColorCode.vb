@@ -160,41 +160,41 @@ Namespace UserClasses
             Try
 
                 ' Now try to load the record into a recordset
-                Dim command As New SQLiteCommand(sql, _database)
-                Dim da As New SQLiteDataAdapter
-                Dim dr As DataRow
-                Dim dt As New DataTable
-                da.SelectCommand = command
-                ' Fill opens a closed connection and closes it again, so loading works on a closed
-                ' connection. Insert, Save and Delete run their commands directly and need it
-                ' open.
-                da.Fill(dt)
+                Using command As New SQLiteCommand(sql, _database), da As New SQLiteDataAdapter
+                    Dim dr As DataRow
+                    Dim dt As New DataTable
+                    da.SelectCommand = command
+                    ' Fill opens a closed connection and closes it again, so loading works on a closed
+                    ' connection. Insert, Save and Delete run their commands directly and need it
+                    ' open.
+                    da.Fill(dt)
 
-                ' This should return a single record
-                If dt.Rows.Count = 0 Then
-                    ' Ooops...record with that ID doesn't exist. Error
-                    ErrorMessage &= "Record with ID = " & ID.ToString & " doesn't exist in ColorCode." & vbCrLf
-                    ' On this path the ID already holds the requested value, the other fields keep
-                    ' what they held before, and Dirty is left unchanged.
-                    Return False
-                End If
+                    ' This should return a single record
+                    If dt.Rows.Count = 0 Then
+                        ' Ooops...record with that ID doesn't exist. Error
+                        ErrorMessage &= "Record with ID = " & ID.ToString & " doesn't exist in ColorCode." & vbCrLf
+                        ' On this path the ID already holds the requested value, the other fields keep
+                        ' what they held before, and Dirty is left unchanged.
+                        Return False
+                    End If
 
-                ' Use this
-                dr = dt.Rows(0)
+                    ' Use this
+                    dr = dt.Rows(0)
 
-                ' Load values
-                _Description = dr.Item("Description")
-                ' Only the first row is read. Each value is converted implicitly to the field's
-                ' type.
-                _RedValue = dr.Item("RedValue")
-                _GreenValue = dr.Item("GreenValue")
-                _BlueValue = dr.Item("BlueValue")
-                _AlphaValue = dr.Item("AlphaValue")
+                    ' Load values
+                    _Description = dr.Item("Description")
+                    ' Only the first row is read. Each value is converted implicitly to the field's
+                    ' type.
+                    _RedValue = dr.Item("RedValue")
+                    _GreenValue = dr.Item("GreenValue")
+                    _BlueValue = dr.Item("BlueValue")
+                    _AlphaValue = dr.Item("AlphaValue")
 
-                ' This flag should be false since we've got fresh data
-                _dirty = False
+                    ' This flag should be false since we've got fresh data
+                    _dirty = False
 
-                Return True
+                    Return True
+                End Using
 
             Catch ex As Exception
                 ' Throw an error 
@@ -221,7 +221,7 @@ Namespace UserClasses
             Try
 
                 ' Create the command object and set the insert string
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
 
                 ' Create the sql string
@@ -279,6 +279,7 @@ Namespace UserClasses
 
                 ' Return True
                 Return True
+                End Using
 
             Catch ex As Exception
                 ' There was an error...let the error handler deal with it
@@ -304,7 +305,7 @@ Namespace UserClasses
 
                 ' Create the command object and set the insert string
                 Dim sql As String = String.Empty
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
 
                 ' Set the sql string
@@ -336,6 +337,7 @@ Namespace UserClasses
                 _dirty = False
 
                 Return True
+                End Using
             Catch ex As Exception
                 ' There was an error...let the error handler deal with it
                 Throw
@@ -355,7 +357,7 @@ Namespace UserClasses
                 Dim sql As String = "DELETE FROM ColorCode WHERE ColorCodeID = " & _ColorCodeID.ToString
                 ' The object keeps its ID and values after deletion. A later InsertNewRecord with
                 ' a positive ID writes the row back under the same key.
-                Dim command As SQLiteCommand = _database.CreateCommand
+                Using command As SQLiteCommand = _database.CreateCommand
                 command.Connection = _database
                 command.CommandText = sql
 
@@ -368,6 +370,7 @@ Namespace UserClasses
                     _dirty = False
                     Return True
                 End If
+                End Using
 
             Catch ex As Exception
                 ' The rethrow keeps the original stack. ErrorMessage gets text only for missing or
