@@ -1,4 +1,4 @@
-' Stand-in for the cloud's FTP server (frmMain.24.vb GetFTPFileList, FTPFile, FTPDownloadFile,
+' Stand-in for the cloud's FTP server (frmMain.LegacyExport.vb GetFTPFileList, FTPFile, FTPDownloadFile,
 ' FTPDeleteFile through FtpWebRequest): passive mode on 127.0.0.1, any user name and password,
 ' one folder as its root. The port is chosen by the system; MiscInfo tells it to the program.
 

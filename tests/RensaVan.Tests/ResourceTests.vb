@@ -5,7 +5,7 @@ Public Class ResourceTests
 
     <Fact>
     Public Sub GetValueForTagWalksThePhoneQueuePayload()
-        ' Shaped as frmMain.27.vb writes it and frmMain.26.vb reads it back: SCENECARD must not
+        ' Shaped as frmMain.PhoneSend.vb writes it and frmMain.PhoneRetrieve.vb reads it back: SCENECARD must not
         ' match SCENECARDS or SCENECARDID, and a missing tag ends the reader's loop with "".
         Dim sPayload As String = "<TITLE>Heist</TITLE><SCENECARDS><SCENECARD><SCENECARDID>7</SCENECARDID>" &
             "<HEADING>INT. BANK</HEADING></SCENECARD></SCENECARDS><SETUPS></SETUPS>"
