@@ -28,7 +28,7 @@ Public Class rptAttachments
         Me.Fields.Add("Description")
     End Sub
 
-    Private Sub rptCharacterList_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
+    Private Sub rptAttachments_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
         If Me.Attachments.Count = 0 Or _RowCounter >= Me.Attachments.Count Then
             eArgs.EOF = True
         Else

@@ -26,7 +26,7 @@ Partial Public Class rptAvery3x5
     ''' Unbound mode: these names must match the DataField values of txtHeading and txtPageNumber,
     ''' or those boxes print blank.
     ''' </summary>
-    Private Sub rptIndividual3x5_DataInitialize(sender As Object, e As System.EventArgs) Handles Me.DataInitialize
+    Private Sub rptAvery3x5_DataInitialize(sender As Object, e As System.EventArgs) Handles Me.DataInitialize
         Me.Fields.Add("SceneCardID")
         Me.Fields.Add("SceneHeading")
         Me.Fields.Add("PageNumber")
@@ -36,7 +36,7 @@ Partial Public Class rptAvery3x5
     ''' Supplies one card per call from Scenes, in list order. An empty list ends the report at
     ''' once.
     ''' </summary>
-    Private Sub rptIndividual3x5_FetchData(sender As Object, eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
+    Private Sub rptAvery3x5_FetchData(sender As Object, eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
         If Me.Scenes.Count = 0 Or _RowCounter >= Me.Scenes.Count Then
             eArgs.EOF = True
             Return
@@ -91,7 +91,7 @@ Partial Public Class rptAvery3x5
 
     End Sub
 
-    Private Sub rptIndividual3x5_ReportStart(sender As Object, e As EventArgs) Handles Me.ReportStart
+    Private Sub rptAvery3x5_ReportStart(sender As Object, e As EventArgs) Handles Me.ReportStart
 
     End Sub
 

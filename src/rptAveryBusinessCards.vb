@@ -15,7 +15,7 @@ Partial Public Class rptAveryBusinessCards
     Public CharactersBottom As Single
     Public CharactersDescription As String
 
-    Private Sub rptIndividual3x5_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
+    Private Sub rptAveryBusinessCards_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
         ' These names must match the DataField of txtHeading and txtPageNumber. FetchData fills
         ' them.
         Fields.Add("SceneCardID")
@@ -23,7 +23,7 @@ Partial Public Class rptAveryBusinessCards
         Fields.Add("PageNumber")
     End Sub
 
-    Private Sub rptIndividual3x5_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+    Private Sub rptAveryBusinessCards_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
         ' An empty Scenes list ends the report before any card prints.
         If Scenes.Count = 0 Or _RowCounter >= Scenes.Count Then
             eArgs.EOF = True
@@ -73,7 +73,7 @@ Partial Public Class rptAveryBusinessCards
         End If
     End Sub
 
-    Private Sub rptIndividual3x5_ReportStart(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.ReportStart
+    Private Sub rptAveryBusinessCards_ReportStart(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.ReportStart
 
     End Sub
 

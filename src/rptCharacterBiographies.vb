@@ -25,7 +25,7 @@ Public Class rptCharacterBiographies
         End If
     End Sub
 
-    Private Sub rptCharacterList_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
+    Private Sub rptCharacterBiographies_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
         ' Each call fills one detail row from the character at _RowCounter. Setting EOF ends the
         ' detail rows, including when there are no characters.
         If Screenplay.Characters.Count = 0 Or _RowCounter >= Screenplay.Characters.Count Then

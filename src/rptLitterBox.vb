@@ -31,7 +31,7 @@ Public Class rptLitterBox
         Fields.Add("Act")
     End Sub
 
-    Private Sub rptSceneCardSummary_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
+    Private Sub rptLitterBox_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
 
         ' One scene per call; an empty list ends the report at once.
         If Scenes.Count = 0 Or _RowCounter >= Scenes.Count Then

@@ -37,7 +37,7 @@ Partial Public Class rptLocationDetails
         End If
     End Sub
 
-    Private Sub rptCharacterList_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
+    Private Sub rptLocationDetails_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
         ' Each call supplies one location and advances _RowCounter, so _CurrentLocation holds the
         ' record that Detail1_Format lays out next.
         If Screenplay.SceneLocations.Count = 0 Or (_RowCounter >= Screenplay.SceneLocations.Count) Then

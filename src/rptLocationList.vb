@@ -30,7 +30,7 @@ Public Class rptLocationList
 
 #Region " Fetch Data "
 
-  Private Sub rptCharacterList_FetchData(sender As Object, eArgs As ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+  Private Sub rptLocationList_FetchData(sender As Object, eArgs As ActiveReport.FetchEventArgs) Handles MyBase.FetchData
     ' An empty list ends the report at once with no detail rows.
     If Me.Screenplay.SceneLocations.Count = 0 Or Me._RowCounter >= Me.Screenplay.SceneLocations.Count Then
       eArgs.EOF = True

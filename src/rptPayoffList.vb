@@ -26,7 +26,7 @@ Public Class rptPayoffList
 
     End Sub
 
-    Private Sub rptSetupList_FetchData(ByVal sender As Object, ByVal eArgs As ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+    Private Sub rptPayoffList_FetchData(ByVal sender As Object, ByVal eArgs As ActiveReport.FetchEventArgs) Handles MyBase.FetchData
 
         ' Setting EOF ends the detail rows. The counter is never reset, so one instance lists its
         ' payoffs a single time.

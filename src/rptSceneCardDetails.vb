@@ -33,7 +33,7 @@ Partial Public Class rptSceneCardDetails
             txtFiltering.Visible = True
         End If
     End Sub
-    Private Sub rptSceneCardSummary_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+    Private Sub rptSceneCardDetails_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
         ' Setting EOF ends the detail rows; an empty Scenes list prints no cards.
         If (Scenes.Count = 0) Or (_RowCounter >= Scenes.Count) Then
             eArgs.EOF = True

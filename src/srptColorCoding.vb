@@ -35,7 +35,7 @@ Public Class srptColorCoding
         If Me.SceneCard.ColorLegend6ID > 0 Then _ColorsUsed += 1
     End Sub
 
-    Private Sub srptSetups_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
+    Private Sub srptColorCoding_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
         ' With no colours assigned, the report prints no rows.
         If _ColorsUsed = 0 Or _RowCounter >= _ColorsUsed Then
             eArgs.EOF = True
