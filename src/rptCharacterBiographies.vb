@@ -64,7 +64,7 @@ Public Class rptCharacterBiographies
         End If
 
         Dim ImageSet As Boolean = False
-        Dim NotesText As String = String.Empty
+        Dim errMessage As String = String.Empty
 
         For Each CharObj As ScreenplayClasses.CharacterObject In _CurrentCharacter.CharacterObjects
             If CharObj.PrimaryDisplayFlag = 1 Then
@@ -72,7 +72,7 @@ Public Class rptCharacterBiographies
                     If objAttach.AttachedObjectID = CharObj.AttachedObjectID Then
                         Select Case objAttach.ObjectType
                             Case 1
-                                Me.picPhoto.Image = Image.FromStream(objAttach.GetThumbnail(NotesText))
+                                Me.picPhoto.Image = Image.FromStream(objAttach.GetThumbnail(errMessage))
                                 Me.picPhoto.SizeMode = SizeModes.Stretch
                             Case 2
                                 ' The temporary file only needs the attachment's extension so

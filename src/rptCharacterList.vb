@@ -42,14 +42,14 @@ Public Class rptCharacterList
             Exit Sub
         End If
         found = False
-        Dim attachedObjectID As String = String.Empty
+        Dim errMessage As String = String.Empty
         For Each characterObject In Screenplay.CharacterObjects
             If characterObject.CharacterID = _CurrentCharacter.CharacterID And characterObject.PrimaryDisplayFlag = 1 Then
                 For Each attachedObject In Screenplay.AttachedObjects
                     If attachedObject.AttachedObjectID = characterObject.AttachedObjectID Then
                         Select Case attachedObject.ObjectType
                             Case AttachmentType.Image
-                                Me.picPhoto.Image = Image.FromStream(attachedObject.GetThumbnail(attachedObjectID))
+                                Me.picPhoto.Image = Image.FromStream(attachedObject.GetThumbnail(errMessage))
                             Case AttachmentType.Document
                                 ' The file's text is a placeholder; only its extension matters, so
                                 ' the shell returns the icon associated with that file type.

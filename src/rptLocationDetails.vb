@@ -61,7 +61,7 @@ Partial Public Class rptLocationDetails
         If Screenplay.SceneLocations.Count = 0 Or (_RowCounter > Screenplay.SceneLocations.Count) Then Return
 
         Dim bFoundAttachments As Boolean = False
-        Dim sFileName As String = String.Empty
+        Dim errMessage As String = String.Empty
 
 
         ' Only primary-display objects set the thumbnail; if a location has several, the last one
@@ -72,7 +72,7 @@ Partial Public Class rptLocationDetails
                     If co.AttachedObjectID = slo.AttachedObjectID Then
                         Select Case co.ObjectType
                             Case 1
-                                picPhoto.Image = System.Drawing.Image.FromStream(co.GetThumbnail(sFileName))
+                                picPhoto.Image = System.Drawing.Image.FromStream(co.GetThumbnail(errMessage))
 
                             Case 2
                                 ' convert icon to image before making it visible

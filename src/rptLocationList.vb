@@ -57,7 +57,7 @@ Public Class rptLocationList
     If Me.Screenplay.SceneLocations.Count = 0 Or Me._RowCounter > Me.Screenplay.SceneLocations.Count Then Return
 
     Dim ImageFound As Boolean = False
-    Dim Filename As String = String.Empty
+    Dim errMessage As String = String.Empty
 
     For Each sceneLocationObject As SceneLocationObject In Me.Screenplay.SceneLocationObjects
       If sceneLocationObject.SceneLocationID = Me._CurrentLocation.SceneLocationID And sceneLocationObject.PrimaryDisplayFlag = 1 Then
@@ -65,7 +65,7 @@ Public Class rptLocationList
           If attachedObject.AttachedObjectID = sceneLocationObject.AttachedObjectID Then
             Select Case attachedObject.ObjectType
               Case 1
-                Me.picPhoto.Image = Image.FromStream(attachedObject.GetThumbnail(Filename))
+                Me.picPhoto.Image = Image.FromStream(attachedObject.GetThumbnail(errMessage))
               Case 2
                 ' The temp file borrows only the attachment's extension so that file type's
                 ' associated icon is returned; its contents do not matter.

@@ -163,7 +163,7 @@ Public Class srptAttachments
                 End If
         End Select
 
-        Dim SourcePath As String = String.Empty
+        Dim errMessage As String = String.Empty
         Dim ExtractedImage As System.Drawing.Image
         Dim wrkAttachedObject As ScreenplayClasses.AttachedObject
 
@@ -171,7 +171,7 @@ Public Class srptAttachments
 
         Select Case wrkAttachedObject.ObjectType
             Case AttachmentTypes.PHOTO
-                ExtractedImage = System.Drawing.Image.FromStream(wrkAttachedObject.GetThumbnail(SourcePath))
+                ExtractedImage = System.Drawing.Image.FromStream(wrkAttachedObject.GetThumbnail(errMessage))
                 picPhoto.Image = ExtractedImage
                 picPhoto.SizeMode = DataDynamics.ActiveReports.SizeModes.Stretch
             Case AttachmentTypes.FILE

@@ -57,7 +57,7 @@ Public Class srptSceneCharacters
         End If
 
         Dim FoundPrimary As Boolean = False
-        Dim SourcePath As String = String.Empty
+        Dim errMessage As String = String.Empty
         Dim ExtractedImage As System.Drawing.Image
 
         ' The picture comes from the character's object flagged primary, matched to
@@ -69,7 +69,7 @@ Public Class srptSceneCharacters
                     If AttachedObject.AttachedObjectID = CharObject.AttachedObjectID Then
                         Select Case AttachedObject.ObjectType
                             Case AttachmentTypes.PHOTO
-                                ExtractedImage = System.Drawing.Image.FromStream(AttachedObject.GetThumbnail(SourcePath))
+                                ExtractedImage = System.Drawing.Image.FromStream(AttachedObject.GetThumbnail(errMessage))
                                 picPhoto.Image = ExtractedImage
                                 picPhoto.SizeMode = DataDynamics.ActiveReports.SizeModes.Stretch
                             Case AttachmentTypes.FILE
