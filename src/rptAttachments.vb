@@ -69,12 +69,12 @@ Public Class rptAttachments
                     Case 2 'Any other file
                         ' An empty temp file with the attachment's extension lets the shell supply
                         ' that type's icon.
-                        Dim fn As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & IO.Path.GetExtension(CType(_CurrentAttachment, ScreenplayClasses.AttachedObject).FileName)
-                        System.IO.File.WriteAllText(fn, "Something")
-                        Dim __ico As Icon = Icon.ExtractAssociatedIcon(fn)
-                        Me.picPhoto.Image = __ico.ToBitmap
-                        __ico.Dispose()
-                        File.Delete(fn)
+                        Dim TempFile As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & IO.Path.GetExtension(CType(_CurrentAttachment, ScreenplayClasses.AttachedObject).FileName)
+                        System.IO.File.WriteAllText(TempFile, "Something")
+                        Dim fileIcon As Icon = Icon.ExtractAssociatedIcon(TempFile)
+                        Me.picPhoto.Image = fileIcon.ToBitmap
+                        fileIcon.Dispose()
+                        File.Delete(TempFile)
                         Me.picPhoto.SizeMode = DataDynamics.ActiveReports.SizeModes.Clip
                 End Select
 

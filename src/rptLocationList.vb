@@ -92,9 +92,9 @@ Public Class rptLocationList
 
     If Not ImageFound Then
       'Load the generic location picture
-      Dim GenericLocationBitMap As New Resources.ResourceManager("SaveTheCat.Images", GetType(My.Resources.Images).Assembly)
+      Dim rm As New Resources.ResourceManager("SaveTheCat.Images", GetType(My.Resources.Images).Assembly)
 
-      Me.picPhoto.Image = GenericLocationBitMap.GetObject("GenericLocation")
+      Me.picPhoto.Image = rm.GetObject("GenericLocation")
       Me.picPhoto.Visible = True
       ' Keeps the aspect ratio at the fixed height: a 200x100 image at height 0.512 gets width
       ' 1.024.

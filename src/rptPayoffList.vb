@@ -34,30 +34,30 @@ Public Class rptPayoffList
             eArgs.EOF = True
         Else
 
-            Dim _Text As String = String.Empty
+            Dim PayoffText As String = String.Empty
             Dim Payoff As ScreenplayClasses.ScenePayoff = Screenplay.ScenePayoffs(_RowCounter)
             ' An ID of zero or less means no linked scene, so only the payoff text is printed.
             If Payoff.SceneCardID > 0 Then
-                _Text = Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).PageNumber & ")" & vbCrLf & Payoff.ScenePayoff
+                PayoffText = Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(Payoff.SceneCardID).PageNumber & ")" & vbCrLf & Payoff.ScenePayoff
             Else
-                _Text = Payoff.ScenePayoff
+                PayoffText = Payoff.ScenePayoff
             End If
 
-            Me.txtPayoff.Text = _Text
+            Me.txtPayoff.Text = PayoffText
 
-            Dim _Setup As ScreenplayClasses.SceneSetup = Screenplay.GetSetupForPayoff(Payoff.ScenePayoffID)
-            If _Setup Is Nothing Then
+            Dim Setup As ScreenplayClasses.SceneSetup = Screenplay.GetSetupForPayoff(Payoff.ScenePayoffID)
+            If Setup Is Nothing Then
                 Me.txtSetup.Text = "NO SET-UP"
             Else
 
-                Dim _Text2 As String = String.Empty
-                If _Setup.SceneCardID > 0 Then
-                    _Text2 = Screenplay.GetSceneForSceneCardID(_Setup.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(_Setup.SceneCardID).PageNumber & ")" & vbCrLf & _Setup.SceneSetup
+                Dim SetupText As String = String.Empty
+                If Setup.SceneCardID > 0 Then
+                    SetupText = Screenplay.GetSceneForSceneCardID(Setup.SceneCardID).Heading & " (p. " & Screenplay.GetSceneForSceneCardID(Setup.SceneCardID).PageNumber & ")" & vbCrLf & Setup.SceneSetup
                 Else
-                    _Text2 = _Setup.SceneSetup
+                    SetupText = Setup.SceneSetup
                 End If
 
-                Me.txtSetup.Text = _Text2
+                Me.txtSetup.Text = SetupText
 
             End If
 

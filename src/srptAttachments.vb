@@ -165,20 +165,20 @@ Public Class srptAttachments
 
         Dim errMessage As String = String.Empty
         Dim ExtractedImage As System.Drawing.Image
-        Dim wrkAttachedObject As ScreenplayClasses.AttachedObject
+        Dim attachedObject As ScreenplayClasses.AttachedObject
 
-        wrkAttachedObject = Screenplay.GetAttachedObjectForAttachedObjectID(CInt(_CurrentAttachment.AttachedObjectID))
+        attachedObject = Screenplay.GetAttachedObjectForAttachedObjectID(CInt(_CurrentAttachment.AttachedObjectID))
 
-        Select Case wrkAttachedObject.ObjectType
+        Select Case attachedObject.ObjectType
             Case AttachmentTypes.PHOTO
-                ExtractedImage = System.Drawing.Image.FromStream(wrkAttachedObject.GetThumbnail(errMessage))
+                ExtractedImage = System.Drawing.Image.FromStream(attachedObject.GetThumbnail(errMessage))
                 picPhoto.Image = ExtractedImage
                 picPhoto.SizeMode = DataDynamics.ActiveReports.SizeModes.Stretch
             Case AttachmentTypes.FILE
                 ' A file shows the icon Windows associates with its extension. A temporary file
                 ' with that extension is written only so the icon can be read, and is then
                 ' deleted.
-                Dim TempPath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & IO.Path.GetExtension(wrkAttachedObject.FileName)
+                Dim TempPath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & IO.Path.GetExtension(attachedObject.FileName)
                 IO.File.WriteAllText(TempPath, "Something")
 
                 Dim ExtractedIcon As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(TempPath)
