@@ -88,25 +88,25 @@ Public Class rptAttachments
             ' previous row's background.
             Select Case _CurrentAttachment.Color
                 Case 1
-                    CType(Me.Detail1, DataDynamics.ActiveReports.Detail).BackColor = Color.Khaki
+                    Me.Detail1.BackColor = Color.Khaki
                 Case 2
-                    CType(Me.Detail1, DataDynamics.ActiveReports.Detail).BackColor = Color.PaleGreen
+                    Me.Detail1.BackColor = Color.PaleGreen
                 Case 3
-                    CType(Me.Detail1, DataDynamics.ActiveReports.Detail).BackColor = Color.LightBlue
+                    Me.Detail1.BackColor = Color.LightBlue
                 Case 4
-                    CType(Me.Detail1, DataDynamics.ActiveReports.Detail).BackColor = Color.Pink
+                    Me.Detail1.BackColor = Color.Pink
                 Case 5
-                    CType(Me.Detail1, DataDynamics.ActiveReports.Detail).BackColor = Color.Orange
+                    Me.Detail1.BackColor = Color.Orange
                 Case 6
-                    CType(Me.Detail1, DataDynamics.ActiveReports.Detail).BackColor = Color.Yellow
+                    Me.Detail1.BackColor = Color.Yellow
                 Case 7
-                    CType(Me.Detail1, DataDynamics.ActiveReports.Detail).BackColor = Color.Chartreuse
+                    Me.Detail1.BackColor = Color.Chartreuse
                 Case 8
-                    CType(Me.Detail1, DataDynamics.ActiveReports.Detail).BackColor = Color.Cyan
+                    Me.Detail1.BackColor = Color.Cyan
                 Case 9
-                    CType(Me.Detail1, DataDynamics.ActiveReports.Detail).BackColor = Color.Magenta
+                    Me.Detail1.BackColor = Color.Magenta
                 Case 10
-                    CType(Me.Detail1, DataDynamics.ActiveReports.Detail).BackColor = Color.DarkOrange
+                    Me.Detail1.BackColor = Color.DarkOrange
             End Select
 
         End If

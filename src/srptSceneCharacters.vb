@@ -39,9 +39,7 @@ Public Class srptSceneCharacters
 
         _CurrentCharacter = SceneCard.SceneCardCharacters(_RowCounter)
 
-        Dim wrkCharacter = Screenplay.GetCharacterForCharacterID(_CurrentCharacter.CharacterID)
-
-        txtName.Text = wrkCharacter.CharacterName
+        txtName.Text = Screenplay.GetCharacterForCharacterID(_CurrentCharacter.CharacterID).CharacterName
         txtDescription.Text = _CurrentCharacter.Description
         _RowCounter += 1
 
