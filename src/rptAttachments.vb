@@ -63,10 +63,10 @@ Public Class rptAttachments
 
                 ' Any other ObjectType leaves the previous row's image in picPhoto.
                 Select Case CType(_CurrentAttachment, ScreenplayClasses.AttachedObject).ObjectType
-                    Case 1 'Image
+                    Case AttachedObjectTypes.Image
                         Me.picPhoto.Image = Image.FromStream(CType(_CurrentAttachment, ScreenplayClasses.AttachedObject).GetThumbnail(errMessage))
                         Me.picPhoto.SizeMode = DataDynamics.ActiveReports.SizeModes.Zoom
-                    Case 2 'Any other file
+                    Case AttachedObjectTypes.File
                         ' An empty temp file with the attachment's extension lets the shell supply
                         ' that type's icon.
                         Dim TempFile As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & IO.Path.GetExtension(CType(_CurrentAttachment, ScreenplayClasses.AttachedObject).FileName)
@@ -87,25 +87,25 @@ Public Class rptAttachments
             ' Detail1 is one section reused for every row, so a Color outside 1 to 10 keeps the
             ' previous row's background.
             Select Case _CurrentAttachment.Color
-                Case 1
+                Case CardColors.Khaki
                     Me.Detail1.BackColor = Color.Khaki
-                Case 2
+                Case CardColors.PaleGreen
                     Me.Detail1.BackColor = Color.PaleGreen
-                Case 3
+                Case CardColors.LightBlue
                     Me.Detail1.BackColor = Color.LightBlue
-                Case 4
+                Case CardColors.Pink
                     Me.Detail1.BackColor = Color.Pink
-                Case 5
+                Case CardColors.Orange
                     Me.Detail1.BackColor = Color.Orange
-                Case 6
+                Case CardColors.BrightYellow
                     Me.Detail1.BackColor = Color.Yellow
-                Case 7
+                Case CardColors.BrightChartreuse
                     Me.Detail1.BackColor = Color.Chartreuse
-                Case 8
+                Case CardColors.BrightCyan
                     Me.Detail1.BackColor = Color.Cyan
-                Case 9
+                Case CardColors.BrightMagenta
                     Me.Detail1.BackColor = Color.Magenta
-                Case 10
+                Case CardColors.BrightDarkOrange
                     Me.Detail1.BackColor = Color.DarkOrange
             End Select
 

@@ -71,10 +71,10 @@ Public Class rptCharacterBiographies
                 For Each objAttach As ScreenplayClasses.AttachedObject In Screenplay.AttachedObjects
                     If objAttach.AttachedObjectID = CharObj.AttachedObjectID Then
                         Select Case objAttach.ObjectType
-                            Case 1
+                            Case AttachedObjectTypes.Image
                                 Me.picPhoto.Image = Image.FromStream(objAttach.GetThumbnail(errMessage))
                                 Me.picPhoto.SizeMode = SizeModes.Stretch
-                            Case 2
+                            Case AttachedObjectTypes.File
                                 ' The temporary file only needs the attachment's extension so
                                 ' Windows returns its associated icon. A FileName without an
                                 ' extension gives the default icon.

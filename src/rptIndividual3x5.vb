@@ -89,11 +89,11 @@ Partial Public Class rptIndividual3x5
         ' The type is read back from the hidden bound box, so CInt throws if its text is not
         ' numeric. Values other than 0, 1 and 2 keep the colour left from the previous card.
         Select Case CInt(txtEmotionalChangeType.Text)
-            Case 0
+            Case CommonEnumerations.SceneEmotionalChangeType.NotSet
                 lblEmotionalChange.BackColor = Color.White
-            Case 1
+            Case CommonEnumerations.SceneEmotionalChangeType.Positive
                 lblEmotionalChange.BackColor = Color.LimeGreen
-            Case 2
+            Case CommonEnumerations.SceneEmotionalChangeType.Negative
                 lblEmotionalChange.BackColor = Color.Red
         End Select
 

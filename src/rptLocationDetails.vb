@@ -71,10 +71,10 @@ Partial Public Class rptLocationDetails
                 For Each co As ScreenplayClasses.AttachedObject In Screenplay.AttachedObjects
                     If co.AttachedObjectID = slo.AttachedObjectID Then
                         Select Case co.ObjectType
-                            Case 1
+                            Case AttachedObjectTypes.Image
                                 picPhoto.Image = System.Drawing.Image.FromStream(co.GetThumbnail(errMessage))
 
-                            Case 2
+                            Case AttachedObjectTypes.File
                                 ' convert icon to image before making it visible
                                 Dim TempPath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & Path.GetExtension(co.FileName)     'full path to file in temp directory
                                 ' ExtractAssociatedIcon needs an existing file, so a placeholder

@@ -64,9 +64,9 @@ Public Class rptLocationList
         For Each attachedObject As ScreenplayClasses.AttachedObject In Me.Screenplay.AttachedObjects
           If attachedObject.AttachedObjectID = sceneLocationObject.AttachedObjectID Then
             Select Case attachedObject.ObjectType
-              Case 1
+              Case AttachedObjectTypes.Image
                 Me.picPhoto.Image = Image.FromStream(attachedObject.GetThumbnail(errMessage))
-              Case 2
+              Case AttachedObjectTypes.File
                 ' The temp file borrows only the attachment's extension so that file type's
                 ' associated icon is returned; its contents do not matter.
                 Dim TempFile As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\Test" & IO.Path.GetExtension(attachedObject.FileName)
