@@ -171,11 +171,11 @@ Partial Public Class BigSceneCard
                 ' change only that copy until RowValidated.
                 If Me._PayoffInEdit Is Nothing Then
                     Me._PayoffInEdit = New ScreenplayClasses.ScenePayoff
-                    Dim scpC As ScreenplayClasses.ScenePayoff = Me._Payoffs.Item(e.RowIndex)
-                    Me._PayoffInEdit.Database = scpC.Database
-                    Me._PayoffInEdit.SceneCardID = scpC.SceneCardID
-                    Me._PayoffInEdit.ScenePayoff = scpC.ScenePayoff
-                    Me._PayoffInEdit.ScenePayoffID = scpC.ScenePayoffID
+                    Dim OriginalPayoff As ScreenplayClasses.ScenePayoff = Me._Payoffs.Item(e.RowIndex)
+                    Me._PayoffInEdit.Database = OriginalPayoff.Database
+                    Me._PayoffInEdit.SceneCardID = OriginalPayoff.SceneCardID
+                    Me._PayoffInEdit.ScenePayoff = OriginalPayoff.ScenePayoff
+                    Me._PayoffInEdit.ScenePayoffID = OriginalPayoff.ScenePayoffID
                 End If
                 scp = Me._PayoffInEdit
                 Me._PayoffRowInEdit = e.RowIndex
@@ -379,9 +379,9 @@ Partial Public Class BigSceneCard
 
             Me.Controls.Remove(SC)
             SC.Dispose()
-            Dim BMD As IntPtr = BM.GetHicon
+            Dim handle As IntPtr = BM.GetHicon
             Dim frmMain As RensaVan.frmMain = CType(Me.FindForm, RensaVan.frmMain)
-            CType(Me.FindForm, RensaVan.frmMain).SceneCardCursor = New Cursor(BMD)
+            CType(Me.FindForm, RensaVan.frmMain).SceneCardCursor = New Cursor(handle)
 
             ' GetHicon made a separate icon, so the bitmap can be released before the drag starts.
             BM.Dispose()

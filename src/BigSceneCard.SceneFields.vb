@@ -505,8 +505,8 @@ Partial Public Class BigSceneCard
                                                 Dim NewFilePath As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" &
                                                     "Test" & IO.Path.GetExtension(Obj.FileName)
                                                 System.IO.File.WriteAllText(NewFilePath, "Something")
-                                                Dim wrkIcon As Icon = Icon.ExtractAssociatedIcon(NewFilePath)
-                                                e.Value = wrkIcon.ToBitmap
+                                                Dim fileIcon As Icon = Icon.ExtractAssociatedIcon(NewFilePath)
+                                                e.Value = fileIcon.ToBitmap
                                                 System.IO.File.Delete(NewFilePath)
                                         End Select
                                         WasFound = True

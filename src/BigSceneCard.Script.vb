@@ -401,7 +401,7 @@ Partial Public Class BigSceneCard
 
         Dim LineHeight As Short = 0
         Dim TextBoxHeight As Short = 0
-        Dim Loop1 As Boolean
+        Dim ControlRemoved As Boolean
 
         Dim DDLTop As Short = 0
         Dim DDLHeight As Short = 0
@@ -423,14 +423,14 @@ Partial Public Class BigSceneCard
             ' Removing a control while For Each is walking Controls would break the enumerator.
             ' Instead, one control is removed per pass and the scan starts again until a pass
             ' removes nothing. The button and the tip label are kept.
-            Loop1 = True
-            Do While Loop1 = True
-                Loop1 = False
+            ControlRemoved = True
+            Do While ControlRemoved = True
+                ControlRemoved = False
                 For Each Ctrl In pnlScriptPage.Controls
                     If Ctrl.name <> "cmdDualDialog" And Ctrl.name <> "lblScriptTip" Then
                         pnlScriptPage.Controls.Remove(Ctrl)
                         Ctrl.Dispose()
-                        Loop1 = True
+                        ControlRemoved = True
                         Exit For
                     End If
                 Next
@@ -487,10 +487,10 @@ Partial Public Class BigSceneCard
                 NewTextBox.AcceptsTab = True
 
                 'Set up appropriate events
-                AddHandler NewTextBox.TextChanged, AddressOf TextBox1_TextChanged
-                AddHandler NewTextBox.KeyDown, AddressOf TextBox1_KeyDown
-                AddHandler NewTextBox.GotFocus, AddressOf TextBox1_GotFocus
-                AddHandler NewTextBox.Validated, AddressOf TextBox1_Validated
+                AddHandler NewTextBox.TextChanged, AddressOf ScriptBox_TextChanged
+                AddHandler NewTextBox.KeyDown, AddressOf ScriptBox_KeyDown
+                AddHandler NewTextBox.GotFocus, AddressOf ScriptBox_GotFocus
+                AddHandler NewTextBox.Validated, AddressOf ScriptBox_Validated
 
                 NewTextBox.Font = lblScriptTip.Font
 
@@ -655,7 +655,7 @@ Partial Public Class BigSceneCard
     ''' A box grows or shrinks with its lines (22 pixels for the first, 18 for each more), and the
     ''' boxes below it move by the same amount.
     ''' </summary>
-    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs)
+    Private Sub ScriptBox_TextChanged(sender As Object, e As EventArgs)
         If _Skipit Then Exit Sub
         Dim Box As TextBox = CType(sender, TextBox)
         Dim Shift As Integer = 22 + (Box.GetLineFromCharIndex(Box.TextLength) * 18) - Box.Height
@@ -674,7 +674,7 @@ Partial Public Class BigSceneCard
     ''' Entering a box clears the hint, puts the dual-dialogue button beside a character and
     ''' scrolls the page so the box is in view.
     ''' </summary>
-    Private Sub TextBox1_GotFocus(sender As Object, e As EventArgs)
+    Private Sub ScriptBox_GotFocus(sender As Object, e As EventArgs)
         Dim Box As TextBox = CType(sender, TextBox)
         If Box.Text = ScriptHint Then
             _Skipit = True
@@ -693,7 +693,7 @@ Partial Public Class BigSceneCard
     ''' <summary>
     ''' Leaving a box stores its text in its script part. A box of an earlier layout has no part.
     ''' </summary>
-    Private Sub TextBox1_Validated(sender As Object, e As EventArgs)
+    Private Sub ScriptBox_Validated(sender As Object, e As EventArgs)
         Dim ErrorString As String = String.Empty
         Dim Index As Integer = _TextBoxes.IndexOf(CType(sender, TextBox))
         If Index < 0 Then Exit Sub
@@ -719,7 +719,7 @@ Partial Public Class BigSceneCard
     ''' Backspace in an empty element removes it; Up and Down at the first or last line move to the
     ''' element before or after.
     ''' </summary>
-    Private Sub TextBox1_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub ScriptBox_KeyDown(sender As Object, e As KeyEventArgs)
         Dim Box As TextBox = CType(sender, TextBox)
         Dim Index As Integer = _TextBoxes.IndexOf(Box)
         Dim Types() As String = {"Action", "Character", "Parenthetical", "Dialogue", "Transition"}

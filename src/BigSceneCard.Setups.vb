@@ -638,8 +638,8 @@ Partial Public Class BigSceneCard
                     '2. show the link-to-payoff form if the pay-off is not linked
                     If ThisSetup Is Nothing Then
                         '2. get the pay-offs in the screenplay that are NOT attached to any set-up
-                        Dim AllUnattachedPayoffs As New frmSetupPayoffSelector
-                        With AllUnattachedPayoffs
+                        Dim AllUnlinkedSetups As New frmSetupPayoffSelector
+                        With AllUnlinkedSetups
                             .Screenplay = _Screenplay
                             .BoardSections = _BoardSections
                             ' The selector lists set-ups here. The chosen set-up takes this
@@ -660,7 +660,7 @@ Partial Public Class BigSceneCard
                                     With frmError
                                         .SerialNumber = My.Settings.SerialNumber
                                         .FileName = _Screenplay.Database.ConnectionString
-                                        .ErrorMessage = "Error saving screenplay after linking set-up " & CType(AllUnattachedPayoffs.SelectedObject, SceneSetup).SceneSetupID & " to pay-off " & ThisPayoff.ScenePayoffID & "."
+                                        .ErrorMessage = "Error saving screenplay after linking set-up " & CType(AllUnlinkedSetups.SelectedObject, SceneSetup).SceneSetupID & " to pay-off " & ThisPayoff.ScenePayoffID & "."
                                         .ex = ex
                                         .ShowDialog()
                                     End With
@@ -682,8 +682,8 @@ Partial Public Class BigSceneCard
                                 UpdateSmallSceneCard(False)
                             End If
                         End With
-                        AllUnattachedPayoffs.Dispose()
-                        AllUnattachedPayoffs = Nothing
+                        AllUnlinkedSetups.Dispose()
+                        AllUnlinkedSetups = Nothing
                     Else
                         'confirm deletion
                         MyMessage = New frmMessage
@@ -695,13 +695,13 @@ Partial Public Class BigSceneCard
 
                         'if we reach this far then delete the row
                         'note that we delete only the link to the pay-off, not the payoff itself
-                        Dim collTemp As SceneSetup
+                        Dim LinkedSetup As SceneSetup
                         ' This fetches the same set-up that ThisSetup was found from above.
-                        collTemp = _Screenplay.GetSetupForPayoff(ThisPayoff.ScenePayoffID)
+                        LinkedSetup = _Screenplay.GetSetupForPayoff(ThisPayoff.ScenePayoffID)
                         Dim ScenePayoffID As Integer
                         ' Keep the old ID so the catch block can put the link back if Save throws.
-                        ScenePayoffID = collTemp.ScenePayoffID
-                        collTemp.ScenePayoffID = 0
+                        ScenePayoffID = LinkedSetup.ScenePayoffID
+                        LinkedSetup.ScenePayoffID = 0
 
                         Try
                             If Screenplay.FileIsReadOnly = True OrElse _Screenplay.Save(TheMessage) Then
@@ -713,16 +713,16 @@ Partial Public Class BigSceneCard
                             With frmError
                                 .SerialNumber = My.Settings.SerialNumber
                                 .FileName = _Screenplay.Database.ConnectionString
-                                .ErrorMessage = "Error removing link between set-up " & collTemp.SceneSetupID & " and pay-off " & ThisPayoff.ScenePayoffID & "."
+                                .ErrorMessage = "Error removing link between set-up " & LinkedSetup.SceneSetupID & " and pay-off " & ThisPayoff.ScenePayoffID & "."
                                 .ex = ex
                                 .ShowDialog()
                             End With
                             'undo in-memory change if save was not successful
-                            collTemp.ScenePayoffID = ScenePayoffID
+                            LinkedSetup.ScenePayoffID = ScenePayoffID
                         End Try
 
                         'update the indicators in the book-marks to the scene cards 
-                        CType(Me.FindForm(), frmMain).RefreshSceneCardIndicators(_Screenplay.GetSceneForSceneCardID(collTemp.SceneCardID))
+                        CType(Me.FindForm(), frmMain).RefreshSceneCardIndicators(_Screenplay.GetSceneForSceneCardID(LinkedSetup.SceneCardID))
 
                         'refresh the contents of the open attachment tab because the pay-off is no longer available in the list
                         If _SelectedTab IsNot Nothing Then

@@ -484,10 +484,10 @@ Public Class SceneCard
 
                                             System.IO.File.WriteAllText(strTempFileLocation, "Something")
 
-                                            Dim i As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(strTempFileLocation)
+                                            Dim fileIcon As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(strTempFileLocation)
 
-                                            _Thumbnail = i.ToBitmap
-                                            i.Dispose()
+                                            _Thumbnail = fileIcon.ToBitmap
+                                            fileIcon.Dispose()
 
                                             System.IO.File.Delete(strTempFileLocation)
 
@@ -806,10 +806,10 @@ Public Class SceneCard
 
                                         System.IO.File.WriteAllText(strTempFileLocation, "Something")
 
-                                        Dim i As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(strTempFileLocation)
+                                        Dim fileIcon As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(strTempFileLocation)
 
-                                        _Thumbnail = i.ToBitmap
-                                        i.Dispose()
+                                        _Thumbnail = fileIcon.ToBitmap
+                                        fileIcon.Dispose()
 
                                         System.IO.File.Delete(strTempFileLocation)
 
@@ -1566,7 +1566,7 @@ Public Class SceneCard
 
     End Sub
 
-    Private Sub Label1_Click(sender As System.Object, e As System.EventArgs) Handles lblConflictType.Click, lblEmotionalChangeType.Click
+    Private Sub TypeLabel_Click(sender As System.Object, e As System.EventArgs) Handles lblConflictType.Click, lblEmotionalChangeType.Click
 
         Me.BringToFront()
 
@@ -1881,7 +1881,7 @@ Public Class SceneCard
 
     End Sub
 
-    Private Sub lblSetupPayOff_MouseHover1(sender As System.Object, e As System.EventArgs) Handles lblSetupPayOff.MouseHover
+    Private Sub lblSetupPayOff_MouseHover(sender As System.Object, e As System.EventArgs) Handles lblSetupPayOff.MouseHover
 
 
     End Sub
@@ -2109,7 +2109,7 @@ Public Class SceneCard
             ' move on the tack.
             If _SceneCard.OnBoard = 1 AndAlso e.Button = Windows.Forms.MouseButtons.Left AndAlso _Moving = True Then
 
-                Dim strActNumder As String = String.Empty
+                Dim strActNumber As String = String.Empty
 
                 If Me.Parent Is CType(Me.FindForm(), frmMain).pnlBoard Then
 
@@ -2275,7 +2275,7 @@ Public Class SceneCard
 
                                 ElseIf objCard.tag.ToString.StartsWith("Act") Then
 
-                                    strActNumder = objCard.tag.ToString
+                                    strActNumber = objCard.tag.ToString
 
                                     _LastObjectMoved = Nothing
 
@@ -2283,7 +2283,7 @@ Public Class SceneCard
 
                                         If Not objActLabel.tag = "SceneCard" Then
 
-                                            If CStr(objActLabel.tag.ToString) = strActNumder Then
+                                            If CStr(objActLabel.tag.ToString) = strActNumber Then
 
                                                 objActLabel.top += Me.Height
 
@@ -2298,7 +2298,7 @@ Public Class SceneCard
                                             ' The labels for acts 2a, 2b and 3 travel with beat
                                             ' sections 9, 14 and 19, so moving one moves its
                                             ' partner by the same amount.
-                                            If strActNumder = "Act:2a" And objActLabel.tag = "BoardBeatSection:9" Or strActNumder = "Act:2b" And objActLabel.tag = "BoardBeatSection:14" Or strActNumder = "Act:3" And objActLabel.tag = "BoardBeatSection:19" Then
+                                            If strActNumber = "Act:2a" And objActLabel.tag = "BoardBeatSection:9" Or strActNumber = "Act:2b" And objActLabel.tag = "BoardBeatSection:14" Or strActNumber = "Act:3" And objActLabel.tag = "BoardBeatSection:19" Then
 
                                                 objActLabel.top += Me.Height
 
@@ -2322,25 +2322,25 @@ Public Class SceneCard
 
                                     If objCard.tag.ToString = "BoardBeatSection:9" Then
 
-                                        strActNumder = "Act:2a"
+                                        strActNumber = "Act:2a"
 
                                         objCard.top += Me.Height
 
                                     ElseIf objCard.tag.ToString = "BoardBeatSection:14" Then
 
-                                        strActNumder = "Act:2b"
+                                        strActNumber = "Act:2b"
 
                                         objCard.top += Me.Height
 
                                     ElseIf objCard.tag.ToString = "BoardBeatSection:19" Then
 
-                                        strActNumder = "Act:3"
+                                        strActNumber = "Act:3"
 
                                         objCard.top += Me.Height
 
                                     Else
 
-                                        strActNumder = String.Empty
+                                        strActNumber = String.Empty
 
                                         _BeforeOrAfterMovedObject = 1
                                         objCard.top += Me.Height
@@ -2349,7 +2349,7 @@ Public Class SceneCard
 
                                     End If
 
-                                    If strActNumder = String.Empty Then
+                                    If strActNumber = String.Empty Then
 
                                         Exit For
 
@@ -2359,7 +2359,7 @@ Public Class SceneCard
 
                                             If objActLabel.tag <> "SceneCard" Then
 
-                                                If CStr(objActLabel.tag.ToString) = strActNumder Then
+                                                If CStr(objActLabel.tag.ToString) = strActNumber Then
 
                                                     ' intAfterTop starts at 16000, above any label's
                                                     ' top, so the topmost label of this act ends up in
@@ -2422,19 +2422,19 @@ Public Class SceneCard
 
                                         'It is the act number
 
-                                        strActNumder = objCard.tag.ToString
+                                        strActNumber = objCard.tag.ToString
 
                                         For Each objActLabel As Object In Me.Parent.Controls
 
                                             If objActLabel.tag <> "SceneCard" Then
 
-                                                If CStr(objActLabel.tag.ToString) = strActNumder Then
+                                                If CStr(objActLabel.tag.ToString) = strActNumber Then
 
                                                     objActLabel.top -= Me.Height
 
                                                 End If
 
-                                                If strActNumder = "Act:2a" And objActLabel.tag = "BoardBeatSection:9" Or strActNumder = "Act:2b" And objActLabel.tag = "BoardBeatSection:14" Or strActNumder = "Act:3" And objActLabel.tag = "BoardBeatSection:19" Then
+                                                If strActNumber = "Act:2a" And objActLabel.tag = "BoardBeatSection:9" Or strActNumber = "Act:2b" And objActLabel.tag = "BoardBeatSection:14" Or strActNumber = "Act:3" And objActLabel.tag = "BoardBeatSection:19" Then
 
                                                     objActLabel.top -= Me.Height
                                                     _LastObjectMoved = objActLabel
@@ -2451,29 +2451,29 @@ Public Class SceneCard
 
                                         If objCard.tag.ToString = "BoardBeatSection:9" Then
 
-                                            strActNumder = "Act:2a"
+                                            strActNumber = "Act:2a"
 
                                         ElseIf objCard.tag.ToString = "BoardBeatSection:14" Then
 
-                                            strActNumder = "Act:2b"
+                                            strActNumber = "Act:2b"
 
                                         ElseIf objCard.tag.ToString = "BoardBeatSection:19" Then
 
-                                            strActNumder = "Act:3"
+                                            strActNumber = "Act:3"
 
                                         Else
 
-                                            strActNumder = String.Empty
+                                            strActNumber = String.Empty
 
                                         End If
 
-                                        If strActNumder <> String.Empty Then
+                                        If strActNumber <> String.Empty Then
 
                                             For Each objActLabel As Object In Me.Parent.Controls
 
                                                 If objActLabel.tag <> "SceneCard" Then
 
-                                                    If CStr(objActLabel.tag.ToString) = strActNumder Then
+                                                    If CStr(objActLabel.tag.ToString) = strActNumber Then
 
                                                         objActLabel.top -= Me.Height
 

@@ -49,14 +49,14 @@ Public Class frmReportPreview
     End Sub
 
     Private Sub arvMain_Load(sender As Object, e As EventArgs) Handles arvMain.Load
-        Dim Handler As New System.Resources.ResourceManager("RensaVan.Images", GetType(Global.RensaVan.My.Resources.Images).Assembly)
+        Dim rm As New System.Resources.ResourceManager("RensaVan.Images", GetType(Global.RensaVan.My.Resources.Images).Assembly)
 
         ' The ImageIndex values below assume the list already holds 14 images, so these land at 14
         ' (Excel), 15 (PDF) and 16 (NotePad). Reordering these adds changes which icon each button
         ' shows.
-        arvMain.Toolbar.Images.Images.Add(Handler.GetObject("ExcelIcon")) ' pic can be replace with the new pic 
-        arvMain.Toolbar.Images.Images.Add(Handler.GetObject("PDFIcon")) ' pic can be replace with the new pic 
-        arvMain.Toolbar.Images.Images.Add(Handler.GetObject("NotePad")) ' pic can be replace with the new pic 
+        arvMain.Toolbar.Images.Images.Add(rm.GetObject("ExcelIcon")) ' pic can be replace with the new pic 
+        arvMain.Toolbar.Images.Images.Add(rm.GetObject("PDFIcon")) ' pic can be replace with the new pic 
+        arvMain.Toolbar.Images.Images.Add(rm.GetObject("NotePad")) ' pic can be replace with the new pic 
 
         'Creating  toolbar button for PDF Export
         Dim btnExportToPDF As New DataDynamics.ActiveReports.Toolbar.Button

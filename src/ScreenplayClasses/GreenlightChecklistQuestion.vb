@@ -88,10 +88,10 @@ Public Class GreenlightChecklistQuestion
       _database = db
       ' The requested ID is stored before the lookup, so it stays set even when False is returned.
       _GreenlightChecklistQuestionID = ID
-      Dim SQLCommand As String
-      SQLCommand = "SELECT ScreenplayID,QuestionNumber,Answer FROM GreenlightChecklistQuestion WHERE GreenlightChecklistQuestionID = @GreenlightChecklistQuestionID"
+      Dim sql As String
+      sql = "SELECT ScreenplayID,QuestionNumber,Answer FROM GreenlightChecklistQuestion WHERE GreenlightChecklistQuestionID = @GreenlightChecklistQuestionID"
       Try
-         Using command As New SQLite.SQLiteCommand(SQLCommand, _database)
+         Using command As New SQLite.SQLiteCommand(sql, _database)
          command.Parameters.Add("@GreenlightChecklistQuestionID", DbType.Int32)
          command.Parameters("@GreenlightChecklistQuestionID").Value = ID
          Using adapter As New SQLite.SQLiteDataAdapter
@@ -122,16 +122,16 @@ Public Class GreenlightChecklistQuestion
    End Function
    Public Function InsertNewRecord(ByRef db As SQLite.SQLiteConnection, ByRef ErrorMessage As String) As Boolean
       _database = db
-      Dim SQLCommand As String = String.Empty
+      Dim sql As String = String.Empty
       Try
          ' Let's do the insert
          Using command As SQLite.SQLiteCommand = _database.CreateCommand
          command.Connection = _database
          ' Running last_insert_rowid in the same command lets ExecuteScalar hand back the
          ' generated key. The ID column is left for the database to fill.
-         SQLCommand = "INSERT INTO GreenlightChecklistQuestion (ScreenplayID,QuestionNumber,Answer) " & _
+         sql = "INSERT INTO GreenlightChecklistQuestion (ScreenplayID,QuestionNumber,Answer) " & _
             "VALUES (@ScreenplayID,@QuestionNumber,@Answer);SELECT last_insert_rowid() from GreenlightChecklistQuestion"
-         command.CommandText = SQLCommand
+         command.CommandText = sql
          If AddParameters(command) = False Then
             ErrorMessage = ErrorMessage & "Unable to insert the new row in GreenlightChecklistQuestion." & vbCrLf
             Return False
@@ -156,13 +156,13 @@ Public Class GreenlightChecklistQuestion
       ' connection from InitWithID, InsertNewRecord or the property.
       If _dirty = False Then Return True
       Try
-         Dim SQLCommand As String = String.Empty
+         Dim sql As String = String.Empty
          Using command As SQLite.SQLiteCommand = _database.CreateCommand
          command.Connection = _database
-         SQLCommand = "UPDATE GreenlightChecklistQuestion "
-         SQLCommand = SQLCommand & "SET ScreenplayID = @ScreenplayID,QuestionNumber = @QuestionNumber,Answer = @Answer "
-         SQLCommand = SQLCommand & "WHERE GreenlightChecklistQuestionID = @GreenlightChecklistQuestionID"
-         command.CommandText = SQLCommand
+         sql = "UPDATE GreenlightChecklistQuestion "
+         sql = sql & "SET ScreenplayID = @ScreenplayID,QuestionNumber = @QuestionNumber,Answer = @Answer "
+         sql = sql & "WHERE GreenlightChecklistQuestionID = @GreenlightChecklistQuestionID"
+         command.CommandText = sql
          ' The WHERE clause uses the current ID, so a changed GreenlightChecklistQuestionID makes
          ' this update a different row, or none at all.
          command.Parameters.Add("@GreenlightChecklistQuestionID", DbType.Int32)
@@ -189,13 +189,13 @@ Public Class GreenlightChecklistQuestion
    Public Function Delete(ByRef ErrorMessage As String) As Boolean
       Try
          ' Let's do the delete
-         Dim SQLCommand As String
-         SQLCommand = "DELETE FROM GreenlightChecklistQuestion WHERE GreenlightChecklistQuestionID = @GreenlightChecklistQuestionID"
+         Dim sql As String
+         sql = "DELETE FROM GreenlightChecklistQuestion WHERE GreenlightChecklistQuestionID = @GreenlightChecklistQuestionID"
          Dim command As SQLite.SQLiteCommand
          command = _database.CreateCommand
          Using command
          command.Connection = _database
-         command.CommandText = SQLCommand
+         command.CommandText = sql
          command.Parameters.Add("@GreenlightChecklistQuestionID", DbType.Int32)
          command.Parameters("@GreenlightChecklistQuestionID").Value = _GreenlightChecklistQuestionID
          Dim RowCount As Integer

@@ -87,10 +87,10 @@ Public Class Logline
       _database = db
       ' The ID is kept even when no row matches; the other fields then keep their previous values.
       _LoglineID = ID
-      Dim SQLCommand As String
-      SQLCommand = "SELECT ScreenplayID,Logline,CurrentLoglineFlag FROM Logline WHERE LoglineID = @LoglineID"
+      Dim sql As String
+      sql = "SELECT ScreenplayID,Logline,CurrentLoglineFlag FROM Logline WHERE LoglineID = @LoglineID"
       Try
-         Using command As New SQLite.SQLiteCommand(SQLCommand, _database)
+         Using command As New SQLite.SQLiteCommand(sql, _database)
             command.Parameters.Add("@LoglineID", DbType.Int32)
             command.Parameters("@LoglineID").Value = ID
             Using adapter As New SQLite.SQLiteDataAdapter
@@ -121,16 +121,16 @@ Public Class Logline
    End Function
    Public Function InsertNewRecord(ByRef db As SQLite.SQLiteConnection, ByRef ErrorMessage As String) As Boolean
       _database = db
-      Dim SQLCommand As String = String.Empty
+      Dim sql As String = String.Empty
       Try
          ' Let's do the insert
          Using command As SQLite.SQLiteCommand = _database.CreateCommand
             command.Connection = _database
             ' The SELECT runs in the same command, so ExecuteScalar returns the new row's ID.
             ' LoglineID is assigned by the database, not inserted.
-            SQLCommand = "INSERT INTO Logline (ScreenplayID,Logline,CurrentLoglineFlag) " & _
+            sql = "INSERT INTO Logline (ScreenplayID,Logline,CurrentLoglineFlag) " & _
                "VALUES (@ScreenplayID,@Logline,@CurrentLoglineFlag);SELECT last_insert_rowid() from Logline"
-            command.CommandText = SQLCommand
+            command.CommandText = sql
             If AddParameters(command) = False Then
                ErrorMessage = ErrorMessage & "Unable to insert the new row in Logline." & vbCrLf
                Return False
@@ -155,13 +155,13 @@ Public Class Logline
       ' set, by InitWithID, InsertNewRecord or the property.
       If _dirty = False Then Return True
       Try
-         Dim SQLCommand As String = String.Empty
+         Dim sql As String = String.Empty
          Using command As SQLite.SQLiteCommand = _database.CreateCommand
             command.Connection = _database
-            SQLCommand = "UPDATE Logline "
-            SQLCommand = SQLCommand & "SET ScreenplayID = @ScreenplayID,Logline = @Logline,CurrentLoglineFlag = @CurrentLoglineFlag "
-            SQLCommand = SQLCommand & "WHERE LoglineID = @LoglineID"
-            command.CommandText = SQLCommand
+            sql = "UPDATE Logline "
+            sql = sql & "SET ScreenplayID = @ScreenplayID,Logline = @Logline,CurrentLoglineFlag = @CurrentLoglineFlag "
+            sql = sql & "WHERE LoglineID = @LoglineID"
+            command.CommandText = sql
             ' The UPDATE is keyed on the current LoglineID, so changing that property first redirects
             ' the write to the row with the new ID.
             command.Parameters.Add("@LoglineID", DbType.Int32)
@@ -188,11 +188,11 @@ Public Class Logline
    Public Function Delete(ByRef ErrorMessage As String) As Boolean
       Try
          ' Let's do the delete
-         Dim SQLCommand As String
-         SQLCommand = "DELETE FROM Logline WHERE LoglineID = @LoglineID"
+         Dim sql As String
+         sql = "DELETE FROM Logline WHERE LoglineID = @LoglineID"
          Using command As SQLite.SQLiteCommand = _database.CreateCommand
             command.Connection = _database
-            command.CommandText = SQLCommand
+            command.CommandText = sql
             command.Parameters.Add("@LoglineID", DbType.Int32)
             command.Parameters("@LoglineID").Value = _LoglineID
             Dim RowCount As Integer
