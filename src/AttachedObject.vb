@@ -41,7 +41,7 @@ Public Class AttachedObject
             _AttachedObject = value
 
             ' Receives any error text from GetThumbnail or GetFullImage.
-            Dim PartNumber As String = String.Empty
+            Dim ErrMessage As String = String.Empty
 
             If _AttachedObject IsNot Nothing Then
 
@@ -78,7 +78,7 @@ Public Class AttachedObject
                                         ' The stream is not closed here, because GDI+ needs the
                                         ' source stream for the lifetime of an image loaded with
                                         ' FromStream.
-                                        _Thumbnail = DirectCast(Image.FromStream(_AttachedObject.GetThumbnail(PartNumber)), Image)
+                                        _Thumbnail = DirectCast(Image.FromStream(_AttachedObject.GetThumbnail(ErrMessage)), Image)
                                     Case ScreenplayClasses.AttachedObject.Views.FullImage
                                         ' Full-image view has no thumbnail column, so title and
                                         ' line span the whole card. On a 311-wide card the title
@@ -88,12 +88,12 @@ Public Class AttachedObject
                                         lblLine.Left = 6
                                         lblLine.Width = Me.Width - 14
 
-                                        picFullImage.Image = DirectCast(Image.FromStream(_AttachedObject.GetFullImage(PartNumber)), Image)
+                                        picFullImage.Image = DirectCast(Image.FromStream(_AttachedObject.GetFullImage(ErrMessage)), Image)
                                         picFullImage.Visible = True
                                         rtfNotes.Visible = False
                                 End Select
                             Case AttachedObjectTypes.File
-                                _Thumbnail = DirectCast(Image.FromStream(_AttachedObject.GetThumbnail(PartNumber)), Image)
+                                _Thumbnail = DirectCast(Image.FromStream(_AttachedObject.GetThumbnail(ErrMessage)), Image)
                         End Select
                     Catch ex As Exception
                         ' On failure _Thumbnail stays Nothing, so the next assignment of
@@ -417,7 +417,7 @@ Public Class AttachedObject
                 End With
             End Try
 
-            Dim PartNumber As String = String.Empty
+            Dim ErrMessage As String = String.Empty
 
             If _AttachedObject IsNot Nothing Then
                 ' The move allows a negative top. It is clamped here before the position is
@@ -436,10 +436,10 @@ Public Class AttachedObject
                     ' A read-only screenplay keeps the change on screen and in the attachment, but
                     ' writes nothing.
                     If DirectCast(Me.FindForm(), frmMain).Screenplay.FileIsReadOnly = False Then
-                        If _AttachedObject.Save(PartNumber) = False Then
+                        If _AttachedObject.Save(ErrMessage) = False Then
                             ' Save reports failure by returning False. The message shows whatever
-                            ' Save leaves in PartNumber.
-                            ShowMessage("Unable to save attachment due to: " & PartNumber, MsgBoxStyle.OkCancel)
+                            ' Save leaves in ErrMessage.
+                            ShowMessage("Unable to save attachment due to: " & ErrMessage, MsgBoxStyle.OkCancel)
                         End If
                     End If
                 Catch ex As Exception

@@ -2,7 +2,7 @@ Partial Public Class BigSceneCard
     Inherits System.Windows.Forms.UserControl
 
     Private Sub grdPayoffs_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdPayoffs.CellContentClick
-        Dim FileName As String = String.Empty
+        Dim Failure As String = String.Empty
         If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
             'The user checked or un-checked the Pay-off.
             Dim scp As ScreenplayClasses.ScenePayoff = Me._Payoffs(e.RowIndex)
@@ -13,15 +13,15 @@ Partial Public Class BigSceneCard
                     scp.SceneCardID = Me._SceneCard.SceneCardID
                     ' The card's own Payoffs list is changed only when the file is read-only or
                     ' the save returned True.
-                    If Not Screenplay.FileIsReadOnly AndAlso Not Me._Screenplay.Save(FileName) Then
-                        ShowMessage("Unable to save the screenplay due to: " & FileName, 1)
+                    If Not Screenplay.FileIsReadOnly AndAlso Not Me._Screenplay.Save(Failure) Then
+                        ShowMessage("Unable to save the screenplay due to: " & Failure, 1)
                     Else
                         Me._SceneCard.Payoffs.Add(scp)
                     End If
                 Else
                     scp.SceneCardID = 0
-                    If Not Screenplay.FileIsReadOnly AndAlso Not Me._Screenplay.Save(FileName) Then
-                        ShowMessage("Unable to save the screenplay due to: " & FileName, 1)
+                    If Not Screenplay.FileIsReadOnly AndAlso Not Me._Screenplay.Save(Failure) Then
+                        ShowMessage("Unable to save the screenplay due to: " & Failure, 1)
                     Else
                         Me._SceneCard.Payoffs.Remove(scp)
                     End If
@@ -219,14 +219,14 @@ Partial Public Class BigSceneCard
     End Sub
 
     Private Sub grdPayoffs_RowValidated(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdPayoffs.RowValidated, grdPayoffs.CellEndEdit
-        Dim FileName As String = String.Empty
+        Dim Failure As String = String.Empty
         ' Only rows inside the list that have a working copy are saved. The placeholder row is
         ' never saved.
         If Not Me._PayoffInEdit Is Nothing AndAlso e.RowIndex < Me._Payoffs.Count Then
             ' Only the text goes back, the one value the grid edits; a tick made since stays.
             Me._Payoffs.Item(e.RowIndex).ScenePayoff = Me._PayoffInEdit.ScenePayoff
             Try
-                If Not Screenplay.FileIsReadOnly Then If Me._Screenplay.Save(FileName) = False Then ShowMessage("Unable to save the screenplay due to: " & FileName, 1)
+                If Not Screenplay.FileIsReadOnly Then If Me._Screenplay.Save(Failure) = False Then ShowMessage("Unable to save the screenplay due to: " & Failure, 1)
                 ' Only the pay-off text cell of this row is redrawn.
                 Me.grdPayoffs.UpdateCellValue(1, e.RowIndex)
                 ' A card being closed is off its form when its grid ends the edit.
@@ -329,10 +329,10 @@ Partial Public Class BigSceneCard
         frmColorCoding.Dispose()
         frmColorCoding = Nothing
 
-        Dim FileName As String = String.Empty
+        Dim Failure As String = String.Empty
         Try
             If Screenplay.FileIsReadOnly = False Then
-                If Me._Screenplay.Save(FileName) = False Then ShowMessage("Unable to save the screenplay due to: " & FileName, 1)
+                If Me._Screenplay.Save(Failure) = False Then ShowMessage("Unable to save the screenplay due to: " & Failure, 1)
             End If
         Catch ex As Exception
             With frmError
@@ -437,10 +437,10 @@ Partial Public Class BigSceneCard
             Case 2 ' Positive
                 Me._SceneCard.EmotionalChangeType = 0 ' Negative
         End Select
-        Dim FileName As String = String.Empty
+        Dim Failure As String = String.Empty
         Try
             If Screenplay.FileIsReadOnly = False Then
-                If Me._Screenplay.Save(FileName) = False Then ShowMessage("Unable to save the screenplay due to: " & FileName, 1)
+                If Me._Screenplay.Save(Failure) = False Then ShowMessage("Unable to save the screenplay due to: " & Failure, 1)
             End If
 
             SetEmotionalChangeTypeColor()
@@ -603,12 +603,12 @@ Partial Public Class BigSceneCard
     ''' A new, empty pay-off on this scene; its text cell opens for typing.
     ''' </summary>
     Private Sub cmdPayoffAdd_Click(sender As Object, e As EventArgs) Handles cmdPayoffAdd.Click
-        Dim FileName As String = String.Empty
+        Dim Failure As String = String.Empty
         Dim NewPayoff As New ScreenplayClasses.ScenePayoff With {.SceneCardID = Me._SceneCard.SceneCardID}
         Try
             Me.Validate()
-            If Not Screenplay.FileIsReadOnly AndAlso Not NewPayoff.InsertNewRecord(Me._Screenplay.Database, FileName) Then
-                ShowMessage("Unable to add the pay-off due to: " & FileName, 1)
+            If Not Screenplay.FileIsReadOnly AndAlso Not NewPayoff.InsertNewRecord(Me._Screenplay.Database, Failure) Then
+                ShowMessage("Unable to add the pay-off due to: " & Failure, 1)
                 Exit Sub
             End If
             Me._Screenplay.ScenePayoffs.Add(NewPayoff)
@@ -632,13 +632,13 @@ Partial Public Class BigSceneCard
     ''' Deletes the pay-off in the current row after a Yes; the set-up linked to it loses the link.
     ''' </summary>
     Private Sub cmdPayoffDelete_Click(sender As Object, e As EventArgs) Handles cmdPayoffDelete.Click
-        Dim FileName As String = String.Empty
+        Dim Failure As String = String.Empty
         If Me.grdPayoffs.CurrentRow Is Nothing Then Exit Sub
         Dim scp As ScreenplayClasses.ScenePayoff = Me._Payoffs(Me.grdPayoffs.CurrentRow.Index)
         If ShowMessage("Are you sure you want to delete the pay-off: " & scp.ScenePayoff & "?", 2) <> DialogResult.Yes Then Exit Sub
         Try
-            If Not Screenplay.FileIsReadOnly AndAlso Not scp.Delete(FileName) Then
-                ShowMessage("Unable to delete the pay-off due to: " & FileName, 1)
+            If Not Screenplay.FileIsReadOnly AndAlso Not scp.Delete(Failure) Then
+                ShowMessage("Unable to delete the pay-off due to: " & Failure, 1)
                 Exit Sub
             End If
             Me._Screenplay.ScenePayoffs.Remove(scp)
@@ -646,7 +646,7 @@ Partial Public Class BigSceneCard
             Dim sp As ScreenplayClasses.SceneSetup = Me._Screenplay.GetSetupForPayoff(scp.ScenePayoffID)
             If sp IsNot Nothing Then
                 sp.ScenePayoffID = 0
-                If Not Screenplay.FileIsReadOnly AndAlso Not sp.Save(FileName) Then ShowMessage("Unable to save the set-up due to: " & FileName, 1)
+                If Not Screenplay.FileIsReadOnly AndAlso Not sp.Save(Failure) Then ShowMessage("Unable to save the set-up due to: " & Failure, 1)
                 CType(Me.FindForm, RensaVan.frmMain).RefreshSceneCardIndicators(Me._Screenplay.GetSceneForSceneCardID(sp.SceneCardID))
             End If
             Me._PayoffInEdit = Nothing

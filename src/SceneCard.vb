@@ -466,13 +466,13 @@ Public Class SceneCard
 
                                 If objAttached.AttachedObjectID = objCard.AttachedObjectID Then
 
-                                    Dim strTempFile As String = String.Empty
+                                    Dim strError As String = String.Empty
 
                                     Select Case objAttached.ObjectType
 
                                         Case Is = 1 ' Image
 
-                                            _Thumbnail = Image.FromStream(objAttached.GetThumbnail(strTempFile))
+                                            _Thumbnail = Image.FromStream(objAttached.GetThumbnail(strError))
 
                                         Case Is = 2 ' Other file
 
