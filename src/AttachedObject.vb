@@ -439,7 +439,7 @@ Public Class AttachedObject
                         If _AttachedObject.Save(ErrMessage) = False Then
                             ' Save reports failure by returning False. The message shows whatever
                             ' Save leaves in ErrMessage.
-                            ShowMessage("Unable to save attachment due to: " & ErrMessage, MsgBoxStyle.OkCancel)
+                            ShowMessage("Unable to save attachment due to: " & ErrMessage, MessageType.Error)
                         End If
                     End If
                 Catch ex As Exception
@@ -528,10 +528,10 @@ Public Class AttachedObject
                     ' is kept.
                     If _AttachedObject.LastFullImageHeight <> 0 Then Me.Height = _AttachedObject.LastFullImageHeight
                     If _AttachedObject.LastFullImageWidth <> 0 Then Me.Width = _AttachedObject.LastFullImageWidth
-                    _AttachedObject.CurrentView = 2
+                    _AttachedObject.CurrentView = ScreenplayClasses.AttachedObject.Views.FullImage
                     If DirectCast(Me.FindForm(), frmMain).Screenplay.FileIsReadOnly = False Then
                         If _AttachedObject.Save(ErrMessage) = False Then
-                            ShowMessage("Unable to save attachment due to: " & ErrMessage, MsgBoxStyle.OkCancel)
+                            ShowMessage("Unable to save attachment due to: " & ErrMessage, MessageType.Error)
                         End If
                     End If
 
@@ -559,10 +559,10 @@ Public Class AttachedObject
                     picFullImage.Visible = False
                     picFullImage.Image = Nothing
                     _Thumbnail = Image.FromStream(_AttachedObject.GetThumbnail(ErrMessage))
-                    _AttachedObject.CurrentView = 1
+                    _AttachedObject.CurrentView = ScreenplayClasses.AttachedObject.Views.Thumbnail
                     If DirectCast(Me.FindForm(), frmMain).Screenplay.FileIsReadOnly = False Then
                         If _AttachedObject.Save(ErrMessage) = False Then
-                            ShowMessage("Unable to save attachment due to: " & ErrMessage, MsgBoxStyle.OkCancel)
+                            ShowMessage("Unable to save attachment due to: " & ErrMessage, MessageType.Error)
                         End If
                     End If
                 Catch ex As Exception
@@ -595,7 +595,7 @@ Public Class AttachedObject
                     ' failure is reported as a missing association.
                     Process.Start(TempFileName)
                 Catch ex As Exception
-                    ShowMessage("No application associated for the file type with this name: " & vbCrLf & TempFileName, MsgBoxStyle.OkCancel)
+                    ShowMessage("No application associated for the file type with this name: " & vbCrLf & TempFileName, MessageType.Error)
                 End Try
             End If
 
@@ -683,7 +683,7 @@ Public Class AttachedObject
                 Try
                     If DirectCast(Me.FindForm(), frmMain).Screenplay.FileIsReadOnly = False Then
                         If _AttachedObject.Save(ErrMessage) = False Then
-                            ShowMessage("Unable to save attachment due to: " & ErrMessage, MsgBoxStyle.OkCancel)
+                            ShowMessage("Unable to save attachment due to: " & ErrMessage, MessageType.Error)
                         End If
                     End If
                 Catch ex As Exception
@@ -772,7 +772,7 @@ Public Class AttachedObject
                 Try
                     If DirectCast(Me.FindForm(), frmMain).Screenplay.FileIsReadOnly = False Then
                         If _AttachedObject.Save(ErrMessage) = False Then
-                            ShowMessage("Unable to save attachment due to: " & ErrMessage, MsgBoxStyle.OkCancel)
+                            ShowMessage("Unable to save attachment due to: " & ErrMessage, MessageType.Error)
                         End If
                     End If
                 Catch ex As Exception
@@ -944,7 +944,7 @@ Public Class AttachedObject
         Try
             If DirectCast(Me.FindForm(), frmMain).Screenplay.FileIsReadOnly = False Then
                 If _AttachedObject.Save(ErrMessage) = False Then
-                    ShowMessage("Unable to save attachment due to: " & ErrMessage, MsgBoxStyle.OkCancel)
+                    ShowMessage("Unable to save attachment due to: " & ErrMessage, MessageType.Error)
                 End If
             End If
         Catch ex As Exception
@@ -1064,7 +1064,7 @@ Public Class AttachedObject
             Try
                 Process.Start(FileName)
             Catch ex As Exception
-                ShowMessage("No application associated for the file type with this name: " & vbCrLf & FileName, MsgBoxStyle.OkCancel)
+                ShowMessage("No application associated for the file type with this name: " & vbCrLf & FileName, MessageType.Error)
             End Try
 
         End If
@@ -1078,13 +1078,13 @@ Public Class AttachedObject
             ' File.Exists returns False for an empty or invalid path instead of throwing, so those
             ' cases get the not-found message.
             If File.Exists(_AttachedObject.FileName) = False Then
-                ShowMessage("The original file " & vbCrLf & _AttachedObject.FileName & vbCrLf & "cannot be found.", MsgBoxStyle.OkCancel)
+                ShowMessage("The original file " & vbCrLf & _AttachedObject.FileName & vbCrLf & "cannot be found.", MessageType.Error)
                 Exit Sub
             End If
             Try
                 Process.Start(_AttachedObject.FileName)
             Catch ex As Exception
-                ShowMessage("Unable to open the original file: " & vbCrLf & _AttachedObject.FileName, MsgBoxStyle.OkCancel)
+                ShowMessage("Unable to open the original file: " & vbCrLf & _AttachedObject.FileName, MessageType.Error)
             End Try
         Catch ex As Exception
             With frmError

@@ -505,10 +505,10 @@ Partial Public Class BigSceneCard
                     Try
                         ' Object types other than 1 and 2 leave the cell without a value.
                         Select Case oAttachedObj.ObjectType
-                            Case 1 'image
+                            Case AttachedObjectTypes.Image
                                 ' Retrieve the thumbnail
                                 e.Value = Drawing.Image.FromStream(oAttachedObj.GetThumbnail(msg))
-                            Case 2 'document
+                            Case AttachedObjectTypes.File
                                 ' A throwaway file with the attachment's extension is written so
                                 ' the shell can report the icon associated with that type. It is
                                 ' deleted once the icon is read.

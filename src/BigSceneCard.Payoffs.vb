@@ -430,12 +430,12 @@ Partial Public Class BigSceneCard
         Dim OrigType As Int16 = Me._SceneCard.EmotionalChangeType
         ' Double-clicking cycles 0 to 1 to 2 and back to 0. Any other value is left as it is.
         Select Case Me._SceneCard.EmotionalChangeType
-            Case 0 ' Negative
-                Me._SceneCard.EmotionalChangeType = 1 ' Neutral
-            Case 1 ' Neutral
-                Me._SceneCard.EmotionalChangeType = 2 ' Positive
-            Case 2 ' Positive
-                Me._SceneCard.EmotionalChangeType = 0 ' Negative
+            Case CommonEnumerations.SceneEmotionalChangeType.NotSet
+                Me._SceneCard.EmotionalChangeType = CommonEnumerations.SceneEmotionalChangeType.Positive
+            Case CommonEnumerations.SceneEmotionalChangeType.Positive
+                Me._SceneCard.EmotionalChangeType = CommonEnumerations.SceneEmotionalChangeType.Negative
+            Case CommonEnumerations.SceneEmotionalChangeType.Negative
+                Me._SceneCard.EmotionalChangeType = CommonEnumerations.SceneEmotionalChangeType.NotSet
         End Select
         Dim Failure As String = String.Empty
         Try

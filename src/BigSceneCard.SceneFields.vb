@@ -331,7 +331,7 @@ Partial Public Class BigSceneCard
     Private Sub UpdateSmallSceneCard(Optional PageNumberChanged As Boolean = False)
 
         Try
-            If _Screenplay.BigSceneView = 1 Then
+            If _Screenplay.BigSceneView = frmMain.SceneViewType.Big Then
                 For Each ctl In Parent.Controls
                     If TypeOf ctl Is Panel Then
                         If CType(ctl, Panel).Name = "SceneCardStrip" Then
@@ -491,11 +491,11 @@ Partial Public Class BigSceneCard
                                         ' Any other object type still counts as found, but sets no
                                         ' value, so the generic image is not used for it.
                                         Select Case Obj.ObjectType
-                                            Case 1 ' Image
+                                            Case AttachedObjectTypes.Image
                                                 Dim wrkImage As Image =
                                                     Image.FromStream(Obj.GetThumbnail(Failure))
                                                 e.Value = wrkImage
-                                            Case 2 ' Other file
+                                            Case AttachedObjectTypes.File
                                                 ' An empty temp file with the attachment's extension
                                                 ' is written just so Windows can return the icon
                                                 ' associated with that extension. It is deleted

@@ -286,11 +286,11 @@ Partial Public Class BigSceneCard
     ''' </summary>
     Private Sub SetEmotionalChangeTypeColor()
         Select Case _SceneCard.EmotionalChangeType
-            Case 0
+            Case CommonEnumerations.SceneEmotionalChangeType.NotSet
                 lblEmotionalChangeType.BackColor = Color.White
-            Case 1
+            Case CommonEnumerations.SceneEmotionalChangeType.Positive
                 lblEmotionalChangeType.BackColor = Color.LimeGreen
-            Case 2
+            Case CommonEnumerations.SceneEmotionalChangeType.Negative
                 lblEmotionalChangeType.BackColor = Color.Red
         End Select
     End Sub

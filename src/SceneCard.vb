@@ -470,11 +470,11 @@ Public Class SceneCard
 
                                     Select Case objAttached.ObjectType
 
-                                        Case Is = 1 ' Image
+                                        Case Is = AttachedObjectTypes.Image
 
                                             _Thumbnail = Image.FromStream(objAttached.GetThumbnail(strError))
 
-                                        Case Is = 2 ' Other file
+                                        Case Is = AttachedObjectTypes.File
 
                                             ' A non-image file has no picture of its own. A dummy
                                             ' file with the same extension is written to the temp
@@ -796,11 +796,11 @@ Public Class SceneCard
 
                                 Select Case objAttached.ObjectType
 
-                                    Case Is = 1 ' Image
+                                    Case Is = AttachedObjectTypes.Image
 
                                         _Thumbnail = Image.FromStream(objAttached.GetThumbnail(strError))
 
-                                    Case Is = 2 ' Other file
+                                    Case Is = AttachedObjectTypes.File
 
                                         Dim strTempFileLocation As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "Test" & IO.Path.GetExtension(objAttached.FileName)
 
@@ -1818,17 +1818,17 @@ Public Class SceneCard
 
         Select Case _SceneCard.EmotionalChangeType
 
-            Case Is = 0 ' No Change
+            Case Is = CommonEnumerations.SceneEmotionalChangeType.NotSet
 
-                _SceneCard.EmotionalChangeType = 1
+                _SceneCard.EmotionalChangeType = CommonEnumerations.SceneEmotionalChangeType.Positive
 
-            Case Is = 1 ' Positive Change
+            Case Is = CommonEnumerations.SceneEmotionalChangeType.Positive
 
-                _SceneCard.EmotionalChangeType = 2
+                _SceneCard.EmotionalChangeType = CommonEnumerations.SceneEmotionalChangeType.Negative
 
-            Case Is = 2 ' Negative Change
+            Case Is = CommonEnumerations.SceneEmotionalChangeType.Negative
 
-                _SceneCard.EmotionalChangeType = 0
+                _SceneCard.EmotionalChangeType = CommonEnumerations.SceneEmotionalChangeType.NotSet
 
         End Select
 
@@ -1855,15 +1855,15 @@ Public Class SceneCard
 
         Select Case _SceneCard.EmotionalChangeType
 
-            Case Is = 0
+            Case Is = CommonEnumerations.SceneEmotionalChangeType.NotSet
 
                 lblEmotionalChangeType.BackColor = Color.White
 
-            Case Is = 1
+            Case Is = CommonEnumerations.SceneEmotionalChangeType.Positive
 
                 lblEmotionalChangeType.BackColor = Color.LimeGreen
 
-            Case Is = 2
+            Case Is = CommonEnumerations.SceneEmotionalChangeType.Negative
 
                 lblEmotionalChangeType.BackColor = Color.Red
 

@@ -89,10 +89,10 @@ Public Class SmallSceneCard
                     BackColor = Color.White
                     ' Only a neutral type (0) follows the enabled state, so a green or red marker
                     ' keeps its colour. This needs SceneCard to be set first.
-                    If _SceneCard.EmotionalChangeType = 0 Then lblEmotionalChangeType.BackColor = Color.White
+                    If _SceneCard.EmotionalChangeType = CommonEnumerations.SceneEmotionalChangeType.NotSet Then lblEmotionalChangeType.BackColor = Color.White
                 Case Else
                     BackColor = Color.LightGray
-                    If _SceneCard.EmotionalChangeType = 0 Then lblEmotionalChangeType.BackColor = Color.LightGray
+                    If _SceneCard.EmotionalChangeType = CommonEnumerations.SceneEmotionalChangeType.NotSet Then lblEmotionalChangeType.BackColor = Color.LightGray
             End Select
         End Set
     End Property
@@ -101,11 +101,11 @@ Public Class SmallSceneCard
         ' 0 is neutral, 1 is positive and 2 is negative. Any other value leaves the marker's
         ' colour unchanged.
         Select Case _SceneCard.EmotionalChangeType
-            Case 0
+            Case CommonEnumerations.SceneEmotionalChangeType.NotSet
                 lblEmotionalChangeType.BackColor = Color.White
-            Case 1 'Positive
+            Case CommonEnumerations.SceneEmotionalChangeType.Positive
                 lblEmotionalChangeType.BackColor = Color.LimeGreen
-            Case 2 'Negative
+            Case CommonEnumerations.SceneEmotionalChangeType.Negative
                 lblEmotionalChangeType.BackColor = Color.Red
         End Select
     End Sub

@@ -270,7 +270,7 @@ Public Class AttachedObject
         _SizeHeight = 148
         _SizeWidth = 311
         _Color = 1
-        _CurrentView = 1
+        _CurrentView = Views.Thumbnail
         _LastFullImageWidth = 0
         _LastFullImageHeight = 0
     End Sub
