@@ -78,7 +78,7 @@ Public Class AttachedObject
                                         ' The stream is not closed here, because GDI+ needs the
                                         ' source stream for the lifetime of an image loaded with
                                         ' FromStream.
-                                        _Thumbnail = DirectCast(Image.FromStream(_AttachedObject.GetThumbnail(ErrMessage)), Image)
+                                        _Thumbnail = Image.FromStream(_AttachedObject.GetThumbnail(ErrMessage))
                                     Case ScreenplayClasses.AttachedObject.Views.FullImage
                                         ' Full-image view has no thumbnail column, so title and
                                         ' line span the whole card. On a 311-wide card the title
@@ -88,12 +88,12 @@ Public Class AttachedObject
                                         lblLine.Left = 6
                                         lblLine.Width = Me.Width - 14
 
-                                        picFullImage.Image = DirectCast(Image.FromStream(_AttachedObject.GetFullImage(ErrMessage)), Image)
+                                        picFullImage.Image = Image.FromStream(_AttachedObject.GetFullImage(ErrMessage))
                                         picFullImage.Visible = True
                                         rtfNotes.Visible = False
                                 End Select
                             Case AttachedObjectTypes.File
-                                _Thumbnail = DirectCast(Image.FromStream(_AttachedObject.GetThumbnail(ErrMessage)), Image)
+                                _Thumbnail = Image.FromStream(_AttachedObject.GetThumbnail(ErrMessage))
                         End Select
                     Catch ex As Exception
                         ' On failure _Thumbnail stays Nothing, so the next assignment of
@@ -259,8 +259,6 @@ Public Class AttachedObject
                     Me.SetBounds(_OriginalLocation.X, _OriginalLocation.Y, Me.Width, Me.Height)
                     Dim NewAO As New AttachedObject
                     NewAO.Attachment = _AttachedObject
-                    Dim wd As Short = Me.Width
-                    Dim ht As Short = Me.Height * 2 + 2
 
                     ' The bitmap is twice the card height plus 2, and the card is drawn into its
                     ' lower half starting at Height - 11. The upper part stays transparent. For a
@@ -521,7 +519,7 @@ Public Class AttachedObject
                     txtTitle.Width = Me.Width - 20
                     lblLine.Left = 6
                     lblLine.Width = Me.Width - 14
-                    picFullImage.Image = DirectCast(Image.FromStream(_AttachedObject.GetFullImage(ErrMessage)), Image)
+                    picFullImage.Image = Image.FromStream(_AttachedObject.GetFullImage(ErrMessage))
                     picFullImage.Visible = True
                     rtfNotes.Visible = False
                     ' A stored size of 0 means the full image was never sized, so the current size

@@ -80,7 +80,6 @@ Partial Public Class BigSceneCard
     End Sub
 
     Private Sub grdPayoffs_CellValueNeeded(sender As Object, e As System.Windows.Forms.DataGridViewCellValueEventArgs) Handles grdPayoffs.CellValueNeeded
-        Dim Value As String = String.Empty
         Try
             ' A row index equal to Count is the grid's new-row placeholder and has no pay-off to
             ' show.
@@ -380,7 +379,6 @@ Partial Public Class BigSceneCard
             Me.Controls.Remove(SC)
             SC.Dispose()
             Dim handle As IntPtr = BM.GetHicon
-            Dim frmMain As RensaVan.frmMain = CType(Me.FindForm, RensaVan.frmMain)
             CType(Me.FindForm, RensaVan.frmMain).SceneCardCursor = New Cursor(handle)
 
             ' GetHicon made a separate icon, so the bitmap can be released before the drag starts.

@@ -492,9 +492,7 @@ Partial Public Class BigSceneCard
                                         ' value, so the generic image is not used for it.
                                         Select Case Obj.ObjectType
                                             Case AttachedObjectTypes.Image
-                                                Dim wrkImage As Image =
-                                                    Image.FromStream(Obj.GetThumbnail(Failure))
-                                                e.Value = wrkImage
+                                                e.Value = Image.FromStream(Obj.GetThumbnail(Failure))
                                             Case AttachedObjectTypes.File
                                                 ' An empty temp file with the attachment's extension
                                                 ' is written just so Windows can return the icon

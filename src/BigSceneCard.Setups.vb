@@ -7,18 +7,12 @@ Partial Public Class BigSceneCard
 
     Public Sub RefillLocations()
         Dim ThisLocation As SceneLocation
-        Dim SelectedIndex As Int16
 
         Try
             '0         1         2         3         4         5         6         7         8         9         10        11        
             '2345678901234567890123456789012345678901234567890123456789012345678901234567890123456789012345678901234567890123456789
 
             'fill locations combobox
-            'first store the selected item in the location combo (if it has been filled and anything is selected)
-            SelectedIndex = -1
-            If _SceneCard IsNot Nothing Then
-                SelectedIndex = _SceneCard.SceneLocationID
-            End If
 
             'now clear and fill the combo
             Me.cmbLocation.Items.Clear()

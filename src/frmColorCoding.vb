@@ -414,11 +414,9 @@ Public Class frmColorCoding
                     ' reference is cleared below instead of being edited further.
                     _Screenplay.ColorCodes(e.RowIndex) = _ScreenplayColorInEdit
                 Catch ex As Exception
-                    Dim sFile As String = _Screenplay.Database.ConnectionString
-
                     With frmError
                         .SerialNumber = My.Settings.SerialNumber
-                        .FileName = sFile
+                        .FileName = _Screenplay.Database.ConnectionString
                         .ErrorMessage = "Error saving changes to color code " & _ScreenplayColorInEdit.ColorCodeID & "."
                         .ex = ex
                         .ShowDialog()

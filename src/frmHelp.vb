@@ -29,8 +29,7 @@ Public Class frmHelp
                         ' The topic is a resource name in SaveTheCat.Tips and its value is the
                         ' page HTML.
                         Dim StringManager As New System.Resources.ResourceManager("SaveTheCat.Tips", GetType(My.Resources.LicenseAgreement).Assembly)
-                        Dim HTML As String = StringManager.GetString(_Topic)
-                        WebBrowser1.DocumentText = HTML
+                        WebBrowser1.DocumentText = StringManager.GetString(_Topic)
                 End Select
             Catch ex As Exception
                 With frmError

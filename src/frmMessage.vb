@@ -3,7 +3,7 @@ Public Class frmMessage
 
     Property MessageType() As Int16
         Get
-            Return CType(_MessageType, Int16)
+            Return _MessageType
         End Get
 
         Set(value As Int16)

@@ -445,7 +445,7 @@ Public Class AttachedObject
         command.Parameters.Add("@AttachedObject", DbType.Binary)
         command.Parameters("@AttachedObject").Value = ObjectData.ToArray
         ' execute query; any records affected?
-        If CType(command.ExecuteNonQuery(), Int16) = 0 Then
+        If command.ExecuteNonQuery() = 0 Then
             Return False
         End If
         Return True
@@ -463,7 +463,7 @@ Public Class AttachedObject
         command.Parameters.Add("@Thumbnail", DbType.Binary)
         command.Parameters("@Thumbnail").Value = ThumbnailData.ToArray
         ' execute query; any records affected?
-        If CType(command.ExecuteNonQuery(), Int16) = 0 Then
+        If command.ExecuteNonQuery() = 0 Then
             Return False
         End If
         Return True
