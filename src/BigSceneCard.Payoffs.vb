@@ -378,8 +378,8 @@ Partial Public Class BigSceneCard
 
             Me.Controls.Remove(SC)
             SC.Dispose()
-            Dim handle As IntPtr = BM.GetHicon
-            CType(Me.FindForm, RensaVan.frmMain).SceneCardCursor = New Cursor(handle)
+            Dim IconHandle As IntPtr = BM.GetHicon
+            CType(Me.FindForm, RensaVan.frmMain).SceneCardCursor = New Cursor(IconHandle)
 
             ' GetHicon made a separate icon, so the bitmap can be released before the drag starts.
             BM.Dispose()

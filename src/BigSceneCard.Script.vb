@@ -401,7 +401,7 @@ Partial Public Class BigSceneCard
 
         Dim LineHeight As Short = 0
         Dim TextBoxHeight As Short = 0
-        Dim ControlRemoved As Boolean
+        Dim RemovedOne As Boolean
 
         Dim DDLTop As Short = 0
         Dim DDLHeight As Short = 0
@@ -423,14 +423,14 @@ Partial Public Class BigSceneCard
             ' Removing a control while For Each is walking Controls would break the enumerator.
             ' Instead, one control is removed per pass and the scan starts again until a pass
             ' removes nothing. The button and the tip label are kept.
-            ControlRemoved = True
-            Do While ControlRemoved = True
-                ControlRemoved = False
+            RemovedOne = True
+            Do While RemovedOne = True
+                RemovedOne = False
                 For Each Ctrl In pnlScriptPage.Controls
                     If Ctrl.name <> "cmdDualDialog" And Ctrl.name <> "lblScriptTip" Then
                         pnlScriptPage.Controls.Remove(Ctrl)
                         Ctrl.Dispose()
-                        ControlRemoved = True
+                        RemovedOne = True
                         Exit For
                     End If
                 Next
