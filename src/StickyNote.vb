@@ -12,7 +12,7 @@ Public Class StickyNote
     ''' Assigning a note loads its title, body and colour into the controls. Assigning Nothing
     ''' stores it but leaves the controls showing whatever they held before.
     ''' </summary>
-    Public Property bd() As ScreenplayClasses.StickyNote
+    Public Property Note() As ScreenplayClasses.StickyNote
         Get
             Return _StickyNote
         End Get

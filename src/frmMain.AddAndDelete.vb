@@ -387,12 +387,12 @@ Partial Public Class frmMain
             If Not _Screenplay.FileIsReadOnly Then
                 ' The note is removed from the list and panel only after a successful delete, or
                 ' straight away when the file is read-only.
-                If Not Note.bd.Delete(Reason) Then
+                If Not Note.Note.Delete(Reason) Then
                     ShowMessage("Unable to delete the note due to: " & Reason, 1)
                     Exit Sub
                 End If
             End If
-            _Screenplay.StickyNotes.Remove(Note.bd)
+            _Screenplay.StickyNotes.Remove(Note.Note)
             pnlGeneralNotes.Controls.Remove(Note)
             ' The removed control is disposed here, since removing it from the panel does not free
             ' it.
@@ -401,7 +401,7 @@ Partial Public Class frmMain
             With frmError
                 .SerialNumber = My.Settings.SerialNumber
                 .FileName = _Screenplay.Database.ConnectionString
-                .ErrorMessage = "Error deleting note " & Note.bd.Title & "."
+                .ErrorMessage = "Error deleting note " & Note.Note.Title & "."
                 .ex = ex
                 .ShowDialog()
             End With

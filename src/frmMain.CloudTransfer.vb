@@ -376,7 +376,7 @@ Partial Public Class frmMain
         sbrGeneralNotesVertical_Resize(sbrGeneralNotesVertical, EventArgs.Empty)
         sbrGeneralNoteHorizontal_Resize(sbrGeneralNoteHorizontal, EventArgs.Empty)
         For Each Note As ScreenplayClasses.StickyNote In _Screenplay.StickyNotes
-            If Not pnlGeneralNotes.Controls.OfType(Of StickyNote).Any(Function(c) c.bd Is Note) Then AddStickyNoteControl(Note)
+            If Not pnlGeneralNotes.Controls.OfType(Of StickyNote).Any(Function(c) c.Note Is Note) Then AddStickyNoteControl(Note)
         Next
         For Each Attachment As ScreenplayClasses.AttachedObject In _Screenplay.AttachedObjects
             If Not pnlGeneralNotes.Controls.OfType(Of AttachedObject).Any(Function(c) c.Attachment Is Attachment) Then AddAttachedObjectControl(Attachment)
@@ -386,8 +386,8 @@ Partial Public Class frmMain
         End If
         For Each ctl As Control In pnlGeneralNotes.Controls
             If TypeOf ctl Is ctrGreenlightChecklist Then ctl.Location = New Point(pnlGeneralNotes.Width - ctl.Width - 4, 4)
-            If TypeOf ctl Is StickyNote AndAlso CType(ctl, StickyNote).bd IsNot Nothing Then
-                With CType(ctl, StickyNote).bd
+            If TypeOf ctl Is StickyNote AndAlso CType(ctl, StickyNote).Note IsNot Nothing Then
+                With CType(ctl, StickyNote).Note
                     ctl.Location = New Point(CInt(.PercentageHorizontal * pnlGeneralNotes.Width), CInt(.PercentageVertical * pnlGeneralNotes.Height))
                 End With
             ElseIf TypeOf ctl Is AttachedObject AndAlso CType(ctl, AttachedObject).Attachment IsNot Nothing Then

@@ -557,10 +557,10 @@ Partial Public Class frmMain
                                     locationID = 0
                                 Else
                                     'now handle location parsing
-                                    If _Screenplay.GetLocationIDForLocation(SceneIntroLine) Is Nothing Then
+                                    If _Screenplay.GetLocationForLocationName(SceneIntroLine) Is Nothing Then
                                         locationID = 0
                                     Else
-                                        locationID = _Screenplay.GetLocationIDForLocation(SceneIntroLine).SceneLocationID
+                                        locationID = _Screenplay.GetLocationForLocationName(SceneIntroLine).SceneLocationID
                                     End If
                                 End If
                             Else

@@ -87,7 +87,7 @@ Partial Public Class frmMain
     Private Function AddStickyNoteControl(ByVal Note As ScreenplayClasses.StickyNote) As StickyNote
         Dim NoteControl As New StickyNote With {.Location = New Point(Note.PositionLeft, Note.PositionTop), .Size = New Size(Note.SizeWidth, Note.SizeHeight)}
         pnlGeneralNotes.Controls.Add(NoteControl)
-        NoteControl.bd = Note
+        NoteControl.Note = Note
         Return NoteControl
     End Function
 

@@ -839,7 +839,7 @@ Public Class Screenplay
     ''' <summary>
     ''' The location whose name is Location; callers read its SceneLocationID.
     ''' </summary>
-    Public Function GetLocationIDForLocation(ByVal Location As String) As SceneLocation
+    Public Function GetLocationForLocationName(ByVal Location As String) As SceneLocation
         Return _SceneLocations.Find(Function(l) l.Location = Location)
     End Function
     Public Function GetPayoffForPayoffID(ByVal ID As Integer) As ScenePayoff

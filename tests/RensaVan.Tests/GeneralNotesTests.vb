@@ -42,7 +42,7 @@ Public Class GeneralNotesTests
         Dim width As Integer = frm.pnlGeneralNotes.Width
         frm.mnuEPSNIncreaseWidth.PerformClick()
         Assert.Equal(CInt(width * 1.1), frm.pnlGeneralNotes.Width)
-        Assert.Equal(CInt(note.bd.PercentageHorizontal * frm.pnlGeneralNotes.Width), note.Left)
+        Assert.Equal(CInt(note.Note.PercentageHorizontal * frm.pnlGeneralNotes.Width), note.Left)
         Assert.Equal(CLng(frm.pnlGeneralNotes.Width), Scalar(story, "SELECT GeneralNotesWidth FROM Screenplay"))
 
         Raise(note.lblDeleteNote, "OnClick", EventArgs.Empty)
