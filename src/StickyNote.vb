@@ -348,18 +348,18 @@ Public Class StickyNote
         ' draws the "resize" lines in the lower right corner
         Try
             Dim gr As Graphics = Me.CreateGraphics()
-            Dim blackPen As Pen = New Pen(Color.Gray)
+            Dim grayPen As Pen = New Pen(Color.Gray)
             ' Set cap styles.
-            blackPen.StartCap = Drawing2D.LineCap.Flat
-            blackPen.EndCap = Drawing2D.LineCap.Flat
-            blackPen.Width = 1
+            grayPen.StartCap = Drawing2D.LineCap.Flat
+            grayPen.EndCap = Drawing2D.LineCap.Flat
+            grayPen.Width = 1
 
             ' Two diagonal grip lines mark the resize corner. The shorter one spans the last 8
             ' pixels and the longer one spans 12.
-            gr.DrawLine(blackPen, Me.Width - 8, Me.Height - 1, Me.Width - 1, Me.Height - 8)
-            gr.DrawLine(blackPen, Me.Width - 12, Me.Height - 1, Me.Width - 1, Me.Height - 12)
+            gr.DrawLine(grayPen, Me.Width - 8, Me.Height - 1, Me.Width - 1, Me.Height - 8)
+            gr.DrawLine(grayPen, Me.Width - 12, Me.Height - 1, Me.Width - 1, Me.Height - 12)
 
-            blackPen.Dispose()
+            grayPen.Dispose()
             gr.Dispose()
         Catch ex As Exception
             With frmError

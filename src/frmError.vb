@@ -16,7 +16,7 @@ Public Class frmError
     Private Sub cmdSend_Click(sender As Object, e As EventArgs) _
         Handles cmdSend.Click
 
-        Dim TMGWS As New com.calvelio.savethecat3webservice.SaveTheCat3WebService
+        Dim SupportService As New com.calvelio.savethecat3webservice.SaveTheCat3WebService
 
         ' Each of the ten slots holds a fixed field, so reordering changes what the service gets
         ' at each position.
@@ -34,7 +34,7 @@ Public Class frmError
         Info(9) = My.Computer.Info.OSFullName & " - " & My.Computer.Info.OSPlatform & " - " & My.Computer.Info.OSVersion
 
         Try
-            Dim RespMsg As String = TMGWS.SendErrorInformation(Info)
+            Dim RespMsg As String = SupportService.SendErrorInformation(Info)
             ' Only the exact reply SUCCESS counts; anything else, Nothing included, is reported as
             ' a failure.
             If RespMsg = "SUCCESS" Then
@@ -55,31 +55,31 @@ Public Class frmError
             ' The text is built once here from ErrorMessage and FileName, so set those before ex;
             ' later changes never reach rtfError.
             _ex = value
-            Dim sTargetSite As String = String.Empty
+            Dim sErrorText As String = String.Empty
             ' With ErrorMessage the text starts with it, a blank line and "Due to: "; without it,
             ' with "Error: ".
             If ErrorMessage.Length > 0 Then
-                sTargetSite = ErrorMessage & vbCrLf & vbCrLf
+                sErrorText = ErrorMessage & vbCrLf & vbCrLf
             End If
             If _ex IsNot Nothing Then
                 If ErrorMessage.Length > 0 Then
-                    sTargetSite &= "Due to: "
+                    sErrorText &= "Due to: "
                 Else
-                    sTargetSite &= "Error: "
+                    sErrorText &= "Error: "
                 End If
-                sTargetSite &= ex.Message & vbCrLf
+                sErrorText &= ex.Message & vbCrLf
             End If
-            sTargetSite &= String.Format("Version: {0}.{1}.{2}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor, My.Application.Info.Version.Revision) & vbCrLf
-            sTargetSite &= "File: " & FileName
+            sErrorText &= String.Format("Version: {0}.{1}.{2}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor, My.Application.Info.Version.Revision) & vbCrLf
+            sErrorText &= "File: " & FileName
             If _ex IsNot Nothing Then
                 If _ex.TargetSite IsNot Nothing Then
-                    sTargetSite &= vbCrLf &
+                    sErrorText &= vbCrLf &
                            "Module/Class: " & ex.TargetSite.ReflectedType.Name & vbCrLf &
                            "Function: " & ex.TargetSite.Name
                 End If
-                sTargetSite &= vbCrLf & "Stack Trace: " & ex.StackTrace
+                sErrorText &= vbCrLf & "Stack Trace: " & ex.StackTrace
             End If
-            rtfError.Text = sTargetSite
+            rtfError.Text = sErrorText
         End Set
     End Property
 

@@ -128,12 +128,12 @@ Partial Public Class frmMain
                                             ' The icon comes from a throwaway temp file with the
                                             ' same extension, because ExtractAssociatedIcon needs
                                             ' a file that exists.
-                                            Dim tfn As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar & "Test" & IO.Path.GetExtension(ato.FileName)
-                                            File.WriteAllText(tfn, "Something")
-                                            Dim ic As Icon = Icon.ExtractAssociatedIcon(tfn)
+                                            Dim tempFileName As String = My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar & "Test" & IO.Path.GetExtension(ato.FileName)
+                                            File.WriteAllText(tempFileName, "Something")
+                                            Dim ic As Icon = Icon.ExtractAssociatedIcon(tempFileName)
                                             e.Value = ic.ToBitmap
                                             ic.Dispose()
-                                            File.Delete(tfn)
+                                            File.Delete(tempFileName)
                                         Catch ex As Exception
                                             With frmError
                                                 .SerialNumber = My.Settings.SerialNumber
@@ -150,11 +150,11 @@ Partial Public Class frmMain
                     ' The odd row's first cell shows whether this attachment is the primary
                     ' picture or can be made primary.
                     If e.RowIndex Mod 2 = 1 Then
-                        Dim cc As ResourceManager = New ResourceManager("SaveTheCat.Images", GetType(My.Resources.Images).Assembly)
+                        Dim rm As ResourceManager = New ResourceManager("SaveTheCat.Images", GetType(My.Resources.Images).Assembly)
                         If co.PrimaryDisplayFlag = 1 Then
-                            e.Value = cc.GetObject("PrimaryImage")
+                            e.Value = rm.GetObject("PrimaryImage")
                         Else
-                            e.Value = cc.GetObject("MakePrimary")
+                            e.Value = rm.GetObject("MakePrimary")
                         End If
                     End If
                 Case 1
@@ -228,16 +228,16 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub grdCharacterAttachments_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles grdCharacterAttachments.DragDrop
         Try
-            Dim ic As ScreenplayClasses.AttachedObject = e.Data.GetData(GetType(ScreenplayClasses.AttachedObject).FullName)
+            Dim attachment As ScreenplayClasses.AttachedObject = e.Data.GetData(GetType(ScreenplayClasses.AttachedObject).FullName)
             Dim msg As String = String.Empty
             Dim co As New CharacterObject
-            co.AttachedObjectID = ic.AttachedObjectID
+            co.AttachedObjectID = attachment.AttachedObjectID
             co.CharacterID = _CharacterInEdit.CharacterID
             ' The first attachment a character receives becomes its primary picture, and it is
             ' shown right away.
             If _CharacterInEdit.CharacterObjects.Count = 0 Then
                 co.PrimaryDisplayFlag = 1
-                picCharacter.Image = GetThumbnailForAttachedObject(ic.AttachedObjectID)
+                picCharacter.Image = GetThumbnailForAttachedObject(attachment.AttachedObjectID)
             End If
             Try
                 ' A read-only file skips the database insert, but the attachment is still added to
@@ -319,8 +319,8 @@ Partial Public Class frmMain
                 ' The deleted item was primary and zero or several items remain, so the generic
                 ' picture is shown and no other item is flagged.
                 If co.PrimaryDisplayFlag = 1 Then
-                    Dim cc As New ResourceManager("SaveTheCat.Images", GetType(My.Resources.Images).Assembly)
-                    picCharacter.Image = cc.GetObject("GenericCharacter")
+                    Dim rm As New ResourceManager("SaveTheCat.Images", GetType(My.Resources.Images).Assembly)
+                    picCharacter.Image = rm.GetObject("GenericCharacter")
                 End If
                 grdCharacters.RowCount = 0
                 grdCharacters.RowCount = _Screenplay.Characters.Count * 3

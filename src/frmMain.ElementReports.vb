@@ -490,12 +490,12 @@ Partial Public Class frmMain
             ' A trailing separator is added so the folder and file name join into a valid path.
             If Not strPath.EndsWith(IO.Path.DirectorySeparatorChar) Then strPath = strPath & IO.Path.DirectorySeparatorChar
 
-            Dim strBFName As String = _FileName.Substring(_FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
+            Dim strBackupFileName As String = _FileName.Substring(_FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
 
             ' The backup name is the project name without its extension, then "Backup", then a
             ' timestamp, then ".stcsf"; "MyFilm.stcsf" in "D:\Backups\" becomes
             ' "D:\Backups\MyFilmBackup" followed by the timestamp and ".stcsf".
-            strBFName = strPath & strBFName.Substring(0, strBFName.LastIndexOf(".")) & "Backup" & Format(Now(), "yyyyMMddHHmmss") & ".stcsf"
+            strBackupFileName = strPath & strBackupFileName.Substring(0, strBackupFileName.LastIndexOf(".")) & "Backup" & Format(Now(), "yyyyMMddHHmmss") & ".stcsf"
 
             ' The connection is closed so the project file is not held open while it is copied,
             ' and it is reopened on both the failure and success paths.
@@ -505,7 +505,7 @@ Partial Public Class frmMain
 
                 ' File.Copy without an overwrite flag throws if the target exists, and that error
                 ' is shown through the message below.
-                File.Copy(_FileName, strBFName)
+                File.Copy(_FileName, strBackupFileName)
 
             Catch ex As Exception
 

@@ -18,7 +18,7 @@ Partial Public Class frmMain
             End If
 
             Dim dlgSave As New SaveFileDialog
-            Dim sescreen As String = String.Empty
+            Dim exportFileName As String = String.Empty
 
             With dlgSave
                 ' The default file name is the screenplay title with the .fdx extension.
@@ -27,7 +27,7 @@ Partial Public Class frmMain
                 .Title = "Export to Final Draft Version 8/9"
                 ' Cancelling the dialog leaves before any XML is built.
                 If .ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
-                sescreen = .FileName
+                exportFileName = .FileName
             End With
 
             Dim doc As XmlDocument = New XmlDocument
@@ -52,7 +52,7 @@ Partial Public Class frmMain
             Dim transition As XmlElement
             Dim socharacter As String  'Stores just the character name for DDLM process
             Dim extstring As String    'Stores the extension from a DDLM character if it has one
-            Dim toddata As String
+            Dim timeOfDay As String
             Dim sceneproperties As XmlElement
             Dim summary As XmlElement
             Dim heading As String
@@ -181,28 +181,28 @@ Partial Public Class frmMain
                 ' "NIGHT". A dash at index 0 is not taken as a separator, and a heading with no
                 ' dash adds no time of day.
                 If heading.LastIndexOf("-") > 0 Then
-                    toddata = heading.Substring(heading.LastIndexOf("-") + 1).Trim
+                    timeOfDay = heading.Substring(heading.LastIndexOf("-") + 1).Trim
                     heading = heading.Substring(0, heading.LastIndexOf("-")).Trim
                 Else
-                    toddata = String.Empty
+                    timeOfDay = String.Empty
                 End If
 
                 ' Process Time Of Day
-                If toddata <> String.Empty Then
+                If timeOfDay <> String.Empty Then
                     Dim found As Boolean = False
                     ' Each time of day is added once. The match is exact, and all values are upper
                     ' case here.
                     For Each todel As XmlElement In timesofday
-                        If todel.InnerText = toddata Then
+                        If todel.InnerText = timeOfDay Then
                             found = True
                             Exit For
                         End If
                     Next
                     If Not found Then
-                        Dim tod2 As XmlElement = doc.CreateElement("TimeOfDay")
-                        tod2.InnerText = toddata
-                        timesofday.AppendChild(tod2)
-                        tod2 = Nothing
+                        Dim timeOfDayElement As XmlElement = doc.CreateElement("TimeOfDay")
+                        timeOfDayElement.InnerText = timeOfDay
+                        timesofday.AppendChild(timeOfDayElement)
+                        timeOfDayElement = Nothing
                     End If
                 End If
 
@@ -574,19 +574,19 @@ Partial Public Class frmMain
 
             ' Passing Nothing as the encoding makes XmlTextWriter write UTF-8. Indented formatting
             ' puts each element on its own line.
-            Dim x3writer As XmlTextWriter = New XmlTextWriter(sescreen, Nothing)
+            Dim writer As XmlTextWriter = New XmlTextWriter(exportFileName, Nothing)
             Try
-                x3writer.Formatting = Xml.Formatting.Indented
-                doc.Save(x3writer)
+                writer.Formatting = Xml.Formatting.Indented
+                doc.Save(writer)
             Finally
-                x3writer.Close()
+                writer.Close()
             End Try
             doc = Nothing
 
             ' The success message is shown only after the document has been saved and the writer
             ' closed.
             Dim msg As New frmMessage
-            msg.lblMessage.Text = sescreen & " has been exported successfully!"
+            msg.lblMessage.Text = exportFileName & " has been exported successfully!"
             msg.cmdOK.Visible = True
             msg.ShowDialog()
             msg.Dispose()
@@ -595,7 +595,7 @@ Partial Public Class frmMain
             Try
                 ' The .fdx file opens in whatever application the shell has registered for that
                 ' extension. Any failure is ignored because the export has already been written.
-                System.Diagnostics.Process.Start(sescreen)
+                System.Diagnostics.Process.Start(exportFileName)
             Catch ex As Exception
             End Try
 

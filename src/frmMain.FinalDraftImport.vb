@@ -12,7 +12,7 @@ Partial Public Class frmMain
     Private Function ImportFromFinalDraftXMLFile(ScriptFileName As String, ByRef ErrorMessage As String, _database As SQLite.SQLiteConnection, _Screenplay As Screenplay) As Boolean
 
         ' Created before the Try so the outer handler can close it.
-        Dim e As New frmProgress
+        Dim progress As New frmProgress
 
         Try
             Dim xmlDoc As New Xml.XmlDataDocument
@@ -27,20 +27,20 @@ Partial Public Class frmMain
             docNode = xmlDoc.SelectSingleNode("FinalDraft")
             If docNode Is Nothing Then
                 ErrorMessage = ScriptFileName & " is not a Final Draft Version 8/9 file."
-                e.Dispose()
+                progress.Dispose()
                 Return False
             End If
             ' A missing attribute reads as an empty string, which also fails the comparison.
             If docNode.GetAttribute("DocumentType") Is Nothing OrElse docNode.GetAttribute("DocumentType") <> "Script" Then
                 ErrorMessage = "The DocumentType must be identified as a Script."
-                e.Dispose()
+                progress.Dispose()
                 Return False
             End If
             Dim scriptNode As Xml.XmlElement
             scriptNode = xmlDoc.SelectSingleNode("/FinalDraft/Content")
             If scriptNode Is Nothing Then
                 ErrorMessage = ScriptFileName & " is not a Final Draft Version 8/9 file."
-                e.Dispose()
+                progress.Dispose()
                 Return False
             End If
             ' Page numbers come only from the locked-page list, so a file without it, or with an
@@ -50,22 +50,22 @@ Partial Public Class frmMain
                 ErrorMessage = "The pages must be locked in Final Draft so ScriptE can identify the page numbers." & vbCrLf _
                     & "Open the script in Final Draft 8/9 and Lock the Pages then Lock the A Pages under the Production menu."
                 xmlDoc = Nothing
-                e.Dispose()
+                progress.Dispose()
                 Return False
             End If
             If lockedPagesNode.ChildNodes.Count = 0 Then
                 ErrorMessage = "The pages must be locked in Final Draft so ScriptE can identify the page numbers." & vbCrLf _
                     & "Open the script in Final Draft 8/9 and Lock the Pages then Lock the A Pages under the Production menu."
                 xmlDoc = Nothing
-                e.Dispose()
+                progress.Dispose()
                 Return False
             End If
 
-            e.Text = "Import Script"
-            e.Refresh()
-            e.lblMessage.Text = "Reading file..."
-            e.lblMessage.Refresh()
-            e.Show()
+            progress.Text = "Import Script"
+            progress.Refresh()
+            progress.lblMessage.Text = "Reading file..."
+            progress.lblMessage.Refresh()
+            progress.Show()
             Application.DoEvents()
 
             Dim PageOffsets As New List(Of ScriptPageOffset)
@@ -180,9 +180,9 @@ Partial Public Class frmMain
                     ch.ScreenplayID = _Screenplay.ScreenplayID
                     Try
                         If ch.InsertNewRecord(_database, ErrorMessage) = False Then
-                            e.Close()
-                            e.Dispose()
-                            e = Nothing
+                            progress.Close()
+                            progress.Dispose()
+                            progress = Nothing
                             ErrorMessage = "Unable to add character to the file due to: " & vbCrLf & ErrorMessage
                             Return False
                         End If
@@ -193,9 +193,9 @@ Partial Public Class frmMain
                         frmError.ErrorMessage = "Unable to insert new character."
                         frmError.ex = ex
                         frmError.ShowDialog()
-                        e.Close()
-                        e.Dispose()
-                        e = Nothing
+                        progress.Close()
+                        progress.Dispose()
+                        progress = Nothing
                         ErrorMessage = "Unable to complete the import."
                         Return False
                     End Try
@@ -219,9 +219,9 @@ Partial Public Class frmMain
                     sl.ScreenplayID = _Screenplay.ScreenplayID
                     Try
                         If sl.InsertNewRecord(_database, ErrorMessage) = False Then
-                            e.Close()
-                            e.Dispose()
-                            e = Nothing
+                            progress.Close()
+                            progress.Dispose()
+                            progress = Nothing
                             ErrorMessage = "Unable to add location to file due to: " & ErrorMessage
                             Return False
                         End If
@@ -233,9 +233,9 @@ Partial Public Class frmMain
                         frmError.ex = ex
                         frmError.ShowDialog()
                         sl = Nothing
-                        e.Close()
-                        e.Dispose()
-                        e = Nothing
+                        progress.Close()
+                        progress.Dispose()
+                        progress = Nothing
                         ErrorMessage = "Unable to complete the import."
                         Return False
                     End Try
@@ -261,11 +261,11 @@ Partial Public Class frmMain
             End If
 
             'import script text here
-            e.pbProgress.Maximum = sceneHeadingCharCount
-            e.pbProgress.Value = 0
-            e.lblMessage.Text = "Importing scenes..."
-            e.lblMessage.Refresh()
-            e.pbProgress.Refresh()
+            progress.pbProgress.Maximum = sceneHeadingCharCount
+            progress.pbProgress.Value = 0
+            progress.lblMessage.Text = "Importing scenes..."
+            progress.lblMessage.Refresh()
+            progress.pbProgress.Refresh()
             Application.DoEvents()
 
             Dim ElementCount As Short = 0
@@ -340,12 +340,12 @@ Partial Public Class frmMain
                 If CurrentElementType = "Scene Heading" Then
                     ' sceneCard still holds the previous scene at this point, so the label and
                     ' progress value describe the card about to be saved.
-                    e.lblMessage.Text = "Importing scene " & sceneCard.SceneNumber & "..."
-                    e.lblMessage.Refresh()
-                    e.pbProgress.Value = SceneCount
-                    e.pbProgress.Refresh()
-                    e.lblSecondaryMessage.Text = ""
-                    e.lblSecondaryMessage.Refresh()
+                    progress.lblMessage.Text = "Importing scene " & sceneCard.SceneNumber & "..."
+                    progress.lblMessage.Refresh()
+                    progress.pbProgress.Value = SceneCount
+                    progress.pbProgress.Refresh()
+                    progress.lblSecondaryMessage.Text = ""
+                    progress.lblSecondaryMessage.Refresh()
                     Application.DoEvents()
 
                     If InsertNewSceneCard = False Then
@@ -378,16 +378,16 @@ Partial Public Class frmMain
                         sceneCard.ScreenplayID = _Screenplay.ScreenplayID
                         sceneCard.SortOrder = CShort(sortOrder)
                         _Screenplay.SceneCards.Add(sceneCard)
-                        e.lblSecondaryMessage.Text = "Adding new scene record..."
-                        e.lblSecondaryMessage.Refresh()
+                        progress.lblSecondaryMessage.Text = "Adding new scene record..."
+                        progress.lblSecondaryMessage.Refresh()
                         Application.DoEvents()
                         Try
                             ' The card is inserted first so SceneCardID exists before its
                             ' characters and script parts are linked to it below.
                             If sceneCard.InsertNewRecord(_database, ErrorMessage) = False Then
-                                e.Close()
-                                e.Dispose()
-                                e = Nothing
+                                progress.Close()
+                                progress.Dispose()
+                                progress = Nothing
                                 ErrorMessage = "Unable to add new scene due to: " & vbCrLf & ErrorMessage
                                 Return False
                             End If
@@ -397,23 +397,23 @@ Partial Public Class frmMain
                             frmError.ErrorMessage = "Unable to insert new scene."
                             frmError.ex = ex
                             frmError.ShowDialog()
-                            e.Close()
-                            e.Dispose()
-                            e = Nothing
+                            progress.Close()
+                            progress.Dispose()
+                            progress = Nothing
                             ErrorMessage = "Unable to complete the import."
                             Return False
                         End Try
-                        e.lblSecondaryMessage.Text = "Adding character records..."
-                        e.lblSecondaryMessage.Refresh()
+                        progress.lblSecondaryMessage.Text = "Adding character records..."
+                        progress.lblSecondaryMessage.Refresh()
                         Application.DoEvents()
                         'First: add characters for current scene card
                         For Each sceneCardCharacter In sceneCard.SceneCardCharacters
                             sceneCardCharacter.SceneCardID = sceneCard.SceneCardID
                             Try
                                 If sceneCardCharacter.InsertNewRecord(_database, ErrorMessage) = False Then
-                                    e.Close()
-                                    e.Dispose()
-                                    e = Nothing
+                                    progress.Close()
+                                    progress.Dispose()
+                                    progress = Nothing
                                     ErrorMessage = "Unable to add new character due to: " & ErrorMessage
                                     Return False
                                 End If
@@ -423,24 +423,24 @@ Partial Public Class frmMain
                                 frmError.ErrorMessage = "Unable to insert new character in scene."
                                 frmError.ex = ex
                                 frmError.ShowDialog()
-                                e.Close()
-                                e.Dispose()
-                                e = Nothing
+                                progress.Close()
+                                progress.Dispose()
+                                progress = Nothing
                                 ErrorMessage = "Unable to complete the import."
                                 Return False
                             End Try
                         Next
-                        e.lblSecondaryMessage.Text = "Adding script paragraphs..."
-                        e.lblSecondaryMessage.Refresh()
+                        progress.lblSecondaryMessage.Text = "Adding script paragraphs..."
+                        progress.lblSecondaryMessage.Refresh()
                         Application.DoEvents()
                         'Second: save/add the scene parts for this scene
                         For Each scenePart In sceneCard.ScriptParts
                             scenePart.SceneCardID = sceneCard.SceneCardID
                             Try
                                 If scenePart.InsertNewRecord(_database, ErrorMessage) = False Then
-                                    e.Close()
-                                    e.Dispose()
-                                    e = Nothing
+                                    progress.Close()
+                                    progress.Dispose()
+                                    progress = Nothing
                                     ErrorMessage = "Unable to add script paragraph due to: " & vbCrLf & ErrorMessage
                                     Return False
                                 End If
@@ -450,9 +450,9 @@ Partial Public Class frmMain
                                 frmError.ErrorMessage = "Unable to insert new script part in scene."
                                 frmError.ex = ex
                                 frmError.ShowDialog()
-                                e.Close()
-                                e.Dispose()
-                                e = Nothing
+                                progress.Close()
+                                progress.Dispose()
+                                progress = Nothing
                                 ErrorMessage = "Unable to complete the import."
                                 Return False
                             End Try
@@ -719,9 +719,9 @@ Partial Public Class frmMain
                         ch.ScreenplayID = _Screenplay.ScreenplayID
                         Try
                             If ch.InsertNewRecord(_database, ErrorMessage) = False Then
-                                e.Close()
-                                e.Dispose()
-                                e = Nothing
+                                progress.Close()
+                                progress.Dispose()
+                                progress = Nothing
                                 ErrorMessage = "Unable to add new character due to: " & ErrorMessage
                                 Return False
                             End If
@@ -735,9 +735,9 @@ Partial Public Class frmMain
                             frmError.ex = ex
                             frmError.ShowDialog()
                             ch = Nothing
-                            e.Close()
-                            e.Dispose()
-                            e = Nothing
+                            progress.Close()
+                            progress.Dispose()
+                            progress = Nothing
                             ErrorMessage = "Unable to complete the import."
                             Return False
                         End Try
@@ -860,9 +860,9 @@ Partial Public Class frmMain
                                     ch.ScreenplayID = _Screenplay.ScreenplayID
                                     Try
                                         If ch.InsertNewRecord(_database, ErrorMessage) = False Then
-                                            e.Close()
-                                            e.Dispose()
-                                            e = Nothing
+                                            progress.Close()
+                                            progress.Dispose()
+                                            progress = Nothing
                                             ErrorMessage = "Unable to add new character due to: " & ErrorMessage
                                             Return False
                                         End If
@@ -875,9 +875,9 @@ Partial Public Class frmMain
                                         frmError.ErrorMessage = "Unable to insert new character."
                                         frmError.ex = ex
                                         frmError.ShowDialog()
-                                        e.Close()
-                                        e.Dispose()
-                                        e = Nothing
+                                        progress.Close()
+                                        progress.Dispose()
+                                        progress = Nothing
                                         ErrorMessage = "Unable to complete the import."
                                         Return False
                                     End Try
@@ -960,22 +960,22 @@ Partial Public Class frmMain
                 sortOrder += 1
                 sceneCard.ScreenplayID = _Screenplay.ScreenplayID
                 sceneCard.SortOrder = CShort(sortOrder)
-                e.lblMessage.Text = "Importing scene " & sceneCard.SceneNumber & "..."
-                e.lblMessage.Refresh()
-                e.pbProgress.Value = SceneCount
-                e.pbProgress.Refresh()
-                e.lblSecondaryMessage.Text = ""
-                e.lblSecondaryMessage.Refresh()
+                progress.lblMessage.Text = "Importing scene " & sceneCard.SceneNumber & "..."
+                progress.lblMessage.Refresh()
+                progress.pbProgress.Value = SceneCount
+                progress.pbProgress.Refresh()
+                progress.lblSecondaryMessage.Text = ""
+                progress.lblSecondaryMessage.Refresh()
                 Application.DoEvents()
                 _Screenplay.SceneCards.Add(sceneCard)
-                e.lblSecondaryMessage.Text = "Adding new scene record..."
-                e.lblSecondaryMessage.Refresh()
+                progress.lblSecondaryMessage.Text = "Adding new scene record..."
+                progress.lblSecondaryMessage.Refresh()
                 Application.DoEvents()
                 Try
                     If sceneCard.InsertNewRecord(_database, ErrorMessage) = False Then
-                        e.Close()
-                        e.Dispose()
-                        e = Nothing
+                        progress.Close()
+                        progress.Dispose()
+                        progress = Nothing
                         ErrorMessage = "Unable to add new scene due to: " & ErrorMessage
                         Return False
                     End If
@@ -985,23 +985,23 @@ Partial Public Class frmMain
                     frmError.ErrorMessage = "Unable to insert new scene."
                     frmError.ex = ex
                     frmError.ShowDialog()
-                    e.Close()
-                    e.Dispose()
-                    e = Nothing
+                    progress.Close()
+                    progress.Dispose()
+                    progress = Nothing
                     ErrorMessage = "Unable to complete the import."
                     Return False
                 End Try
-                e.lblSecondaryMessage.Text = "Adding character records..."
-                e.lblSecondaryMessage.Refresh()
+                progress.lblSecondaryMessage.Text = "Adding character records..."
+                progress.lblSecondaryMessage.Refresh()
                 Application.DoEvents()
                 'First: add characters for current scene card
                 For Each sceneCardCharacter In sceneCard.SceneCardCharacters
                     Try
                         sceneCardCharacter.SceneCardID = sceneCard.SceneCardID
                         If sceneCardCharacter.InsertNewRecord(_database, ErrorMessage) = False Then
-                            e.Close()
-                            e.Dispose()
-                            e = Nothing
+                            progress.Close()
+                            progress.Dispose()
+                            progress = Nothing
                             ErrorMessage = "Unable to add new character due to: " & ErrorMessage
                             Return False
                         End If
@@ -1011,26 +1011,26 @@ Partial Public Class frmMain
                         frmError.ErrorMessage = "Unable to insert new character in scene."
                         frmError.ex = ex
                         frmError.ShowDialog()
-                        e.Close()
-                        e.Dispose()
-                        e = Nothing
+                        progress.Close()
+                        progress.Dispose()
+                        progress = Nothing
                         ' The outer handler catches anything unexpected, such as malformed XML or
                         ' missing nodes, and ends the import.
                         ErrorMessage = "Unable to complete the import."
                         Return False
                     End Try
                 Next
-                e.lblSecondaryMessage.Text = "Adding script paragraphs..."
-                e.lblSecondaryMessage.Refresh()
+                progress.lblSecondaryMessage.Text = "Adding script paragraphs..."
+                progress.lblSecondaryMessage.Refresh()
                 Application.DoEvents()
                 'Second: save/add the scene parts for this scene
                 For Each scenePart In sceneCard.ScriptParts
                     Try
                         scenePart.SceneCardID = sceneCard.SceneCardID
                         If scenePart.InsertNewRecord(_database, ErrorMessage) = False Then
-                            e.Close()
-                            e.Dispose()
-                            e = Nothing
+                            progress.Close()
+                            progress.Dispose()
+                            progress = Nothing
                             ErrorMessage = "Unable to add new script paragraph due to: " & ErrorMessage
                             Return False
                         End If
@@ -1040,17 +1040,17 @@ Partial Public Class frmMain
                         frmError.ErrorMessage = "Unable to insert new script part in scene."
                         frmError.ex = ex
                         frmError.ShowDialog()
-                        e.Close()
-                        e.Dispose()
-                        e = Nothing
+                        progress.Close()
+                        progress.Dispose()
+                        progress = Nothing
                         ErrorMessage = "Unable to complete the import."
                         Return False
                     End Try
                 Next
             End If
-            e.lblMessage.Text = "Saving scenes..."
-            e.lblSecondaryMessage.Text = String.Empty
-            e.Refresh()
+            progress.lblMessage.Text = "Saving scenes..."
+            progress.lblSecondaryMessage.Text = String.Empty
+            progress.Refresh()
             Application.DoEvents()
 
             Dim samePageCount As Integer
@@ -1105,9 +1105,9 @@ Partial Public Class frmMain
             ' after all cards were inserted.
             For Each sc As ScreenplayClasses.SceneCard In _Screenplay.SceneCards
                 If sc.Save(ErrorMessage) = False Then
-                    e.Close()
-                    e.Dispose()
-                    e = Nothing
+                    progress.Close()
+                    progress.Dispose()
+                    progress = Nothing
                     ErrorMessage = "Unable to save scene card due to: " & ErrorMessage
                     Return False
                 End If
@@ -1120,9 +1120,9 @@ Partial Public Class frmMain
             'save the screenplay
             Try
                 If _Screenplay.Save(ErrorMessage) = False Then
-                    e.Close()
-                    e.Dispose()
-                    e = Nothing
+                    progress.Close()
+                    progress.Dispose()
+                    progress = Nothing
                     ErrorMessage = "Unable to save screenplay due to: " & ErrorMessage
                     Return False
                 End If
@@ -1132,19 +1132,19 @@ Partial Public Class frmMain
                 frmError.ErrorMessage = "Unable to save after importing script."
                 frmError.ex = ex
                 frmError.ShowDialog()
-                e.Close()
-                e.Dispose()
-                e = Nothing
+                progress.Close()
+                progress.Dispose()
+                progress = Nothing
                 ErrorMessage = "Unable to complete the import."
                 Return False
             End Try
-            e.Close()
-            e.Dispose()
-            e = Nothing
+            progress.Close()
+            progress.Dispose()
+            progress = Nothing
         Catch ex As Exception
-            e.Close()
-            e.Dispose()
-            e = Nothing
+            progress.Close()
+            progress.Dispose()
+            progress = Nothing
             frmError.SerialNumber = String.Empty
             frmError.FileName = _database.ConnectionString
             frmError.ErrorMessage = "Unable to import the selected script."

@@ -215,32 +215,32 @@ Partial Public Class frmMain
 
 #Region "Tips"
     Private Sub lblGenreTip_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblGenreTip.Click
-        Dim tp As String
+        Dim topic As String
         ' With no genre chosen, the general topic opens. Otherwise the text loses its spaces and
         ' is uppercased, so "Two Words" becomes "GENRETWOWORDS".
         If cmbGenre.SelectedIndex = -1 Then
-            tp = "GENRE"
+            topic = "GENRE"
         Else
-            tp = "GENRE" & cmbGenre.Text.Replace(" ", "").ToUpper
+            topic = "GENRE" & cmbGenre.Text.Replace(" ", "").ToUpper
         End If
         Dim myHelp As New frmHelp
         myHelp.HelpType = 1
-        myHelp.Topic = tp
+        myHelp.Topic = topic
         myHelp.Show()
     End Sub
     Private Sub lblBoardTip_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblBoardListViewTip.Click, lblBoardTip.Click
-        Dim tp As String = "THEBOARD"
+        Dim topic As String = "THEBOARD"
         Dim myHelp As New frmHelp
         myHelp.HelpType = 1
-        myHelp.Topic = tp
+        myHelp.Topic = topic
         myHelp.Show()
     End Sub
     Private Sub lblTitleTip_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblTitleTip.Click, lblLoglineTip.Click
         ' The topic comes from the clicked label's Tag through late binding.
-        Dim tp As String = sender.tag
+        Dim topic As String = sender.tag
         Dim myHelp As New frmHelp
         myHelp.HelpType = 1
-        myHelp.Topic = tp
+        myHelp.Topic = topic
         myHelp.Show()
     End Sub
 #End Region
@@ -543,8 +543,8 @@ Partial Public Class frmMain
         ElseIf sslPolicyErrors = System.Net.Security.SslPolicyErrors.RemoteCertificateNameMismatch Then
             ' The sender must be an FtpWebRequest, or this cast throws. A name mismatch is
             ' accepted only for Intranet or MyComputer zones.
-            Dim zn = System.Security.Policy.Zone.CreateFromUrl(CType(sender, FtpWebRequest).RequestUri.ToString)
-            If zn.SecurityZone = System.Security.SecurityZone.Intranet Or zn.SecurityZone = System.Security.SecurityZone.MyComputer Then
+            Dim zone = System.Security.Policy.Zone.CreateFromUrl(CType(sender, FtpWebRequest).RequestUri.ToString)
+            If zone.SecurityZone = System.Security.SecurityZone.Intranet Or zone.SecurityZone = System.Security.SecurityZone.MyComputer Then
                 Return True
             Else
                 Return False

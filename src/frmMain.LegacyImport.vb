@@ -48,7 +48,7 @@ Partial Public Class frmMain
         Dim strTemp As String
         Dim dlgSaveFile As SaveFileDialog
         Dim strFileFullName As String
-        Dim resNexus As System.Resources.ResourceManager
+        Dim rm As System.Resources.ResourceManager
         Dim byteStory As Object
         Dim myFileStream As FileStream
         Dim myConnection As SQLiteConnection
@@ -111,8 +111,8 @@ Partial Public Class frmMain
             ' The new project file is a byte copy of the embedded "SaveTheCatStory" resource.
             ' FileMode.Create overwrites any file the user picked, so nothing is appended to an
             ' old project.
-            resNexus = New System.Resources.ResourceManager("SaveTheCat.Databases", GetType(My.Resources.Databases).Assembly)
-            byteStory = resNexus.GetObject("SaveTheCatStory")
+            rm = New System.Resources.ResourceManager("SaveTheCat.Databases", GetType(My.Resources.Databases).Assembly)
+            byteStory = rm.GetObject("SaveTheCatStory")
 
             Try
                 myFileStream = New FileStream(strFileFullName, FileMode.Create)

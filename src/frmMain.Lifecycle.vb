@@ -72,10 +72,10 @@ Partial Public Class frmMain
                     Try
                         Dim sql As String = "SELECT TextDescription FROM AttachedObject WHERE AttachedObjectID = 1"
                         Dim adapter As New SQLiteDataAdapter()
-                        Dim datasetf As New DataTable
+                        Dim table As New DataTable
                         Dim command As New SQLiteCommand(sql, _database)
                         adapter.SelectCommand = command
-                        adapter.Fill(datasetf)
+                        adapter.Fill(table)
                     Catch ex As Exception
                         Dim sql As String = "ALTER TABLE AttachedObject ADD TextDescription varchar(1000) NOT NULL DEFAULT ''"
                         Dim command As New SQLiteCommand(sql, _database)
@@ -84,10 +84,10 @@ Partial Public Class frmMain
                     Try
                         Dim sql As String = "SELECT TextNote FROM StickyNote WHERE StickyNoteID = 1"
                         Dim adapter As New SQLiteDataAdapter()
-                        Dim datasetf As New DataTable
+                        Dim table As New DataTable
                         Dim command As New SQLiteCommand(sql, _database)
                         adapter.SelectCommand = command
-                        adapter.Fill(datasetf)
+                        adapter.Fill(table)
                     Catch ex As Exception
                         Dim sql As String = "ALTER TABLE StickyNote ADD TextNote varchar(1000) NOT NULL DEFAULT ''"
                         Dim command As New SQLiteCommand(sql, _database)

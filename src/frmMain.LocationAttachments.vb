@@ -12,7 +12,7 @@ Partial Public Class frmMain
       If _LocationInEdit Is Nothing Then Exit Sub
       ' Rows past the last attachment pair, such as the new-row line, have no object behind them.
       If e.RowIndex >= _LocationInEdit.LocationObjects.Count * 2 Then Exit Sub
-      Dim ThumbnailFileName As String = String.Empty
+      Dim msg As String = String.Empty
       Dim LocationObject As ScreenplayClasses.SceneLocationObject
       ' The row being edited reads from the scratch copy, so uncommitted text is shown instead of
       ' the stored description.
@@ -28,7 +28,7 @@ Partial Public Class frmMain
               If OneObject.AttachedObjectID = LocationObject.AttachedObjectID Then
                 Select Case OneObject.ObjectType
                   Case 1
-                    e.Value = Image.FromStream(OneObject.GetThumbnail(ThumbnailFileName))
+                    e.Value = Image.FromStream(OneObject.GetThumbnail(msg))
                   Case 2
                     'Use an icon for the file type
                     'https://stackoverflow.com/questions/2163436/how-to-get-the-icon-associated-with-a-given-file-in-c

@@ -106,11 +106,11 @@ Partial Public Class frmMain
 
                         ' The folder of the most recently used file is the first choice for where
                         ' to save. It is dropped if that folder no longer exists.
-                        Dim strMrf As String = My.Settings.MostRecentFile1
+                        Dim strMostRecentFolder As String = My.Settings.MostRecentFile1
 
-                        If strMrf <> String.Empty Then
-                            strMrf = strMrf.Substring(0, strMrf.LastIndexOf(Path.DirectorySeparatorChar))
-                            If Directory.Exists(strMrf) = False Then strMrf = String.Empty
+                        If strMostRecentFolder <> String.Empty Then
+                            strMostRecentFolder = strMostRecentFolder.Substring(0, strMostRecentFolder.LastIndexOf(Path.DirectorySeparatorChar))
+                            If Directory.Exists(strMostRecentFolder) = False Then strMostRecentFolder = String.Empty
                         End If
 
                         Dim strTitle As String
@@ -128,8 +128,8 @@ Partial Public Class frmMain
                         ' The default file name is built from the TITLE tag.
                         strDefaultFileName = strTitle & ".stcsf"
                         saveFileDialog.FileName = strDefaultFileName
-                        If strMrf <> String.Empty Then
-                            saveFileDialog.InitialDirectory = strMrf
+                        If strMostRecentFolder <> String.Empty Then
+                            saveFileDialog.InitialDirectory = strMostRecentFolder
                         Else
                             saveFileDialog.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
                         End If

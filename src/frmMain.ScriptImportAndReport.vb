@@ -155,18 +155,18 @@ Partial Public Class frmMain
 #Region "BigScene Tab"
 
     Private Sub sbrBigSceneHorizontal_Resize(sender As Object, e As EventArgs) Handles sbrBigSceneHorizontal.Resize
-        Dim oSSS As Panel = Nothing
+        Dim strip As Panel = Nothing
         Dim sbr As HScrollBar
         For Each oCtrl In pnlBoardContainer.Controls
             ' The strip is found by its Tag, and the first match wins. With no strip present both
             ' scroll handlers do nothing.
             If oCtrl.tag = "SceneCardStrip" Then
-                oSSS = oCtrl
+                strip = oCtrl
                 Exit For
             End If
         Next
 
-        If oSSS Is Nothing Then Exit Sub
+        If strip Is Nothing Then Exit Sub
 
         sbr = sbrBigSceneHorizontal
         ' For a panel 800 wide, arrows scroll by 40 pixels and page clicks by 80; the Double
@@ -175,43 +175,43 @@ Partial Public Class frmMain
         sbr.LargeChange = (pnlBoardContainer.Width / 10)
         ' The strip fits inside the bar, so there is nothing to scroll. Maximum is zeroed and the
         ' strip is moved back to the left edge.
-        If (oSSS.Width - sbr.Width) < 0 Then
+        If (strip.Width - sbr.Width) < 0 Then
             sbr.Maximum = 0
-            oSSS.Left = 0
+            strip.Left = 0
             Exit Sub
         Else
             ' A scrollbar's Value can only reach Maximum minus LargeChange plus one, so
             ' LargeChange is added on top of the overflow. A strip 2000 wide under a bar 800 wide
             ' with LargeChange 80 gives Maximum 1280, and the thumb can travel the full 1200
             ' pixels of overflow.
-            sbr.Maximum = (oSSS.Width - sbr.Width) + sbr.LargeChange
+            sbr.Maximum = (strip.Width - sbr.Width) + sbr.LargeChange
         End If
 
         If sbr.Value = 0 Then
-            oSSS.Left = 0
+            strip.Left = 0
         Else
             ' After a widening resize the old Value may lie beyond the new overflow. Clamping it
             ' to Maximum minus LargeChange (1200 in the example) keeps the strip's right edge from
             ' pulling away from the panel's edge.
             If sbr.Value > (sbr.Maximum - sbr.LargeChange) Then sbr.Value = (sbr.Maximum - sbr.LargeChange)
-            oSSS.Left = sbr.Value * -1
+            strip.Left = sbr.Value * -1
         End If
     End Sub
 
     Private Sub sbrBigSceneHorizontal_Scroll(sender As Object, e As ScrollEventArgs) Handles sbrBigSceneHorizontal.Scroll
-        Dim oSSS As Panel = Nothing
+        Dim strip As Panel = Nothing
         For Each oCtrl In pnlBoardContainer.Controls
             If oCtrl.tag = "SceneCardStrip" Then
-                oSSS = oCtrl
+                strip = oCtrl
                 Exit For
             End If
         Next
 
-        If oSSS Is Nothing Then Exit Sub
+        If strip Is Nothing Then Exit Sub
 
         ' A negative Left slides the strip under the container by exactly the scroll offset.
         ' DoEvents lets it repaint while the thumb is still being dragged.
-        oSSS.Left = e.NewValue * -1
+        strip.Left = e.NewValue * -1
         My.Application.DoEvents()
     End Sub
 

@@ -21,10 +21,10 @@ Partial Public Class frmMain
             ' Check if only 1 blank row
             If grdSetups.RowCount = 1 And e.ColumnIndex = 0 Then
                 Dim HelpTopic As String = "SETUPPAYOFF"
-                Dim li As frmHelp = New frmHelp()
-                li.HelpType = HelpTypes.Cards
-                li.Topic = HelpTopic
-                li.Show()
+                Dim HelpForm As frmHelp = New frmHelp()
+                HelpForm.HelpType = HelpTypes.Cards
+                HelpForm.Topic = HelpTopic
+                HelpForm.Show()
                 Exit Sub
             End If
             ' With a single row the grid only shows the "No Set-ups" placeholder, so there is no
@@ -37,10 +37,10 @@ Partial Public Class frmMain
 
             If e.RowIndex Mod 3 = 0 AndAlso e.ColumnIndex = 0 Then
                 Dim HelpTopic As String = "SETUPPAYOFF"
-                Dim li As frmHelp = New frmHelp()
-                li.HelpType = HelpTypes.Cards
-                li.Topic = HelpTopic
-                li.Show()
+                Dim HelpForm As frmHelp = New frmHelp()
+                HelpForm.HelpType = HelpTypes.Cards
+                HelpForm.Topic = HelpTopic
+                HelpForm.Show()
             ElseIf e.RowIndex Mod 3 = 0 And e.ColumnIndex = 2 Then
                 ' Go to the scene
                 If (Setup.SceneCardID > 0) Then
@@ -382,20 +382,20 @@ Partial Public Class frmMain
             ' Check if only 1 blank row
             If grdPayoffs.RowCount = 1 And e.ColumnIndex = 0 Then
                 Dim HelpTopic As String = "SETUPPAYOFF"
-                Dim li As frmHelp = New frmHelp()
-                li.HelpType = HelpTypes.Cards
-                li.Topic = HelpTopic
-                li.Show()
+                Dim HelpForm As frmHelp = New frmHelp()
+                HelpForm.HelpType = HelpTypes.Cards
+                HelpForm.Topic = HelpTopic
+                HelpForm.Show()
                 Exit Sub
             End If
             If grdPayoffs.RowCount = 1 Then Exit Sub
             PayOff = _Screenplay.ScenePayoffs(e.RowIndex \ 3)
             If e.RowIndex Mod 3 = 0 AndAlso e.ColumnIndex = 0 Then
                 Dim HelpTopic As String = "SETUPPAYOFF"
-                Dim li As frmHelp = New frmHelp()
-                li.HelpType = HelpTypes.Cards
-                li.Topic = HelpTopic
-                li.Show()
+                Dim HelpForm As frmHelp = New frmHelp()
+                HelpForm.HelpType = HelpTypes.Cards
+                HelpForm.Topic = HelpTopic
+                HelpForm.Show()
             ElseIf e.RowIndex Mod 3 = 0 And e.ColumnIndex = 2 Then
                 ' Go to the scene
                 If (PayOff.SceneCardID > 0) Then
