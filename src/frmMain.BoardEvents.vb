@@ -349,10 +349,10 @@ Partial Public Class frmMain
                 SceneCard = DirectCast(e.Data.GetData("RensaVan.ScreenplayClasses.SceneCard"), RensaVan.ScreenplayClasses.SceneCard)
                 If SceneCard.OnBoard = 1 Then
                     e.Effect = DragDropEffects.Move
-                    Cursor.Current = DirectCast(Me.FindForm, frmMain).SceneCardCursor
+                    Cursor.Current = SceneCardCursor
                 Else
                     e.Effect = DragDropEffects.Move
-                    Cursor.Current = DirectCast(Me.FindForm, frmMain).SceneCardCursor
+                    Cursor.Current = SceneCardCursor
                 End If
             End If
         Catch ex As Exception
@@ -429,7 +429,7 @@ Partial Public Class frmMain
     Private Sub splBoard_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles splBoard.DragOver
         If e.Data.GetDataPresent("RensaVan.ScreenplayClasses.SceneCard") Then
             e.Effect = DragDropEffects.Move
-            Cursor.Current = DirectCast(Me.FindForm, frmMain).SceneCardCursor
+            Cursor.Current = SceneCardCursor
         End If
     End Sub
 

@@ -172,8 +172,7 @@ Partial Public Class frmMain
             End If
 
             For idx As Integer = 0 To ChkList.Count - 1
-                Dim chk As Boolean = ChkList(idx)
-                If chk Then
+                If ChkList(idx) Then
                     dialog.InitialDirectory = DefaultFolder
                     dialog.FileName = cloudFiles(idx) & ".stcsf"
                     dialog.Filter = "(Save the Cat! 3 File)*.stcsf|*.stcsf"

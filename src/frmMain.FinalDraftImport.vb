@@ -154,10 +154,10 @@ Partial Public Class frmMain
             Dim TimesOfDay As Xml.XmlNodeList = xmlDoc.SelectNodes("/FinalDraft/SmartType/TimesOfDay/TimeOfDay")
             ' SmartType TimesOfDay and SceneIntros must both be present, or the outer handler ends
             ' the import.
-            Dim idByTimeOfDay As String = CType(CType(xmlDoc.SelectSingleNode("/FinalDraft/SmartType/TimesOfDay"), Xml.XmlElement).GetAttribute("Separator"), String)
+            Dim idByTimeOfDay As String = CType(xmlDoc.SelectSingleNode("/FinalDraft/SmartType/TimesOfDay"), Xml.XmlElement).GetAttribute("Separator")
             'Get the SceneIntro Collection
             Dim SceneIntros As Xml.XmlNodeList = xmlDoc.SelectNodes("/FinalDraft/SmartType/SceneIntros/SceneIntro")
-            Dim SceneIntroSeparator As String = CType(CType(xmlDoc.SelectSingleNode("/FinalDraft/SmartType/SceneIntros"), Xml.XmlElement).GetAttribute("Separator"), String)
+            Dim SceneIntroSeparator As String = CType(xmlDoc.SelectSingleNode("/FinalDraft/SmartType/SceneIntros"), Xml.XmlElement).GetAttribute("Separator")
 
             Dim textNodes As Xml.XmlNodeList = scriptNode.SelectNodes("Paragraph")
 

@@ -309,7 +309,7 @@ Partial Public Class frmMain
                 Do While intBeatNumber <= 15
                     legacyBeat = New Beat
                     legacyBeat.ScreenplayID = scrLegacy.ScreenplayID
-                    legacyBeat.BeatNumber = CType(intBeatNumber.ToString, Short)
+                    legacyBeat.BeatNumber = intBeatNumber
                     legacyBeat.Description = CType(rowParent.Item("Beat" & intBeatNumber.ToString) & String.Empty, String)
 
                     If Not legacyBeat.InsertNewRecord(myConnection, strMessage) Then

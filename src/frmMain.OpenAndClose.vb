@@ -376,8 +376,7 @@ Partial Public Class frmMain
                 bt = New ScreenplayClasses.Beat
                 'Set default values for the screenplay.
                 bt.ScreenplayID = scrn.ScreenplayID
-                ' This is the same value as j.
-                bt.BeatNumber = CType(j.ToString, Short)
+                bt.BeatNumber = j
                 'Save that beat.
                 If bt.InsertNewRecord(cnn, ErrMessage) = False Then
                     ShowMessage("Unable to set up the beats due to: " & ErrMessage, Images.Exclamation)

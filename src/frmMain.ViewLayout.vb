@@ -860,8 +860,7 @@ Partial Public Class frmMain
     Private Sub splLogline_SplitterMoved(sender As Object, e As SplitterEventArgs) Handles splLogline.SplitterMoved
         If Not _Screenplay Is Nothing Then
             If _skipit = False And _SpecialViewConfigured = False Then
-                Dim istr As String = mnuVHideTitleLogline.Text
-                If istr = "Hide Title/Logline" Then
+                If mnuVHideTitleLogline.Text = "Hide Title/Logline" Then
                     If splLogline.SplitterDistance < 30 Then
                         mnuVHideTitleLogline_Click(vbNull, New EventArgs)
                     Else
