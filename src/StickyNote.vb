@@ -48,70 +48,70 @@ Public Class StickyNote
         Try
             rm = New ResourceManager("SaveTheCat.Images", GetType(My.Resources.Images).Assembly)
             Select Case _StickyNote.Color
-                Case 1
+                Case CardColors.Khaki
                     Me.BackColor = Color.Khaki
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownKhaki"), Image)
                     Me.lblDeleteNote.BackColor = Color.Khaki
                     Me.lblChangeColor.BackColor = Color.Khaki
                     Me.txtTitle.BackColor = Color.Khaki
                     rtfNotes.BackColor = Color.Khaki
-                Case 2
+                Case CardColors.PaleGreen
                     Me.BackColor = Color.PaleGreen
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownPaleGreen"), Image)
                     Me.lblDeleteNote.BackColor = Color.PaleGreen
                     Me.lblChangeColor.BackColor = Color.PaleGreen
                     Me.txtTitle.BackColor = Color.PaleGreen
                     rtfNotes.BackColor = Color.PaleGreen
-                Case 3
+                Case CardColors.LightBlue
                     Me.BackColor = Color.LightBlue
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownLightBlue"), Image)
                     Me.lblDeleteNote.BackColor = Color.LightBlue
                     Me.lblChangeColor.BackColor = Color.LightBlue
                     Me.txtTitle.BackColor = Color.LightBlue
                     rtfNotes.BackColor = Color.LightBlue
-                Case 4
+                Case CardColors.Pink
                     Me.BackColor = Color.Pink
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownPink"), Image)
                     Me.lblDeleteNote.BackColor = Color.Pink
                     Me.lblChangeColor.BackColor = Color.Pink
                     Me.txtTitle.BackColor = Color.Pink
                     rtfNotes.BackColor = Color.Pink
-                Case 5
+                Case CardColors.Orange
                     Me.BackColor = Color.Orange
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownOrange"), Image)
                     Me.lblDeleteNote.BackColor = Color.Orange
                     Me.lblChangeColor.BackColor = Color.Orange
                     Me.txtTitle.BackColor = Color.Orange
                     rtfNotes.BackColor = Color.Orange
-                Case 6
+                Case CardColors.BrightYellow
                     Me.BackColor = Color.Yellow
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownBrightYellow"), Image)
                     Me.lblDeleteNote.BackColor = Color.Yellow
                     Me.lblChangeColor.BackColor = Color.Yellow
                     Me.txtTitle.BackColor = Color.Yellow
                     rtfNotes.BackColor = Color.Yellow
-                Case 7
+                Case CardColors.BrightChartreuse
                     Me.BackColor = Color.Chartreuse
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownBrightChartreuse"), Image)
                     Me.lblDeleteNote.BackColor = Color.Chartreuse
                     Me.lblChangeColor.BackColor = Color.Chartreuse
                     Me.txtTitle.BackColor = Color.Chartreuse
                     rtfNotes.BackColor = Color.Chartreuse
-                Case 8
+                Case CardColors.BrightCyan
                     Me.BackColor = Color.Cyan
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownBrightCyan"), Image)
                     Me.lblDeleteNote.BackColor = Color.Cyan
                     Me.lblChangeColor.BackColor = Color.Cyan
                     Me.txtTitle.BackColor = Color.Cyan
                     rtfNotes.BackColor = Color.Cyan
-                Case 9
+                Case CardColors.BrightMagenta
                     Me.BackColor = Color.Magenta
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownBrightMagenta"), Image)
                     Me.lblDeleteNote.BackColor = Color.Magenta
                     Me.lblChangeColor.BackColor = Color.Magenta
                     Me.txtTitle.BackColor = Color.Magenta
                     rtfNotes.BackColor = Color.Magenta
-                Case 10
+                Case CardColors.BrightDarkOrange
                     Me.BackColor = Color.DarkOrange
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownBrightDarkOrange"), Image)
                     Me.lblDeleteNote.BackColor = Color.DarkOrange
@@ -139,25 +139,25 @@ Public Class StickyNote
                 rm = New ResourceManager("SaveTheCat.Images", GetType(My.Resources.Images).Assembly)
                 Dim oldImage As Image = Me.picThumbTack.Image
                 Select Case _StickyNote.Color
-                    Case 1
+                    Case CardColors.Khaki
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpKhaki"), Image)
-                    Case 2
+                    Case CardColors.PaleGreen
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpPaleGreen"), Image)
-                    Case 3
+                    Case CardColors.LightBlue
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpLightBlue"), Image)
-                    Case 4
+                    Case CardColors.Pink
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpPink"), Image)
-                    Case 5
+                    Case CardColors.Orange
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpOrange"), Image)
-                    Case 6
+                    Case CardColors.BrightYellow
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpBrightYellow"), Image)
-                    Case 7
+                    Case CardColors.BrightChartreuse
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpBrightChartreuse"), Image)
-                    Case 8
+                    Case CardColors.BrightCyan
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpBrightCyan"), Image)
-                    Case 9
+                    Case CardColors.BrightMagenta
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpBrightMagenta"), Image)
-                    Case 10
+                    Case CardColors.BrightDarkOrange
                         Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbUpBrightDarkOrange"), Image)
                 End Select
                 If oldImage IsNot Nothing AndAlso oldImage IsNot Me.picThumbTack.Image Then oldImage.Dispose()
@@ -232,25 +232,25 @@ Public Class StickyNote
             ' The tack image goes back to the pinned-down picture for the current colour, matching
             ' SetCardColor.
             Select Case _StickyNote.Color
-                Case 1
+                Case CardColors.Khaki
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownKhaki"), Image)
-                Case 2
+                Case CardColors.PaleGreen
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownPaleGreen"), Image)
-                Case 3
+                Case CardColors.LightBlue
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownLightBlue"), Image)
-                Case 4
+                Case CardColors.Pink
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownPink"), Image)
-                Case 5
+                Case CardColors.Orange
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownOrange"), Image)
-                Case 6
+                Case CardColors.BrightYellow
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownBrightYellow"), Image)
-                Case 7
+                Case CardColors.BrightChartreuse
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownBrightChartreuse"), Image)
-                Case 8
+                Case CardColors.BrightCyan
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownBrightCyan"), Image)
-                Case 9
+                Case CardColors.BrightMagenta
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownBrightMagenta"), Image)
-                Case 10
+                Case CardColors.BrightDarkOrange
                     Me.picThumbTack.Image = CType(rm.GetObject("BlueThumbDownBrightDarkOrange"), Image)
             End Select
             If oldImage IsNot Nothing AndAlso oldImage IsNot Me.picThumbTack.Image Then oldImage.Dispose()
