@@ -782,7 +782,7 @@ labelNewMasterFile:
                                     End If
                                 Next
 
-                                '3. Logline
+                                'Logline
                                 Dim llLogline As New Logline
                                 llLogline.ScreenplayID = scrPlay.ScreenplayID
                                 llLogline.Logline = rowScreenplay("Logline")
@@ -792,7 +792,7 @@ labelNewMasterFile:
                                     scrPlay.CurrentLogline = llLogline
                                 End If
 
-                                '4A. Now go insert the Color Codes
+                                'Now go insert the Color Codes
                                 Dim codeColors As ScreenplayClasses.ColorCode = Nothing
 
                                 For Each clColor As UserClasses.ColorCode In _UserInformation.ColorCodes
@@ -811,7 +811,7 @@ labelNewMasterFile:
                                     codeColors = Nothing
                                 Next
 
-                                '4B. Now build the tblBeat data
+                                'Now build the tblBeat data
                                 Dim beatBeat As Beat
                                 For lCounter As Int16 = 1 To 15
                                     beatBeat = New Beat
