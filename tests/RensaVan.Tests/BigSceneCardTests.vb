@@ -272,6 +272,8 @@ Public Class BigSceneCardTests
         Dim story As String = NewStory()
         Dim frm As frmMain = Open(story)
         frm.optSetups.Checked = True
+        ' The text cell of the blank row that an empty list shows can be entered.
+        frm.grdSetups.CurrentCell = frm.grdSetups.Rows(0).Cells(1)
         frm.mnuSSetupAdd.PerformClick()
 
         ' Typed into the new set-up's text cell, then another row chosen.
