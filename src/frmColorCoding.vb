@@ -148,19 +148,10 @@ Public Class frmColorCoding
                     _Screenplay.ColorCodes(e.RowIndex).BlueValue = oColorDialog.Color.B
                     _Screenplay.ColorCodes(e.RowIndex).AlphaValue = oColorDialog.Color.A
 
-                    ' Because the screenplay has been changed we must refresh the scene cards
-                    Dim oFrmMain As frmMain = Nothing
-                    For Each oForm In My.Application.OpenForms
-                        If TypeOf oForm Is frmMain Then
-                            ' Matches by reference with Is, so only the main window showing this
-                            ' same Screenplay instance is refreshed; with none open, no cards are
-                            ' redrawn.
-                            If oForm.Screenplay Is _Screenplay Then
-                                oFrmMain = oForm
-                                Exit For
-                            End If
-                        End If
-                    Next
+                    ' Because the screenplay has been changed we must refresh the scene cards. Only
+                    ' the main window showing this same Screenplay instance is refreshed; with none
+                    ' open, no cards are redrawn.
+                    Dim oFrmMain As frmMain = FindMainForm()
 
                     If Not oFrmMain Is Nothing Then
                         For Each oCard In _Screenplay.SceneCards

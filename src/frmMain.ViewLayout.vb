@@ -92,20 +92,15 @@ Partial Public Class frmMain
 
             Dim l_Left As Integer = 3
             Dim l_BigSceneStrip As Panel = Nothing
-            ' With refreshMiniCards the existing strip is emptied and removed. l_BigSceneStrip
+            ' With refreshMiniCards the existing strip is removed and disposed. l_BigSceneStrip
             ' stays Nothing, so a new strip is built below from the current cards. The loop stops
             ' right after the removal because the collection has changed.
             For Each l_Control In pnlBoardContainer.Controls
                 If TypeOf l_Control Is Panel Then
                     If DirectCast(l_Control, Panel).Tag = "SceneCardStrip" Then
                         If refreshMiniCards Then
-                            Dim l_OldStripControls(DirectCast(l_Control, Panel).Controls.Count - 1) As Control
-                            DirectCast(l_Control, Panel).Controls.CopyTo(l_OldStripControls, 0)
-                            DirectCast(l_Control, Panel).Controls.Clear()
                             pnlBoardContainer.Controls.Remove(DirectCast(l_Control, Control))
-                            For Each l_OldStripControl In l_OldStripControls
-                                l_OldStripControl.Dispose()
-                            Next
+                            ' Disposing the strip disposes its small cards with it.
                             DirectCast(l_Control, Panel).Dispose()
                             Exit For
                         Else
