@@ -418,10 +418,10 @@ Partial Public Class frmMain
         End Try
     End Sub
     Private Sub grdBeats_RowDirtyStateNeeded(sender As Object, e As QuestionEventArgs) Handles grdBeats.RowDirtyStateNeeded
-        ' While _RowScopeCommit is set, the response is left at its default and the current row's
+        ' While _RowScopeCommit is set, the response is left at its default and the current cell's
         ' dirty state is not reported.
         If _RowScopeCommit Then Exit Sub
-        e.Response = grdBeats.IsCurrentRowDirty
+        e.Response = grdBeats.IsCurrentCellDirty
     End Sub
     Private Sub grdBeats_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdBeats.RowValidated
     End Sub
@@ -538,7 +538,6 @@ Partial Public Class frmMain
                     sbrGeneralNotesVertical.Value = sbrGeneralNotesVertical.Maximum - sbrGeneralNotesVertical.LargeChange + 1
                 End If
                 pnlGeneralNotes.Top = sbrGeneralNotesVertical.Value * -1
-                sbrGeneralNotesVertical.Value = sbrGeneralNotesVertical.Maximum
             End If
         End If
     End Sub

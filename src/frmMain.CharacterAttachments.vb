@@ -349,12 +349,12 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Unless commits are row-scoped, the grid is told whether the current row holds uncommitted
+    ''' Unless commits are row-scoped, the grid is told whether the current cell holds uncommitted
     ''' changes.
     ''' </summary>
     Private Sub grdCharacterAttachments_RowDirtyStateNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.QuestionEventArgs) Handles grdCharacterAttachments.RowDirtyStateNeeded
         If Not _RowScopeCommit Then
-            e.Response = grdCharacterAttachments.IsCurrentRowDirty
+            e.Response = grdCharacterAttachments.IsCurrentCellDirty
         End If
     End Sub
 

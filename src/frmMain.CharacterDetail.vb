@@ -638,10 +638,10 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub grdSixThings_RowDirtyStateNeeded(sender As Object, e As QuestionEventArgs) Handles grdSixThings.RowDirtyStateNeeded
-        ' With _RowScopeCommit False, the grid is told whether the current row has uncommitted
+        ' With _RowScopeCommit False, the grid is told whether the current cell has uncommitted
         ' edits. When it is True, the response is left as the grid raised it.
         If Not _RowScopeCommit Then
-            e.Response = grdSixThings.IsCurrentRowDirty
+            e.Response = grdSixThings.IsCurrentCellDirty
         End If
     End Sub
 

@@ -69,12 +69,20 @@ Partial Public Class frmMain
 
         fdrlOpenFilePicker = Nothing
 
+        ' Legacy files type their columns with XML Schema types alone. A file that names a .NET type
+        ' for a column or a value is refused, because reading it would create an object of that type.
+        If XDocument.Load(strFile).Descendants.Attributes.Any(Function(a) a.Name.NamespaceName = "urn:schemas-microsoft-com:xml-msdata" AndAlso (a.Name.LocalName = "DataType" OrElse a.Name.LocalName = "InstanceType")) Then
+            SaveTheCatMain.ShowMessage("Unable to import the file, because it is not a project file of the earlier edition.", SaveTheCatConstants.MessageBoxButtons.OK)
+            Exit Sub
+        End If
+
         ' The .tmg file is read as an XmlSerializer image of a whole DataSet, so table and column
         ' names below must match the legacy schema exactly.
         serializer = New XmlSerializer(GetType(DataSet))
         reader = New StreamReader(strFile)
 
         dsDataset = CType(serializer.Deserialize(reader), DataSet)
+        reader.Close()
 
         ' The default save name is the legacy file name without its folder and extension, e.g.
         ' "C:\Films\MyFilm.tmg" gives "MyFilm" and then "MyFilm.stcsf".
@@ -172,7 +180,7 @@ Partial Public Class frmMain
 
                 scrLegacy.ScreenplayTitle = CType(rowParent.Item("Title"), String)
                 scrLegacy.CreateDate = CType(rowParent.Item("CreatedDate"), Date)
-                scrLegacy.Genre = CType(rowParent.Item("Genre"), String)
+                scrLegacy.Genre = rowParent.Item("Genre") & String.Empty
                 scrLegacy.ScreenplayGUID = Guid.NewGuid.ToString
 
                 ' Fixed layout defaults, because the legacy file has no splitter positions.
@@ -262,7 +270,7 @@ Partial Public Class frmMain
 
                 legacyLogLine = New Logline
                 legacyLogLine.ScreenplayID = scrLegacy.ScreenplayID
-                legacyLogLine.Logline = CType(rowParent.Item("Logline"), String)
+                legacyLogLine.Logline = rowParent.Item("Logline") & String.Empty
                 ' The imported logline is the only one, so it is flagged as current.
                 legacyLogLine.CurrentLoglineFlag = 1
 
@@ -433,7 +441,7 @@ Partial Public Class frmMain
                                         ' Legacy script text encodes the element by leading tabs.
                                         ' Two tabs mark a character cue, one tab marks dialogue or
                                         ' a parenthetical, and no tab marks action.
-                                        If scriptLine.Substring(0, 1) = vbTab And scriptLine.Substring(1, 1) = vbTab Then
+                                        If scriptLine.Substring(0, 1) = vbTab AndAlso scriptLine.Substring(1, 1) = vbTab Then
                                             Do While scriptLine.StartsWith(vbTab)
                                                 scriptLine = scriptLine.Remove(0, 1)
                                             Loop

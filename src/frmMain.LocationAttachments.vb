@@ -253,9 +253,9 @@ Partial Public Class frmMain
   Private Sub grdLocationAttachments_RowDirtyStateNeeded(sender As Object, e As QuestionEventArgs) Handles grdLocationAttachments.RowDirtyStateNeeded
 
     If _RowScopeCommit Then Exit Sub
-    ' Reports the grid's own dirty state so the virtual grid commits edits row by row. When
-    ' _RowScopeCommit is True, e.Response is left untouched.
-    e.Response = grdLocationAttachments.IsCurrentRowDirty
+    ' Reports whether the current cell holds an uncommitted edit; IsCurrentRowDirty would raise
+    ' this event again in virtual mode. When _RowScopeCommit is True, e.Response is left untouched.
+    e.Response = grdLocationAttachments.IsCurrentCellDirty
 
   End Sub
   Private Sub grdLocationAttachments_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles grdLocationAttachments.RowValidated, grdLocationAttachments.CellEndEdit

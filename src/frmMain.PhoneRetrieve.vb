@@ -513,6 +513,10 @@ Partial Public Class frmMain
                 Cursor.Current = Cursors.Default
                 ' Clearing is offered only after every queued screenplay was saved, and only on
                 ' Yes. Slot 0 still holds the serial number.
+                If strError <> String.Empty Then
+                    ShowMessage("Unable to save the downloaded screenplays due to: " & strError, 1)
+                    Exit Sub
+                End If
                 If MessageBox.Show("Screenplays were downloaded. Would you like to remove them from the server?", "Download from iPhone", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
                     aryParameters(1) = ""
 

@@ -45,6 +45,13 @@ Public Class GeneralNotesTests
         Assert.Equal(CInt(note.Note.PercentageHorizontal * frm.pnlGeneralNotes.Width), note.Left)
         Assert.Equal(CLng(frm.pnlGeneralNotes.Width), Scalar(story, "SELECT GeneralNotesWidth FROM Screenplay"))
 
+        ' Scrolled down, the notes keep their place when their bar is resized.
+        frm.sbrGeneralNotesVertical.Value = 30
+        Raise(frm.sbrGeneralNotesVertical, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, 30))
+        Raise(frm.sbrGeneralNotesVertical, "OnResize", EventArgs.Empty)
+        Assert.Equal(30, frm.sbrGeneralNotesVertical.Value)
+        Assert.Equal(-30, frm.pnlGeneralNotes.Top)
+
         Raise(note.lblDeleteNote, "OnClick", EventArgs.Empty)
         Assert.Empty(frm.pnlGeneralNotes.Controls.OfType(Of StickyNote)())
         Assert.Empty(frm.Screenplay.StickyNotes)

@@ -134,6 +134,7 @@ Public Class ImportExportTests
                                            Assert.True(vault.InsertNewRecord(db, err), err)
                                            Assert.True(New ScriptPart With {.SceneCardID = vault.SceneCardID, .SortOrder = 1, .ElementTypeID = scrn.ElementForType("Character").ScriptElementID, .ScriptText = "ANN"}.InsertNewRecord(db, err), err)
                                            Assert.True(New ScriptPart With {.SceneCardID = vault.SceneCardID, .SortOrder = 2, .ElementTypeID = scrn.ElementForType("Dialogue").ScriptElementID, .ScriptText = "Open it."}.InsertNewRecord(db, err), err)
+                                           Assert.True(New ScriptPart With {.SceneCardID = vault.SceneCardID, .SortOrder = 3, .ElementTypeID = scrn.ElementForType("Action").ScriptElementID, .ScriptText = "!"}.InsertNewRecord(db, err), err)
                                            Assert.True(New ScreenplayClasses.SceneCard With {.ScreenplayID = scrn.ScreenplayID, .Heading = "EXT. DOCKS - DAY", .PageNumber = "5", .OnBoard = 2}.InsertNewRecord(db, err), err)
                                            Dim payoff As New ScenePayoff With {.SceneCardID = vault.SceneCardID, .ScenePayoff = "the gun fires"}
                                            Assert.True(payoff.InsertNewRecord(db, err), err)
@@ -156,12 +157,28 @@ Public Class ImportExportTests
         Assert.Equal(Enumerable.Range(1, 15).Select(Function(n) "Beat " & n).ToArray(), scr.Beats.Select(Function(b) b.Description).ToArray())
         Dim card As ScreenplayClasses.SceneCard = Assert.Single(scr.SceneCards)
         Assert.Equal("INT. VAULT - NIGHT", card.Heading)
-        Assert.Equal({"Character:ANN", "Dialogue:Open it."}, Parts(scr, card))
+        Assert.Equal({"Character:ANN", "Dialogue:Open it.", "Action:!"}, Parts(scr, card))
         Assert.Equal("EXT. DOCKS - DAY", Assert.Single(scr.LitterBoxCards).Heading)
         Dim setup As SceneSetup = Assert.Single(scr.SceneSetups)
         Assert.Equal(card.SceneCardID, setup.SceneCardID)
         Assert.Equal("a gun", setup.SceneSetup)
         Assert.Equal("the gun fires", scr.GetPayoffForPayoffID(setup.ScenePayoffID).ScenePayoff)
+
+        ' A legacy project whose logline and genre were never filled in has no such elements.
+        Dim ds As DataSet
+        Using reader As New StreamReader(tmg)
+            ds = CType(New XmlSerializer(GetType(DataSet)).Deserialize(reader), DataSet)
+        End Using
+        ds.Tables("tblScreenPlay").Rows(0)("LogLine") = DBNull.Value
+        ds.Tables("tblScreenPlay").Rows(0)("Genre") = DBNull.Value
+        WriteDataSet(ds, tmg)
+        imported = Path.Combine(_dir, "Heist bare.stcsf")
+        _answers.Enqueue(tmg)
+        _answers.Enqueue(imported)
+        frm.mnuFISTCWindows.PerformClick()
+        Assert.Empty(_errors)
+        Assert.Equal("", WindowOf(imported).Screenplay.CurrentLogline.Logline)
+        Assert.Equal("", WindowOf(imported).Screenplay.Genre)
     End Sub
 
     Private Sub WriteDataSet(ds As DataSet, fileName As String)
