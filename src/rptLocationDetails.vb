@@ -81,13 +81,10 @@ Partial Public Class rptLocationDetails
                                 ' with the attachment's extension is written to get that file
                                 ' type's icon, then deleted.
                                 File.WriteAllText(TempPath, "Something")
-                                Try
-                                    Using myIcon As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(TempPath)
-                                        picPhoto.Image = myIcon.ToBitmap
-                                    End Using
-                                Finally
-                                    File.Delete(TempPath)
-                                End Try
+                                Dim myIcon As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(TempPath)
+                                picPhoto.Image = myIcon.ToBitmap
+                                myIcon.Dispose()
+                                File.Delete(TempPath)
                         End Select
                         bFoundAttachments = True
                         Exit For
